@@ -11,7 +11,7 @@ Module GeneralProc
     Public bEmailRap As Boolean = False
 
     Public sDenumireFirma As String
-    Public bDemoVersion As Boolean
+    Public bDemoVersion As Boolean = True
     Public nProdServForm As Byte
     Public nFrmID As Byte
     Public bSelectButt As Boolean

@@ -8,7 +8,7 @@ Partial Public Class frmMain
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
 #Region "Document ListView"
 #Region "Document Menu -Edit"
-    Private Sub SalveazăToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SalveazăToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalveazăToolStripMenuItem.Click, ExportăToolStripMenuItem.Click
         ' SaveFileDialog adds the chosen filter's extension to a bare name such as "document". The
         ' extension test below depends on that.
         SaveFileDialog1.FileName = "document"
@@ -96,7 +96,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub StergeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StergeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StergeToolStripMenuItem.Click
         Select Case TabControl1.SelectedIndex
             Case 0
                 ' The empty-list check comes before the selection check. Exit Select skips the
@@ -165,12 +165,12 @@ Partial Public Class frmMain
     End Sub
 #End Region
 #Region "Document Menu -Tools"
-    Private Sub DateIdentificareFurnizorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateIdentificareFurnizorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateIdentificareFurnizorToolStripMenuItem.Click
         ' ShowDialog keeps the main window blocked until the supplier form closes.
         frmDate.ShowDialog()
     End Sub
 #End Region
-    Private Sub ToolStripButton11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton11.Click, ToolStripMenuItem29.Click, ToolStripMenuItem34.Click, ToolStripMenuItem41.Click, ToolStripMenuItem59.Click
         Select Case TabControl1.SelectedIndex
             Case 0
                 If ListView1.Items.Count = 0 Then MsgBox("Lista cu facturi este goală!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "invoiceXP") : Exit Select

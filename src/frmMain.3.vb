@@ -7,7 +7,7 @@ Partial Public Class frmMain
     ''' This prints the selected document of the active tab. Tab indexes 0 to 4 map to ListView1 to
     ''' ListView5, and each tab checks for an empty list before checking for a selection.
     ''' </summary>
-    Private Sub TipăresteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TipăresteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipăresteToolStripMenuItem.Click
 
         Select Case TabControl1.SelectedIndex
 
@@ -214,7 +214,7 @@ Partial Public Class frmMain
     ''' This exports the selected tab's list to HTML after the same empty and selection checks as
     ''' printing. The whole ListView is passed to the exporter, not only the selected item.
     ''' </summary>
-    Private Sub SalveazăCaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SalveazăCaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalveazăCaToolStripMenuItem.Click, ExportăFoaieToolStripMenuItem.Click, ExportăÎnFormatHTMLToolStripMenuItem.Click, ToolStripMenuItem48.Click, ToolStripMenuItem49.Click, ToolStripMenuItem50.Click, ToolStripMenuItem57.Click
 
         Select Case TabControl1.SelectedIndex
 
@@ -268,6 +268,18 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
 
+            Case 4
+
+                If ListView5.Items.Count = 0 Then
+                    MsgBox("Invoices list is empty!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    Exit Sub
+                End If
+
+                If ListView5.SelectedItems.Count = 0 Then
+                    MsgBox("Select an invoice first!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    Exit Sub
+                End If
+
         End Select
 
         SaveFileDialog1.FileName = "document"
@@ -300,6 +312,8 @@ Partial Public Class frmMain
                         ExportFile.ExportaChtHTML(SaveFileDialog1.FileName, ListView3)
                     Case 3
                         ExportFile.ExportaAvzHTML(SaveFileDialog1.FileName, ListView4)
+                    Case 4
+                        ExportFile.ExportaInvHTML(SaveFileDialog1.FileName, ListView5)
                 End Select
 
             Catch ex As Exception
@@ -311,7 +325,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub IesireToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub IesireToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IesireToolStripMenuItem.Click
         Me.Close()
     End Sub
 
@@ -320,7 +334,7 @@ Partial Public Class frmMain
     ''' empty-list and selection checks. ListView1 must hold at least one row, or Items.Item(0)
     ''' throws. When bChitPagNou is True it also needs a selected row, or SelectedItems(0) throws.
     ''' </summary>
-    Private Sub TipăresteToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TipăresteToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipăresteToolStripMenuItem1.Click
 
         Dim setFac As New AppSettings(AppSettings.Config.PrivateFile)
 
@@ -407,30 +421,30 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OptiuniStatisticiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OptiuniStatisticiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptiuniStatisticiToolStripMenuItem.Click
         frmOptStat.ShowDialog()
     End Sub
 
-    Private Sub CumpărătoriToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CumpărătoriToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CumpărătoriToolStripMenuItem.Click
         frmCump.ShowDialog()
     End Sub
 
-    Private Sub DelegatiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DelegatiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DelegatiToolStripMenuItem.Click
         frmDlg.ShowDialog()
     End Sub
 
-    Private Sub ProduseserviciiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ProduseserviciiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProduseserviciiToolStripMenuItem.Click
         frmProdServ.ShowDialog()
     End Sub
 
-    Private Sub CompletatDeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CompletatDeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompletatDeToolStripMenuItem.Click
         frmElab.ShowDialog()
     End Sub
 
     ''' <summary>
     ''' This clears only the list on the active tab. Any answer other than Yes leaves it unchanged.
     ''' </summary>
-    Private Sub StergeTotToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StergeTotToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StergeTotToolStripMenuItem.Click
 
         Dim mResult As MsgBoxResult
 
@@ -472,7 +486,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' The duplicate search needs a non-empty list but no selection, unlike printing and export.
     ''' </summary>
-    Private Sub CautăUplicateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CautăUplicateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CautăUplicateToolStripMenuItem.Click
 
         Select Case TabControl1.SelectedIndex
 
@@ -515,7 +529,7 @@ Partial Public Class frmMain
     ''' It is the same routine as PieToolStripMenuItem1_Click, HistogramăToolStripMenuItem_Click and
     ''' PieToolStripMenuItem_Click, which differ only in bGraphType.
     ''' </summary>
-    Private Sub HistogramaToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HistogramaToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HistogramaToolStripMenuItem1.Click
 
         ' This is checked before reading row 0 below, which would throw on an empty list.
         If ListView1.Items.Count = 0 Then
@@ -572,7 +586,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub PieToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PieToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PieToolStripMenuItem1.Click
 
         If ListView1.Items.Count = 0 Then
             MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
@@ -613,7 +627,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub HistogramăToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HistogramăToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HistogramăToolStripMenuItem.Click
 
         If ListView1.Items.Count = 0 Then
             MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
@@ -654,7 +668,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub PieToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PieToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PieToolStripMenuItem.Click
 
         If ListView1.Items.Count = 0 Then
             MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
@@ -695,7 +709,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OptiuniStatisticiToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OptiuniStatisticiToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptiuniStatisticiToolStripMenuItem1.Click
         frmOptStat.ShowDialog()
     End Sub
 
@@ -703,7 +717,7 @@ Partial Public Class frmMain
     ''' Unlike the frmStat items, this neither rebuilds nor clears ListBox1. It only sets the chart
     ''' kind before opening frmStatValAnul.
     ''' </summary>
-    Private Sub HistogramăToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HistogramăToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HistogramăToolStripMenuItem1.Click, HistogramaToolStripMenuItem2.Click
 
         If ListView1.Items.Count = 0 Then
             MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
@@ -715,7 +729,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub PieToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PieToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PieToolStripMenuItem3.Click, PieToolStripMenuItem2.Click
 
         If ListView1.Items.Count = 0 Then
             MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
@@ -725,6 +739,35 @@ Partial Public Class frmMain
         bGraphType = False
         frmStatValAnul.ShowDialog()
 
+    End Sub
+
+    Private Sub ConturiToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConturiToolStripMenuItem.Click
+        frmCont.ShowDialog()
+    End Sub
+
+    Private Sub FacturiEmiseToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FacturiEmiseToolStripMenuItem2.Click
+        If ListView1.Items.Count = 0 Then MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP") : Exit Sub
+        frmRapFactEmiseSel.ShowDialog()
+    End Sub
+
+    Private Sub ProduseServiciiToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProduseServiciiToolStripMenuItem1.Click
+        If ListView1.Items.Count = 0 Then MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP") : Exit Sub
+        frmRapSelPS.ShowDialog()
+    End Sub
+
+    Private Sub CumpărătoriToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CumpărătoriToolStripMenuItem1.Click
+        If ListView1.Items.Count = 0 Then MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP") : Exit Sub
+        frmRapSelCump.ShowDialog()
+    End Sub
+
+    Private Sub JudeteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JudeteToolStripMenuItem.Click
+        If ListView1.Items.Count = 0 Then MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP") : Exit Sub
+        frmRapSelJud.ShowDialog()
+    End Sub
+
+    Private Sub ToolStripMenuItem54_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem54.Click
+        If ListView1.Items.Count = 0 Then MsgBox("Lista este goală!", MsgBoxStyle.Exclamation, "invoiceXP") : Exit Sub
+        frmRefacturareMultipla.ShowDialog()
     End Sub
 
 End Class

@@ -14,7 +14,7 @@ Partial Public Class frmMain
     Friend WithEvents ListView4 As System.Windows.Forms.ListView
     Friend WithEvents ListView5 As System.Windows.Forms.ListView
 
-    Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton8.Click, ToolStripMenuItem13.Click, ToolStripMenuItem30.Click, ToolStripMenuItem35.Click, ToolStripMenuItem42.Click, ToolStripMenuItem60.Click
         Dim i As Integer
         Select Case TabControl1.SelectedIndex
             Case 0
@@ -104,7 +104,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton9.Click, ToolStripMenuItem14.Click, ToolStripMenuItem31.Click, ToolStripMenuItem36.Click, ToolStripMenuItem43.Click, ToolStripMenuItem61.Click
         'avansează
         Select Case TabControl1.SelectedIndex
             Case 0
@@ -165,7 +165,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton10.Click, ToolStripMenuItem15.Click, ToolStripMenuItem32.Click, ToolStripMenuItem37.Click, ToolStripMenuItem44.Click, ToolStripMenuItem62.Click
         'retrograde
         Select Case TabControl1.SelectedIndex
             Case 0
@@ -226,7 +226,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    Private Sub MutăÎnSusToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MutăÎnSusToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MutăÎnSusToolStripMenuItem.Click
         Select Case TabControl1.SelectedIndex
             Case 0
                 If ListView1.Items.Count = 0 Then
@@ -286,7 +286,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    Private Sub MutăÎnJosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MutăÎnJosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MutăÎnJosToolStripMenuItem.Click
         Select Case TabControl1.SelectedIndex
             Case 0
                 If ListView1.Items.Count = 0 Then
@@ -346,7 +346,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    Private Sub DeschideFoaieToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DeschideFoaieToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeschideFoaieToolStripMenuItem.Click, ToolStripButton5.Click
         OpenFileDialog1.FileName = "document"
         OpenFileDialog1.Title = "Importă"
         OpenFileDialog1.InitialDirectory = Application.StartupPath

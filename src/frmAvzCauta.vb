@@ -1,0 +1,3 @@
+Public Class frmAvzCauta
+
+End Class

@@ -1,0 +1,3 @@
+Public Class frmAvzDupl
+    Inherits System.Windows.Forms.Form
+End Class

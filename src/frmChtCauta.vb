@@ -1,0 +1,3 @@
+Public Class frmChtCauta
+
+End Class

@@ -1,0 +1,3 @@
+Public Class frmChtDupl
+    Inherits System.Windows.Forms.Form
+End Class

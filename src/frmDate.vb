@@ -1,0 +1,3 @@
+Public Class frmDate
+    Inherits System.Windows.Forms.Form
+End Class

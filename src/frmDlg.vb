@@ -1,0 +1,3 @@
+Public Class frmDlg
+    Inherits System.Windows.Forms.Form
+End Class

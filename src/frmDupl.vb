@@ -1,0 +1,3 @@
+Public Class frmDupl
+    Inherits System.Windows.Forms.Form
+End Class

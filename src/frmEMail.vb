@@ -1,0 +1,3 @@
+Public Class frmEMail
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class frmFacCauta
+
+End Class

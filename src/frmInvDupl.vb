@@ -1,0 +1,3 @@
+Public Class frmInvDupl
+    Inherits System.Windows.Forms.Form
+End Class

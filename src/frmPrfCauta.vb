@@ -1,0 +1,3 @@
+Public Class frmPrfCauta
+
+End Class

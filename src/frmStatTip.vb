@@ -1,0 +1,3 @@
+Public Class frmStatTip
+    Inherits System.Windows.Forms.Form
+End Class
