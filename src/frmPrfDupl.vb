@@ -1,8 +1,18 @@
 ''' <summary>
-''' Dialog that finds repeated proforma rows in frmMain.ListView2, lists the extra copies in
-''' ListView1 for checking, and removes the checked ones from the main list.
+''' Dialog that finds repeated rows in a frmMain list (the proformas of ListView2 here, the other
+''' lists in the forms that derive from this one), lists the extra copies in ListView1 for checking,
+''' and removes the checked ones from the main list.
 ''' </summary>
 Public Class frmPrfDupl
+    ' Set by the derived forms for their own list: the frmMain list, the columns the second option
+    ' compares (the last is the date, of which only the year, its last four characters, counts) and
+    ' the messages.
+    Protected Lista As ListView = frmMain.ListView2
+    Protected Cheie() As Integer = {0, 1}
+    Protected Gasite As String = "Au fost găsite "
+    Protected Identice As String = " facturi proforme identice!"
+    Protected AcelasiNumar As String = " facturi proforme care au acelaşi număr şi au fost emise în acelaşi an!"
+    Protected Sterse As String = "Facturile proforme duplicate selectate au fost şterse!"
     Private Sub frmPrfDupl_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dispose()
     End Sub
@@ -38,133 +48,75 @@ Public Class frmPrfDupl
         ListView1.Items.Clear()
         ListView2.Items.Clear()
         ' Guard keeps ProgressBar1.Maximum from being set to -1, which the progress bar rejects.
-        If frmMain.ListView2.Items.Count = 0 Then Exit Sub
-        ProgressBar1.Maximum = frmMain.ListView2.Items.Count - 1
-        For i = 0 To frmMain.ListView2.Items.Count - 1
+        If Lista.Items.Count = 0 Then Exit Sub
+        ProgressBar1.Maximum = Lista.Items.Count - 1
+        For i = 0 To Lista.Items.Count - 1
             ProgressBar1.Value = i
-            ' Every main-list row must carry at least 17 columns (Text plus SubItems 1-16), or the
-            ' copy throws.
-            Dim item As New ListViewItem
-            item.Text = frmMain.ListView2.Items(i).Text
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(1).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(2).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(3).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(4).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(5).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(6).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(7).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(8).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(9).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(10).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(11).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(12).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(13).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(14).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(15).Text)
-            item.SubItems.Add(frmMain.ListView2.Items(i).SubItems(16).Text)
-            ListView2.Items.Add(item)
+            ListView2.Items.Add(Copie(Lista.Items(i)))
         Next
         ProgressBar1.Value = 0
 
+        ' Scanning backwards means removals only happen at indexes above i, so the rows still
+        ' to visit keep their positions.
+        For i = ListView2.Items.Count - 1 To 0 Step -1
+            ' The list shrinks as copies are removed, so Maximum is recalculated before Value
+            ' is set.
+            ProgressBar1.Maximum = ListView2.Items.Count - 1
+            ProgressBar1.Value = i
+            i1 = ListView2.Items(i)
+            ' Each row removes at most one later match; chained copies are still caught. Rows
+            ' A, A, A: i=1 removes index 2, i=0 removes index 1, giving 2 rows in ListView1.
+            For j = i + 1 To ListView2.Items.Count - 1
+                i2 = ListView2.Items(j)
+                If Potrivire(i1, i2, RadioButton1.Checked) Then
+                    ListView1.Items.Add(Copie(i2))
+                    ListView2.Items.Remove(i2)
+                    ' The j bound was fixed when the loop started, so continuing after a
+                    ' removal would index past the end.
+                    Exit For
+                End If
+            Next
+        Next
+        ' The count is extra copies, not groups: three identical rows report 2.
         If RadioButton1.Checked = True Then
-            ' Scanning backwards means removals only happen at indexes above i, so the rows still
-            ' to visit keep their positions.
-            For i = ListView2.Items.Count - 1 To 0 Step -1
-                ' The list shrinks as copies are removed, so Maximum is recalculated before Value
-                ' is set.
-                ProgressBar1.Maximum = ListView2.Items.Count - 1
-                ProgressBar1.Value = i
-                i1 = ListView2.Items(i)
-                ' Each row removes at most one later match; chained copies are still caught. Rows
-                ' A, A, A: i=1 removes index 2, i=0 removes index 1, giving 2 rows in ListView1.
-                For j = i + 1 To ListView2.Items.Count - 1
-                    i2 = ListView2.Items(j)
-                    If i1.SubItems(0).Text = i2.SubItems(0).Text AndAlso _
-                    i1.SubItems(1).Text = i2.SubItems(1).Text AndAlso _
-                    i1.SubItems(2).Text = i2.SubItems(2).Text AndAlso _
-                    i1.SubItems(3).Text = i2.SubItems(3).Text AndAlso _
-                    i1.SubItems(4).Text = i2.SubItems(4).Text AndAlso _
-                    i1.SubItems(5).Text = i2.SubItems(5).Text AndAlso _
-                    i1.SubItems(6).Text = i2.SubItems(6).Text AndAlso _
-                    i1.SubItems(7).Text = i2.SubItems(7).Text AndAlso _
-                    i1.SubItems(8).Text = i2.SubItems(8).Text AndAlso _
-                    i1.SubItems(9).Text = i2.SubItems(9).Text AndAlso _
-                    i1.SubItems(10).Text = i2.SubItems(10).Text AndAlso _
-                    i1.SubItems(11).Text = i2.SubItems(11).Text AndAlso _
-                    i1.SubItems(12).Text = i2.SubItems(12).Text AndAlso _
-                    i1.SubItems(13).Text = i2.SubItems(13).Text AndAlso _
-                    i1.SubItems(14).Text = i2.SubItems(14).Text AndAlso _
-                    i1.SubItems(15).Text = i2.SubItems(15).Text AndAlso _
-                    i1.SubItems(16).Text = i2.SubItems(16).Text Then
-                        Dim item As New ListViewItem
-                        item.Text = ListView2.Items(j).Text
-                        item.SubItems.Add(ListView2.Items(j).SubItems(1).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(2).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(3).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(4).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(5).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(6).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(7).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(8).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(9).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(10).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(11).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(12).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(13).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(14).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(15).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(16).Text)
-                        ListView1.Items.Add(item)
-                        ListView2.Items.Remove(i2)
-                        ' The j bound was fixed when the loop started, so continuing after a
-                        ' removal would index past the end.
-                        Exit For
-                    End If
-                Next
-            Next
-            ' The count is extra copies, not groups: three identical rows report 2.
-            MsgBox("Au fost găsite " & CStr(ListView1.Items.Count) & " facturi proforme identice!", MsgBoxStyle.Information, "invoiceXP")
-            ProgressBar1.Value = 0
-        Else 'caută doar facturile proforme care au acelasi număr, aceeasi serie si au fost emise în acelasi an
-            For i = ListView2.Items.Count - 1 To 0 Step -1
-                ProgressBar1.Maximum = ListView2.Items.Count - 1
-                ProgressBar1.Value = i
-                i1 = ListView2.Items(i)
-                For j = i + 1 To ListView2.Items.Count - 1
-                    i2 = ListView2.Items(j)
-                    ' Only the first two columns (Număr and Dată) are compared, as exact text.
-                    If i1.SubItems(0).Text = i2.SubItems(0).Text AndAlso _
-                    i1.SubItems(1).Text = i2.SubItems(1).Text Then
-                        Dim item As New ListViewItem
-                        item.Text = ListView2.Items(j).Text
-                        item.SubItems.Add(ListView2.Items(j).SubItems(1).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(2).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(3).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(4).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(5).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(6).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(7).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(8).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(9).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(10).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(11).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(12).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(13).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(14).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(15).Text)
-                        item.SubItems.Add(ListView2.Items(j).SubItems(16).Text)
-                        ListView1.Items.Add(item)
-                        ListView2.Items.Remove(i2)
-                        Exit For
-                    End If
-                Next
-            Next
-            MsgBox("Au fost găsite " & CStr(ListView1.Items.Count) & " facturi proforme care au acelasi număr, aceeasi serie si au fost emise în acelasi an!", MsgBoxStyle.Information, "invoiceXP")
-            ProgressBar1.Value = 0
+            MsgBox(Gasite & CStr(ListView1.Items.Count) & Identice, MsgBoxStyle.Information, "invoiceXP")
+        Else
+            MsgBox(Gasite & CStr(ListView1.Items.Count) & AcelasiNumar, MsgBoxStyle.Information, "invoiceXP")
         End If
+        ProgressBar1.Value = 0
     End Sub
     ''' <summary>
-    ''' For each checked row, removes the first main-list row that matches it in all 17 columns. For
+    ''' A new row with the list's columns; every main-list row must carry them all, or the copy throws.
+    ''' </summary>
+    Private Function Copie(ByVal rand As ListViewItem) As ListViewItem
+        Dim k As Integer
+        Dim item As New ListViewItem
+        item.Text = rand.Text
+        For k = 1 To Lista.Columns.Count - 1
+            item.SubItems.Add(rand.SubItems(k).Text)
+        Next
+        Return item
+    End Function
+    ''' <summary>
+    ''' Exact compares every column of the list as text; otherwise the Cheie columns, the last of
+    ''' them (the date) by its last four characters, the year.
+    ''' </summary>
+    Private Function Potrivire(ByVal i1 As ListViewItem, ByVal i2 As ListViewItem, ByVal exact As Boolean) As Boolean
+        Dim k As Integer
+        If exact = True Then
+            For k = 0 To Lista.Columns.Count - 1
+                If i1.SubItems(k).Text <> i2.SubItems(k).Text Then Return False
+            Next
+            Return True
+        End If
+        For k = 0 To Cheie.Length - 2
+            If i1.SubItems(Cheie(k)).Text <> i2.SubItems(Cheie(k)).Text Then Return False
+        Next
+        k = Cheie(Cheie.Length - 1)
+        Return Strings.Right(i1.SubItems(k).Text, 4) = Strings.Right(i2.SubItems(k).Text, 4)
+    End Function
+    ''' <summary>
+    ''' For each checked row, removes the first main-list row that matches it in all columns. For
     ''' three identical rows, checking both listed copies leaves one.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -176,33 +128,17 @@ Public Class frmPrfDupl
         For i = 0 To ListView1.Items.Count - 1
             ProgressBar1.Value = i
             If ListView1.Items(i).Checked = True Then
-                For j = 0 To frmMain.ListView2.Items.Count - 1
-                    If ListView1.Items(i).Text = frmMain.ListView2.Items(j).Text And _
-                    ListView1.Items(i).SubItems(1).Text = frmMain.ListView2.Items(j).SubItems(1).Text And _
-                    ListView1.Items(i).SubItems(2).Text = frmMain.ListView2.Items(j).SubItems(2).Text And _
-                    ListView1.Items(i).SubItems(3).Text = frmMain.ListView2.Items(j).SubItems(3).Text And _
-                    ListView1.Items(i).SubItems(4).Text = frmMain.ListView2.Items(j).SubItems(4).Text And _
-                    ListView1.Items(i).SubItems(5).Text = frmMain.ListView2.Items(j).SubItems(5).Text And _
-                    ListView1.Items(i).SubItems(6).Text = frmMain.ListView2.Items(j).SubItems(6).Text And _
-                    ListView1.Items(i).SubItems(7).Text = frmMain.ListView2.Items(j).SubItems(7).Text And _
-                    ListView1.Items(i).SubItems(8).Text = frmMain.ListView2.Items(j).SubItems(8).Text And _
-                    ListView1.Items(i).SubItems(9).Text = frmMain.ListView2.Items(j).SubItems(9).Text And _
-                    ListView1.Items(i).SubItems(10).Text = frmMain.ListView2.Items(j).SubItems(10).Text And _
-                    ListView1.Items(i).SubItems(11).Text = frmMain.ListView2.Items(j).SubItems(11).Text And _
-                    ListView1.Items(i).SubItems(12).Text = frmMain.ListView2.Items(j).SubItems(12).Text And _
-                    ListView1.Items(i).SubItems(13).Text = frmMain.ListView2.Items(j).SubItems(13).Text And _
-                    ListView1.Items(i).SubItems(14).Text = frmMain.ListView2.Items(j).SubItems(14).Text And _
-                    ListView1.Items(i).SubItems(15).Text = frmMain.ListView2.Items(j).SubItems(15).Text And _
-                    ListView1.Items(i).SubItems(16).Text = frmMain.ListView2.Items(j).SubItems(16).Text Then
+                For j = 0 To Lista.Items.Count - 1
+                    If Potrivire(ListView1.Items(i), Lista.Items(j), True) Then
                         ' Exit For follows immediately because the removal shifts later rows and
                         ' the j bound was fixed at loop start.
-                        frmMain.ListView2.Items(j).Remove()
+                        Lista.Items(j).Remove()
                         Exit For
                     End If
                 Next
             End If
         Next
-        MsgBox("Facturile proforme duplicate selectate au fost şterse!", MsgBoxStyle.Information, "invoiceXP")
+        MsgBox(Sterse, MsgBoxStyle.Information, "invoiceXP")
         Me.Close()
     End Sub
 
@@ -249,7 +185,14 @@ Public Class frmPrfDupl
         ListView1.Columns(e.Column).ImageKey = CInt(ListViewItemSorter.SortOrder)
     End Sub
 
+    ''' <summary>
+    ''' The designer's result columns are the proforma list's; another list gets its own from frmMain.
+    ''' </summary>
     Private Sub frmPrfDupl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
+        If ListView1.Columns.Count = Lista.Columns.Count Then Exit Sub
+        ListView1.Columns.Clear()
+        For Each c As ColumnHeader In Lista.Columns
+            ListView1.Columns.Add(c.Text, c.Width)
+        Next
     End Sub
 End Class
