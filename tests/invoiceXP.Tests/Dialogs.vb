@@ -6,7 +6,7 @@ Public Class Dialogs
     Implements IDisposable
 
     Private ReadOnly oTimer As New Timer With {.Interval = 100}
-    Private ReadOnly oAnswers As New Queue(Of Func(Of Form, Boolean))
+    Private ReadOnly oAnswers As New List(Of Func(Of Form, Boolean))
     Public ReadOnly Messages As New List(Of String)
 
     Public Sub New()
@@ -16,7 +16,7 @@ Public Class Dialogs
 
     ''' <summary>The next modal form is answered by this action; it returns False to wait for a later tick.</summary>
     Public Function Answer(ByVal action As Func(Of Form, Boolean)) As Dialogs
-        oAnswers.Enqueue(action)
+        oAnswers.Add(action)
         Return Me
     End Function
 
@@ -70,11 +70,14 @@ Public Class Dialogs
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal OrElse Not f.Visible Then Continue For
             Dim sText As String = MessageText(f)
-            If oAnswers.Peek()(f) Then
-                oAnswers.Dequeue()
+            ' Taken off the list while it runs, so that a dialog it opens is answered by the next one.
+            Dim answer = oAnswers(0)
+            oAnswers.RemoveAt(0)
+            If answer(f) Then
                 If sText IsNot Nothing Then Messages.Add(sText)
                 Return
             End If
+            oAnswers.Insert(0, answer)
         Next
     End Sub
 
