@@ -1,5 +1,6 @@
+''' <summary>Conturi: the bank accounts; frmLista does the list's work.</summary>
 Public Class frmCont
-    Inherits System.Windows.Forms.Form
-    Friend ListView1 As New ListView
-    Friend ListView2 As New ListView
+    Protected Overrides Sub Tipareste()
+        frmContTip.ShowDialog()
+    End Sub
 End Class

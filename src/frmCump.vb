@@ -1,5 +1,6 @@
+''' <summary>Cumpărători: the buyers, in the columns 4-10 of an invoice; frmLista does the list's work.</summary>
 Public Class frmCump
-    Inherits System.Windows.Forms.Form
-    Friend ListView1 As New ListView
-    Friend ListView2 As New ListView
+    Protected Overrides Sub Tipareste()
+        frmCumpTip.ShowDialog()
+    End Sub
 End Class

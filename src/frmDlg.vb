@@ -1,3 +1,3 @@
+''' <summary>Delegaţi: the delegates of the expediţie field; frmLista does the list's work. There is no print form.</summary>
 Public Class frmDlg
-    Inherits System.Windows.Forms.Form
 End Class

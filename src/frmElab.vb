@@ -1,5 +1,6 @@
+''' <summary>Elaboratori Facturi: the invoice preparers, as in the "Întocmit de" field; frmLista does the list's work.</summary>
 Public Class frmElab
-    Inherits System.Windows.Forms.Form
-    Friend ListView1 As New ListView
-    Friend ListView2 As New ListView
+    Protected Overrides Sub Tipareste()
+        frmElabTip.ShowDialog()
+    End Sub
 End Class

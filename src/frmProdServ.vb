@@ -1,5 +1,6 @@
+''' <summary>Produse/Servicii: the products and services; frmLista does the list's work.</summary>
 Public Class frmProdServ
-    Inherits System.Windows.Forms.Form
-    Friend ListView1 As New ListView
-    Friend ListView2 As New ListView
+    Protected Overrides Sub Tipareste()
+        frmProdServTip.ShowDialog()
+    End Sub
 End Class
