@@ -16,6 +16,7 @@ Namespace My
             Dim oSettings As New AppSettings(AppSettings.Config.PrivateFile)
             GeneralProc.bDemoVersion = Not Serial.authKey(oSettings.GetSetting("Serial"), oSettings.GetSetting("Denumire"))
             If Not GeneralProc.bDemoVersion Then GeneralProc.sDenumireFirma = oSettings.GetSetting("Denumire")
+            GeneralProc.bPlatitorTVA = (oSettings.GetSetting("bPlatitorTVA") = "True")
             Me.MainForm = Global.invoiceXP.frmMain
         End Sub
     End Class

@@ -1,0 +1,70 @@
+''' <summary>Instrumente › Configurare... (frmDate), through frmMain's item and the dialog's own controls.</summary>
+<TestFixture, Apartment(Threading.ApartmentState.STA)>
+Public Class ConfigTests
+    Private Const IBAN As String = "RO49AAAA1B31007593840000"
+    Private f As invoiceXP.frmMain
+
+    <SetUp>
+    Public Sub OpenMainWindow()
+        Settings.Clear()
+        f = invoiceXP.My.MyProject.Forms.frmMain
+        f.Show()
+    End Sub
+
+    <TearDown>
+    Public Sub CloseMainWindow()
+        invoiceXP.My.MyProject.Forms.frmMain = Nothing
+        invoiceXP.GeneralProc.bPlatitorTVA = False
+    End Sub
+
+    <Test>
+    Public Sub SavedValuesReachPrintAndExportAndShowAgain()
+        Using d As New Dialogs
+            d.Shown(Of invoiceXP.frmDate)(Sub(x)
+                                              x.txtDenumire.Text = "Firma Test SRL"
+                                              x.txtIBAN1.Text = IBAN
+                                              x.rbA5.Checked = True
+                                              x.chkPlatitorTVA.Checked = True
+                                              x.btnOK.PerformClick()
+                                          End Sub)
+            f.DateIdentificareFurnizorToolStripMenuItem.PerformClick()
+            Assert.IsTrue(invoiceXP.GeneralProc.bPlatitorTVA)
+
+            d.File(ListFile("fac", Invoice()))
+            f.DeschideFoaieToolStripMenuItem.PerformClick()
+            f.ListView1.Items(0).Selected = True
+            Dim bA5 As Boolean = False
+            d.Shown(Of invoiceXP.frmTipA5_1)(Sub(p) bA5 = True)
+            f.ToolStripButton11.PerformClick()
+            Assert.IsTrue(bA5)
+
+            Dim sHtml As String = Path.Combine(TempFolder(), "factura.html")
+            d.File(sHtml)
+            f.ExportăÎnFormatHTMLToolStripMenuItem.PerformClick()
+            StringAssert.Contains("Firma Test SRL DEMO", File.ReadAllText(sHtml))
+            StringAssert.Contains(IBAN, File.ReadAllText(sHtml))
+
+            Dim sShown As String = Nothing
+            d.Shown(Of invoiceXP.frmDate)(Sub(x) sShown = x.txtDenumire.Text & x.txtIBAN1.Text & x.rbA5.Checked & x.chkPlatitorTVA.Checked)
+            f.DateIdentificareFurnizorToolStripMenuItem.PerformClick()
+            Assert.AreEqual("Firma Test SRL" & IBAN & "TrueTrue", sShown)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub InvalidIbanIsRefusedAndNothingSaved()
+        Using d As New Dialogs
+            d.Answer(Function(x)
+                         Dim dlg As invoiceXP.frmDate = TryCast(x, invoiceXP.frmDate)
+                         If dlg Is Nothing Then Return False
+                         dlg.txtDenumire.Text = "Firma Test SRL"
+                         dlg.txtIBAN2.Text = "RO00AAAA1B31007593840000"
+                         dlg.BeginInvoke(New Action(AddressOf dlg.btnOK.PerformClick))
+                         Return True
+                     End Function).Reply(DialogResult.OK).Shown(Of invoiceXP.frmDate)()
+            f.DateIdentificareFurnizorToolStripMenuItem.PerformClick()
+            StringAssert.Contains("RO00AAAA1B31007593840000", d.Messages.Single())
+            Assert.AreEqual("", New invoiceXP.AppSettings(invoiceXP.AppSettings.Config.PrivateFile).GetSetting("Denumire"))
+        End Using
+    End Sub
+End Class
