@@ -54,17 +54,47 @@ Public Class ConfigTests
     <Test>
     Public Sub InvalidIbanIsRefusedAndNothingSaved()
         Using d As New Dialogs
-            d.Answer(Function(x)
-                         Dim dlg As invoiceXP.frmDate = TryCast(x, invoiceXP.frmDate)
-                         If dlg Is Nothing Then Return False
-                         dlg.txtDenumire.Text = "Firma Test SRL"
-                         dlg.txtIBAN2.Text = "RO00AAAA1B31007593840000"
-                         dlg.BeginInvoke(New Action(AddressOf dlg.btnOK.PerformClick))
-                         Return True
-                     End Function).Reply(DialogResult.OK).Shown(Of invoiceXP.frmDate)()
+            d.Answer(Function(x) Later(x, Sub(dlg)
+                                              dlg.txtDenumire.Text = "Firma Test SRL"
+                                              dlg.txtIBAN2.Text = "RO00AAAA1B31007593840000"
+                                              dlg.btnOK.PerformClick()
+                                          End Sub)).Reply(DialogResult.OK).Shown(Of invoiceXP.frmDate)()
             f.DateIdentificareFurnizorToolStripMenuItem.PerformClick()
             StringAssert.Contains("RO00AAAA1B31007593840000", d.Messages.Single())
             Assert.AreEqual("", New invoiceXP.AppSettings(invoiceXP.AppSettings.Config.PrivateFile).GetSetting("Denumire"))
         End Using
     End Sub
+
+    <Test>
+    Public Sub ChosenLogoIsCopiedBesideTheProgramAndClearedAgain()
+        Dim sImagine As String = Path.Combine(TempFolder(), "logo.png")
+        File.WriteAllBytes(sImagine, {1, 2, 3})
+        Dim sTmp As String = Path.Combine(Path.GetDirectoryName(GetType(invoiceXP.frmDate).Assembly.Location), "logo.tmp")
+        Using d As New Dialogs
+            d.Answer(Function(x) Later(x, Sub(dlg)
+                                                  dlg.TabControl1.SelectedTab = dlg.TabPage4
+                                                  dlg.btnLogo.PerformClick()
+                                              End Sub)).File(sImagine).Shown(Of invoiceXP.frmDate)(Sub(x) x.btnOK.PerformClick())
+            f.DateIdentificareFurnizorToolStripMenuItem.PerformClick()
+            Assert.AreEqual("DA", New invoiceXP.AppSettings(invoiceXP.AppSettings.Config.PrivateFile).GetSetting("Logo"))
+            CollectionAssert.AreEqual({1, 2, 3}, File.ReadAllBytes(sTmp))
+
+            d.Shown(Of invoiceXP.frmDate)(Sub(x)
+                                              x.TabControl1.SelectedTab = x.TabPage4
+                                              x.btnStergeLogo.PerformClick()
+                                              x.btnOK.PerformClick()
+                                          End Sub)
+            f.DateIdentificareFurnizorToolStripMenuItem.PerformClick()
+            Assert.AreEqual("", New invoiceXP.AppSettings(invoiceXP.AppSettings.Config.PrivateFile).GetSetting("Logo"))
+        End Using
+        File.Delete(sTmp)
+    End Sub
+
+    ''' <summary>Runs the action on the open frmDate after the answering tick, so that a dialog it opens is answered next.</summary>
+    Private Shared Function Later(ByVal x As Form, ByVal action As Action(Of invoiceXP.frmDate)) As Boolean
+        Dim dlg As invoiceXP.frmDate = TryCast(x, invoiceXP.frmDate)
+        If dlg Is Nothing Then Return False
+        dlg.BeginInvoke(New Action(Sub() action(dlg)))
+        Return True
+    End Function
 End Class
