@@ -3,8 +3,8 @@ Module Grafice
     Public bGraphType As Boolean
 
     ''' <summary>
-    ''' Recomputed by DrawVerticalAxis from the highest Contracte value; Draw3DBars divides by it to
-    ''' scale bar heights.
+    ''' Recomputed by DrawVerticalAxis from the highest Contracte value and left at the top of the
+    ''' axis, that value rounded up to a whole label step; Draw3DBars divides by it to scale bar heights.
     ''' </summary>
     Public NrMaxContracte As Double     'fixes the nr of graph lines based on the highest number of contracts in the year
 
@@ -61,7 +61,8 @@ Module Grafice
         For Each HistSet As HistGraphData In ContracteHistData
             If HistSet.Contracte > NrMaxContracte Then NrMaxContracte = HistSet.Contracte
         Next
-        ' Rounds the maximum up to a whole step. For example, 37 becomes 40 and 250 becomes 300.
+        ' Rounds the maximum up to a whole label step. For example, 37 becomes 40, 250 becomes 300 and
+        ' 1190 becomes 2000.
         Dim NrMCtr As Integer = NrMaxContracte
         If NrMaxContracte < 10 Then
             While NrMCtr Mod 1 <> 0
@@ -72,7 +73,7 @@ Module Grafice
                 NrMCtr += 1
             End While
         ElseIf NrMaxContracte > 100 Then
-            While NrMCtr Mod 100 <> 0
+            While NrMCtr Mod 10 ^ Int(Math.Log10(NrMaxContracte)) <> 0
                 NrMCtr += 1
             End While
         End If
@@ -126,6 +127,7 @@ Module Grafice
             GradStart.Y -= LungimeLinieVert / nLines
             GradEnd.Y -= CInt(LungimeLinieVert / nLines)
         Next
+        NrMaxContracte = NrMCtr
     End Sub
 
     ''' <summary>
@@ -149,7 +151,8 @@ Module Grafice
         LatimeBara = (LungimeLinieBaza / ContracteHistData.Count) - DistIntreBare
         Dim BaraStart As Integer = MargineStanga + DistIntreBare
         Dim BaraJos As Integer = PBBarChart.Height - MargineJos
-        ' The month with the most contracts gets a bar as tall as the whole vertical line.
+        ' A bar as high as the top of the axis is as tall as the whole vertical line; for example,
+        ' 12 on an axis labelled up to 15 gets four fifths of it.
         ScaraVerticala = LungimeLinieVert / NrMaxContracte
 
         For Each HistSet As HistGraphData In ContracteHistData
