@@ -1,6 +1,77 @@
 ''' <summary>Chart options (frmOptStat), chart print (frmStatTip) and the histogram's scale.</summary>
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class StatisticsTests
+    Private f As invoiceXP.frmMain
+
+    <SetUp>
+    Public Sub OpenMainWindow()
+        Settings.Clear()
+        f = invoiceXP.My.MyProject.Forms.frmMain
+        f.Show()
+    End Sub
+
+    <TearDown>
+    Public Sub CloseMainWindow()
+        invoiceXP.My.MyProject.Forms.frmMain = Nothing
+    End Sub
+
+    ''' <summary>On a modal form of type T, runs the check and then clicks the item once this tick is over.</summary>
+    Private Shared Function Click(Of T As Form)(ByVal item As Func(Of T, Object), Optional ByVal check As Action(Of T) = Nothing) As Func(Of Form, Boolean)
+        Return Function(x)
+                   If Not TypeOf x Is T Then Return False
+                   If check IsNot Nothing Then check(CType(x, T))
+                   Dim o As Object = item(CType(x, T))
+                   x.BeginInvoke(New MethodInvoker(Sub() o.PerformClick()))
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Answers frmOptStat's ColorDialog with this colour.</summary>
+    Private Shared Function Colour(ByVal c As Color) As Func(Of Form, Boolean)
+        Return Function(x)
+                   If x.GetType().DeclaringType IsNot GetType(CommonDialog) Then Return False
+                   invoiceXP.My.MyProject.Forms.frmOptStat.ColorDialog1.Color = c
+                   x.DialogResult = DialogResult.OK
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Imports two invoices of March 2024, whose file dialog the first answer of d takes, and opens their histogram.</summary>
+    Private Sub OpenHistogram()
+        f.DeschideFoaieToolStripMenuItem.PerformClick()
+        f.HistogramaToolStripMenuItem1.PerformClick()
+    End Sub
+
+    <Test>
+    Public Sub HistogramOptionsSaveTheBarColourAndRedrawTheChart()
+        Dim nTab As Integer = -1, bChart As Bitmap = Nothing
+        Using d As New Dialogs
+            d.File(ListFile("fac", Invoice(), Invoice("1002")))
+            d.Answer(Click(Of invoiceXP.frmStat)(Function(s) s.ToolStripButton5))
+            d.Answer(Click(Of invoiceXP.frmOptStat)(Function(o) o.Button5, Sub(o) nTab = o.TabControl1.SelectedIndex))
+            d.Answer(Colour(Color.Blue))
+            d.Answer(Click(Of invoiceXP.frmOptStat)(Function(o) o.Button10))
+            d.Shown(Of invoiceXP.frmStat)(Sub(s) bChart = DirectCast(Dialogs.FindControl(s, Function(c) TypeOf c Is PictureBox), PictureBox).Image)
+            OpenHistogram()
+        End Using
+        Assert.AreEqual(0, nTab)
+        Assert.AreEqual(CStr(Color.Blue.ToArgb()), New invoiceXP.AppSettings(invoiceXP.AppSettings.Config.PrivateFile).GetSetting("CuloareBare"))
+        Assert.IsTrue(Enumerable.Range(0, bChart.Height).Any(Function(y) bChart.GetPixel(300, y).ToArgb() = Color.Blue.ToArgb()))
+    End Sub
+
+    <Test>
+    Public Sub PiePreviewFollowsItsColourAndCancelSavesNothing()
+        Dim cPreview As Color
+        Using d As New Dialogs
+            d.Answer(Click(Of invoiceXP.frmOptStat)(Function(o) o.Button7, Sub(o) o.TabControl1.SelectTab(1)))
+            d.Answer(Colour(Color.Green))
+            d.Answer(Click(Of invoiceXP.frmOptStat)(Function(o) o.Button11, Sub(o) cPreview = o.PictureBox1.BackColor))
+            f.OptiuniStatisticiToolStripMenuItem.PerformClick()
+        End Using
+        Assert.AreEqual(Color.Green.ToArgb(), cPreview.ToArgb())
+        Assert.AreEqual("", New invoiceXP.AppSettings(invoiceXP.AppSettings.Config.PrivateFile).GetSetting("PieGenFundal"))
+    End Sub
+
     <TestCase(12, 15), TestCase(1190, 2000)>
     Public Sub BarsAreScaledToTheAxis(ByVal nValue As Integer, ByVal nAxisTop As Integer)
         Dim pb As New PictureBox With {.Size = New Size(594, 368)}
