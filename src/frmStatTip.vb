@@ -21,6 +21,9 @@ Public Class frmStatTip
         PrintDialog1.Document = PrintDocument1
         If PrintDialog1.ShowDialog() = DialogResult.OK Then
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            ' Mono's preview leaves its own controller on the document, which would draw the page
+            ' into the preview again instead of sending it to the printer.
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub
