@@ -434,8 +434,11 @@ nextstep:
                 Clipboard.Clear()
                 ' The chart reaches frmStatTip only through the clipboard; the dialog is shown
                 ' with no image argument.
-                Clipboard.SetImage(tmpBMap)
-                tmpBMap.Dispose()
+                ' Besides the image, the chart goes under the name frmStatTip reads, since Mono's
+                ' clipboard gives no image back; it is read when asked for, so it is not disposed.
+                Dim oDate As New DataObject(tmpBMap)
+                oDate.SetData("invoiceXP.Grafic", tmpBMap)
+                Clipboard.SetDataObject(oDate)
                 GoTo nextstep
             End If
         Next

@@ -44,8 +44,8 @@ Public Class frmStatTip
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Without an image on the clipboard the page stays empty.
-        Dim imagine As Image = Clipboard.GetImage()
+        ' The chart as frmStat and frmStatVal name it on the clipboard; without it the page stays empty.
+        Dim imagine As Image = Clipboard.GetData("invoiceXP.Grafic")
         If imagine Is Nothing Then Return
 
         ' The chart is scaled to fit within the margins and keeps its proportions.

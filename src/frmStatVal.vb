@@ -509,8 +509,10 @@ Public Class frmStatVal
                 CType(c, PictureBox).DrawToBitmap(bm, CType(c, PictureBox).ClientRectangle)
                 ' The clipboard is cleared first so only the chart image is on it.
                 Clipboard.Clear()
-                Clipboard.SetImage(bm)
-                bm.Dispose()
+                ' As in frmStat, also under the name frmStatTip reads, and not disposed.
+                Dim oDate As New DataObject(bm)
+                oDate.SetData("invoiceXP.Grafic", bm)
+                Clipboard.SetDataObject(oDate)
                 Exit For
             End If
         Next

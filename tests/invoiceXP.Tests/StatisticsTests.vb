@@ -72,17 +72,12 @@ Public Class StatisticsTests
         Assert.AreEqual("", New invoiceXP.AppSettings(invoiceXP.AppSettings.Config.PrivateFile).GetSetting("PieGenFundal"))
     End Sub
 
-    ''' <summary>
-    ''' Opened as frmStat opens it, on a chart put on the clipboard. Mono's X11 clipboard gives no image
-    ''' back (GetImage is Nothing, and it throws once frmStat has disposed the chart), so there the page stays empty.
-    ''' </summary>
     <Test>
-    Public Sub ChartPrintPreviewDrawsTheClipboardImageOnOnePage()
-        Dim bChart As New Bitmap(594, 368), nPages As Integer, bInk As Boolean
-        Graphics.FromImage(bChart).Clear(Color.Blue)
-        Clipboard.SetImage(bChart)
-        Dim bImage As Boolean = Clipboard.GetImage() IsNot Nothing
+    Public Sub ChartPrintPreviewShowsTheChartOnOnePage()
+        Dim nPages As Integer, bInk As Boolean
         Using d As New Dialogs
+            d.File(ListFile("fac", Invoice(), Invoice("1002")))
+            d.Answer(Click(Of invoiceXP.frmStat)(Function(s) s.ToolStripButton2))
             d.Shown(Of invoiceXP.frmStatTip)(Sub(t)
                                                   Dim pc As New Printing.PreviewPrintController
                                                   t.PrintDocument1.PrintController = pc
@@ -90,12 +85,13 @@ Public Class StatisticsTests
                                                   Dim pages() As Printing.PreviewPageInfo = pc.GetPreviewPageInfo()
                                                   nPages = pages.Length
                                                   Dim b As New Bitmap(pages(0).Image, 100, 140)
-                                                  bInk = Enumerable.Range(0, 140).Any(Function(y) Enumerable.Range(0, 100).Any(Function(x) b.GetPixel(x, y).B > b.GetPixel(x, y).R + 50))
+                                                  bInk = Enumerable.Range(0, 140).Any(Function(y) Enumerable.Range(0, 100).Any(Function(x) b.GetPixel(x, y).A > 0 AndAlso b.GetPixel(x, y).GetBrightness() < 0.9))
                                               End Sub)
-            invoiceXP.My.MyProject.Forms.frmStatTip.ShowDialog()
+            d.Shown(Of invoiceXP.frmStat)()
+            OpenHistogram()
         End Using
         Assert.AreEqual(1, nPages)
-        Assert.AreEqual(bImage, bInk)
+        Assert.IsTrue(bInk)
     End Sub
 
     <TestCase(12, 15), TestCase(1190, 2000)>
