@@ -120,8 +120,8 @@ Partial Public Class frmMain
                     ListView2.Items.Remove(ListView2.SelectedItems(0))
                 End If
             Case 2
-                If ListView3.Items.Count = 0 Then MsgBox("Lista cu facturi proforme este goală!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "invoiceXP") : Exit Select
-                If ListView3.SelectedItems.Count = 0 Then MsgBox("Selectaţi o factură proformă mai întâi!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "invoiceXP") : Exit Select
+                If ListView3.Items.Count = 0 Then MsgBox("Lista cu chitante este goală!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "invoiceXP") : Exit Select
+                If ListView3.SelectedItems.Count = 0 Then MsgBox("Selectaţi o chitanta mai întâi!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "invoiceXP") : Exit Select
                 Dim msgrez As MsgBoxResult
                 ' Column 2 is shown as the date here and is the same value matched against invoice
                 ' column 19 below.
@@ -180,38 +180,38 @@ Partial Public Class frmMain
                 ' "1", "2" or "3" opens no print form.
                 If pSets.GetSetting("dimFacChit") = "" Then
                     If pSets.GetSetting("bChitPagNou") = "" Then
-                        If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
+                        If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
                     ElseIf pSets.GetSetting("bChitPagNou") Then
                         ' A non-empty column 17 means a receipt is linked to this invoice, so the
                         ' variant combining invoice and receipt opens instead.
                         If ListView1.SelectedItems(0).SubItems(17).Text = "" Then
-                            If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
+                            If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
                         Else
-                            If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTipFC.ShowDialog() Else frmTipFC1.ShowDialog()
+                            If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTipFC.ShowDialog() Else frmTipFC1.ShowDialog()
                         End If
                     Else
-                        If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
+                        If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
                     End If
                 Else
                     Select Case pSets.GetSetting("dimFacChit")
                         Case "1"
                             If pSets.GetSetting("bChitPagNou") = "" Then
-                                If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
+                                If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
                             ElseIf pSets.GetSetting("bChitPagNou") Then
                                 If ListView1.SelectedItems(0).SubItems(17).Text = "" Then
-                                    If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
+                                    If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
                                 Else
-                                    If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTipFC.ShowDialog() Else frmTipFC1.ShowDialog()
+                                    If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTipFC.ShowDialog() Else frmTipFC1.ShowDialog()
                                 End If
                             Else
-                                If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
+                                If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTip.ShowDialog() Else frmTip1.ShowDialog()
                             End If
                         ' The A5 and A7 layouts ignore "bChitPagNou", so a linked receipt never
                         ' changes the form chosen here.
                         Case "2"
-                            If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTipA5.ShowDialog() Else frmTipA5_1.ShowDialog()
+                            If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTipA5.ShowDialog() Else frmTipA5_1.ShowDialog()
                         Case "3"
-                            If EsteOSinguraCotaTVA(ListView1.Items(0).SubItems(12).Text) = False Then frmTipA7.ShowDialog() Else frmTipA7_1.ShowDialog()
+                            If EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems(12).Text) = False Then frmTipA7.ShowDialog() Else frmTipA7_1.ShowDialog()
                     End Select
                 End If
             Case 1

@@ -33,10 +33,7 @@ Partial Public Class frmMain
                 ' "2" or "3" falls through every case and opens no print form, with no message.
                 If setFac.GetSetting("dimFacChit") = "" Then
                     If setFac.GetSetting("bChitPagNou") = "" Then
-                        ' The choice between frmTip and frmTip1 uses column 12 of the first row in
-                        ' the list, not of the selected row. Only column 17 further down reads the
-                        ' selected row.
-                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                             frmTip.ShowDialog()
                         Else
                             frmTip1.ShowDialog()
@@ -50,20 +47,20 @@ Partial Public Class frmMain
                             ' pair. Any text there switches to frmTipFC/frmTipFC1. This only
                             ' happens when bChitPagNou converts to True.
                             If ListView1.SelectedItems(0).SubItems.Item(17).Text = "" Then
-                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                     frmTip.ShowDialog()
                                 Else
                                     frmTip1.ShowDialog()
                                 End If
                             Else
-                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                     frmTipFC.ShowDialog()
                                 Else
                                     frmTipFC1.ShowDialog()
                                 End If
                             End If
                         Else
-                            If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                            If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                 frmTip.ShowDialog()
                             Else
                                 frmTip1.ShowDialog()
@@ -76,7 +73,7 @@ Partial Public Class frmMain
                     Select Case setFac.GetSetting("dimFacChit")
                         Case "1"
                             If setFac.GetSetting("bChitPagNou") = "" Then
-                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                     frmTip.ShowDialog()
                                 Else
                                     frmTip1.ShowDialog()
@@ -84,20 +81,20 @@ Partial Public Class frmMain
                             Else
                                 If setFac.GetSetting("bChitPagNou") Then
                                     If ListView1.SelectedItems(0).SubItems.Item(17).Text = "" Then
-                                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                             frmTip.ShowDialog()
                                         Else
                                             frmTip1.ShowDialog()
                                         End If
                                     Else
-                                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                             frmTipFC.ShowDialog()
                                         Else
                                             frmTipFC1.ShowDialog()
                                         End If
                                     End If
                                 Else
-                                    If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                                    If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                         frmTip.ShowDialog()
                                     Else
                                         frmTip1.ShowDialog()
@@ -105,15 +102,15 @@ Partial Public Class frmMain
                                 End If
                             End If
                         ' The A5 and A7 sizes ignore bChitPagNou and column 17. They only choose
-                        ' by the VAT check on the first row.
+                        ' by the VAT check on the selected row.
                         Case "2"
-                            If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                            If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                 frmTipA5.ShowDialog()
                             Else
                                 frmTipA5_1.ShowDialog()
                             End If
                         Case "3"
-                            If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                            If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                 frmTipA7.ShowDialog()
                             Else
                                 frmTipA7_1.ShowDialog()
@@ -331,8 +328,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' This is the same form choice as tab 0 in TipăresteToolStripMenuItem_Click, but without the
-    ''' empty-list and selection checks. ListView1 must hold at least one row, or Items.Item(0)
-    ''' throws. When bChitPagNou is True it also needs a selected row, or SelectedItems(0) throws.
+    ''' empty-list and selection checks. It needs a selected row, or SelectedItems(0) throws.
     ''' </summary>
     Private Sub TipăresteToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TipăresteToolStripMenuItem1.Click
 
@@ -341,7 +337,7 @@ Partial Public Class frmMain
         If setFac.GetSetting("dimFacChit") = "" Then
 
             If setFac.GetSetting("bChitPagNou") = "" Then
-                If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                     frmTip.ShowDialog()
                 Else
                     frmTip1.ShowDialog()
@@ -349,20 +345,20 @@ Partial Public Class frmMain
             Else
                 If setFac.GetSetting("bChitPagNou") Then
                     If ListView1.SelectedItems(0).SubItems.Item(17).Text = "" Then
-                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                             frmTip.ShowDialog()
                         Else
                             frmTip1.ShowDialog()
                         End If
                     Else
-                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                             frmTipFC.ShowDialog()
                         Else
                             frmTipFC1.ShowDialog()
                         End If
                     End If
                 Else
-                    If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                    If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                         frmTip.ShowDialog()
                     Else
                         frmTip1.ShowDialog()
@@ -375,7 +371,7 @@ Partial Public Class frmMain
             Select Case setFac.GetSetting("dimFacChit")
                 Case "1"
                     If setFac.GetSetting("bChitPagNou") = "" Then
-                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                        If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                             frmTip.ShowDialog()
                         Else
                             frmTip1.ShowDialog()
@@ -383,20 +379,20 @@ Partial Public Class frmMain
                     Else
                         If setFac.GetSetting("bChitPagNou") Then
                             If ListView1.SelectedItems(0).SubItems.Item(17).Text = "" Then
-                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                     frmTip.ShowDialog()
                                 Else
                                     frmTip1.ShowDialog()
                                 End If
                             Else
-                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                                If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                     frmTipFC.ShowDialog()
                                 Else
                                     frmTipFC1.ShowDialog()
                                 End If
                             End If
                         Else
-                            If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                            If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                                 frmTip.ShowDialog()
                             Else
                                 frmTip1.ShowDialog()
@@ -404,13 +400,13 @@ Partial Public Class frmMain
                         End If
                     End If
                 Case "2"
-                    If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                    If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                         frmTipA5.ShowDialog()
                     Else
                         frmTipA5_1.ShowDialog()
                     End If
                 Case "3"
-                    If GeneralProc.EsteOSinguraCotaTVA(ListView1.Items.Item(0).SubItems.Item(12).Text) = False Then
+                    If GeneralProc.EsteOSinguraCotaTVA(ListView1.SelectedItems(0).SubItems.Item(12).Text) = False Then
                         frmTipA7.ShowDialog()
                     Else
                         frmTipA7_1.ShowDialog()

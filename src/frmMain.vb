@@ -49,11 +49,11 @@ Partial Public Class frmMain
                 End If
             Case 2
                 If ListView3.Items.Count = 0 Then
-                    MsgBox("Lista cu facturi proforme este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Lista cu chitante este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 End If
                 If ListView3.SelectedItems.Count = 0 Then
-                    MsgBox("Selectaţi o factură proformă mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Selectaţi o chitanta mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 Else
                     'confirmare
@@ -131,11 +131,11 @@ Partial Public Class frmMain
                 End If
             Case 2
                 If ListView3.Items.Count = 0 Then
-                    MsgBox("Lista cu facturi proforme este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Lista cu chitante este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 End If
                 If ListView3.SelectedItems.Count = 0 Then
-                    MsgBox("Selectaţi o factură proformă mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Selectaţi o chitanta mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 Else
                     MoveListViewItem(ListView3, True)
@@ -192,11 +192,11 @@ Partial Public Class frmMain
                 End If
             Case 2
                 If ListView3.Items.Count = 0 Then
-                    MsgBox("Lista cu facturi proforme este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Lista cu chitante este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 End If
                 If ListView3.SelectedItems.Count = 0 Then
-                    MsgBox("Selectaţi o factură proformă mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Selectaţi o chitanta mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 Else
                     MoveListViewItem(ListView3, False)
@@ -252,11 +252,11 @@ Partial Public Class frmMain
                 End If
             Case 2
                 If ListView3.Items.Count = 0 Then
-                    MsgBox("Lista cu facturi proforme este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Lista cu chitante este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 End If
                 If ListView3.SelectedItems.Count = 0 Then
-                    MsgBox("Selectaţi o factură proformă mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Selectaţi o chitanta mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 Else
                     MoveListViewItem(ListView3, True)
@@ -312,11 +312,11 @@ Partial Public Class frmMain
                 End If
             Case 2
                 If ListView3.Items.Count = 0 Then
-                    MsgBox("Lista cu facturi proforme este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Lista cu chitante este goală!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 End If
                 If ListView3.SelectedItems.Count = 0 Then
-                    MsgBox("Selectaţi o factură proformă mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
+                    MsgBox("Selectaţi o chitanta mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
                     Exit Sub
                 Else
                     MoveListViewItem(ListView3, False)
