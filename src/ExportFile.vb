@@ -1070,7 +1070,7 @@ Module ExportFile
             writer.WriteLine("<meta http-equiv=""Content-Type"" content=""text/html; charset=utf-8"">")
             writer.WriteLine("<title>Factură proformă numărul " & _
                 lvTheListView.SelectedItems.Item(0).Text & " din " & _
-                lvTheListView.SelectedItems.Item(0).SubItems(2).Text & "</title>")
+                lvTheListView.SelectedItems.Item(0).SubItems(1).Text & "</title>")
             writer.WriteLine("</head>")
             writer.WriteLine("")
             writer.WriteLine("<body>")
@@ -1672,8 +1672,8 @@ Module ExportFile
 
     ''' <summary>
     ''' Writes a standalone receipt for the first selected item. Subitems used: 0 number, 1 series,
-    ''' 2 date, 3 payer name, 5 trade register number, 6 CIF, 7 amount, 9 rate, 10 text printed
-    ''' after "Reprezentând". At least one item must be selected, or SelectedItems(0) throws
+    ''' 2 date, 3 payer name, 4 CIF, 5 trade register number, 7 address, 8 amount, 10 rate, 11 text
+    ''' printed after "Reprezentând". At least one item must be selected, or SelectedItems(0) throws
     ''' ArgumentOutOfRangeException.
     ''' </summary>
     Public Sub ExportaChtHTML(ByVal sFileName As String, _
@@ -1812,14 +1812,14 @@ Module ExportFile
             Dim sCur2 As String
             Dim sAmount As String
 
-            ' The amount comes from SubItems(7) and is converted to lei whenever the rate in
-            ' SubItems(9) is not 1. Example: 200 at rate 5 gives 1000. Both values are read with
+            ' The amount comes from SubItems(8) and is converted to lei whenever the rate in
+            ' SubItems(10) is not 1. Example: 200 at rate 5 gives 1000. Both values are read with
             ' CDbl, so empty text throws InvalidCastException.
-            If CDbl(lvTheListView.SelectedItems(0).SubItems.Item(9).Text) <> 1 Then
-                sAmount = (CDbl(lvTheListView.SelectedItems(0).SubItems.Item(7).Text) * _
-                    CDbl(lvTheListView.SelectedItems(0).SubItems.Item(9).Text)).ToString(sZecimale)
+            If CDbl(lvTheListView.SelectedItems(0).SubItems.Item(10).Text) <> 1 Then
+                sAmount = (CDbl(lvTheListView.SelectedItems(0).SubItems.Item(8).Text) * _
+                    CDbl(lvTheListView.SelectedItems(0).SubItems.Item(10).Text)).ToString(sZecimale)
             Else
-                sAmount = CDbl(lvTheListView.SelectedItems(0).SubItems.Item(7).Text).ToString(sZecimale)
+                sAmount = CDbl(lvTheListView.SelectedItems(0).SubItems.Item(8).Text).ToString(sZecimale)
             End If
 
             Dim sLiteraRON As String
@@ -1852,15 +1852,15 @@ Module ExportFile
             writer.WriteLine("          <td width=""9%""><strong>Am&nbsp;primit&nbsp;de&nbsp;la:</strong></td>")
             writer.WriteLine("          <td width=""1%"">&nbsp;</td>")
             If GeneralProc.bDemoVersion Then
-                writer.WriteLine("          <td width=""90%"">" & lvTheListView.SelectedItems.Item(0).SubItems.Item(3).Text & " DEMO, CIF/CUI/CNP: " & lvTheListView.SelectedItems.Item(0).SubItems.Item(6).Text & ", Nr. ORC: " & lvTheListView.SelectedItems.Item(0).SubItems.Item(5).Text & "</td>")
+                writer.WriteLine("          <td width=""90%"">" & lvTheListView.SelectedItems.Item(0).SubItems.Item(3).Text & " DEMO, CIF/CUI/CNP: " & lvTheListView.SelectedItems.Item(0).SubItems.Item(4).Text & ", Nr. ORC: " & lvTheListView.SelectedItems.Item(0).SubItems.Item(5).Text & "</td>")
             Else
-                writer.WriteLine("          <td width=""90%"">" & lvTheListView.SelectedItems.Item(0).SubItems.Item(3).Text & ", CIF/CUI/CNP: " & lvTheListView.SelectedItems.Item(0).SubItems.Item(6).Text & ", Nr. ORC: " & lvTheListView.SelectedItems.Item(0).SubItems.Item(5).Text & "</td>")
+                writer.WriteLine("          <td width=""90%"">" & lvTheListView.SelectedItems.Item(0).SubItems.Item(3).Text & ", CIF/CUI/CNP: " & lvTheListView.SelectedItems.Item(0).SubItems.Item(4).Text & ", Nr. ORC: " & lvTheListView.SelectedItems.Item(0).SubItems.Item(5).Text & "</td>")
             End If
             writer.WriteLine("        </tr>")
             writer.WriteLine("        <tr>")
             writer.WriteLine("          <td style=""vertical-align:top;""><strong>Adresa:</strong></td>")
             writer.WriteLine("          <td>&nbsp;</td>")
-            writer.WriteLine("          <td>" & lvTheListView.SelectedItems.Item(0).SubItems.Item(6).Text & "</td>")
+            writer.WriteLine("          <td>" & lvTheListView.SelectedItems.Item(0).SubItems.Item(7).Text & "</td>")
             writer.WriteLine("        </tr>")
             writer.WriteLine("        <tr>")
             writer.WriteLine("          <td colspan=""2"" style=""vertical-align:top;""><strong>Suma de:</strong></td>")
@@ -1869,9 +1869,9 @@ Module ExportFile
             writer.WriteLine("        <tr>")
             writer.WriteLine("          <td style=""vertical-align:top;""><strong>Reprezentând:</strong></td>")
             writer.WriteLine("          <td>&nbsp;</td>")
-            ' SubItems(10) is printed as the reason for the payment, in place of the invoice
+            ' SubItems(11) is printed as the reason for the payment, in place of the invoice
             ' reference used on an invoice's own receipt.
-            writer.WriteLine("          <td>" & lvTheListView.SelectedItems.Item(0).SubItems.Item(10).Text & "</td>")
+            writer.WriteLine("          <td>" & lvTheListView.SelectedItems.Item(0).SubItems.Item(11).Text & "</td>")
             writer.WriteLine("        </tr>")
             writer.WriteLine("      </table>")
             writer.WriteLine("      <p style=""text-align:right; padding-bottom:40px; padding-right:90px;""> Casier, </p></td>")
