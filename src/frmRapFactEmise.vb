@@ -30,7 +30,7 @@ Public Class frmRapFactEmise
             ' the chosen range when this window loads.
             If compareDates(frmRapFactEmiseSel.DateTimePicker1.Value.AddDays(-1), DateTimePicker1.Value) = 2 Or compareDates(frmRapFactEmiseSel.DateTimePicker1.Value, DateTimePicker1.Value) = 0 Then
 
-                If compareDates(frmRapFactEmiseSel.DateTimePicker2.Value, DateTimePicker1.Value) = 1 Or compareDates(frmRapFactEmiseSel.DateTimePicker1.Value, DateTimePicker1.Value) = 0 Then
+                If compareDates(frmRapFactEmiseSel.DateTimePicker2.Value, DateTimePicker1.Value) = 1 Or compareDates(frmRapFactEmiseSel.DateTimePicker2.Value, DateTimePicker1.Value) = 0 Then
 
                     ' Any code whose first two letters are "RO", in any case, counts as
                     ' VAT-registered; empty or other codes go to the second tab with VAT "0".

@@ -53,7 +53,7 @@ Public Class frmRapSelCump
         ' With nothing selected the list flashes, a warning shows and no report opens.
         If ListBox1.SelectedItems.Count = 0 Then 'proceduri warning
             FlashListBox(ListBox1)
-            MsgBox("Selectaţi un produs/serviciu mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
+            MsgBox("Selectaţi un cumpărător mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
             Exit Sub
         Else
             frmRapCump.ShowDialog()
@@ -66,7 +66,7 @@ Public Class frmRapSelCump
 
         If ListBox1.SelectedItems.Count = 0 Then 'proceduri warning
             FlashListBox(ListBox1)
-            MsgBox("Selectaţi un produs/serviciu mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
+            MsgBox("Selectaţi un cumpărător mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
             Exit Sub
         Else
             frmRapCump.ShowDialog()

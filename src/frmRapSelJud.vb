@@ -50,7 +50,7 @@ Public Class frmRapSelJud
         ' once a county is picked.
         If ListBox1.SelectedItems.Count = 0 Then 'proceduri warning
             FlashListBox(ListBox1)
-            MsgBox("Selectaţi un produs/serviciu mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
+            MsgBox("Selectaţi un judeţ mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
             Exit Sub
         Else
             frmRapJud.ShowDialog()
@@ -61,7 +61,7 @@ Public Class frmRapSelJud
     Private Sub ListBox1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.DoubleClick
         If ListBox1.SelectedItems.Count = 0 Then 'proceduri warning
             FlashListBox(ListBox1)
-            MsgBox("Selectaţi un produs/serviciu mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
+            MsgBox("Selectaţi un judeţ mai întâi!", MsgBoxStyle.Exclamation, "invoiceXP")
             Exit Sub
         Else
             frmRapJud.ShowDialog()
