@@ -35,7 +35,8 @@ Public Class frmRefacturareMultipla
     Private lvwColumnSorter As ListViewItemSorterClass
 
     Private Sub ListView1_ColumnClick(ByVal sender As Object, _
-                                      ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+                                      ByVal e As System.Windows.Forms.ColumnClickEventArgs) _
+                                      Handles ListView1.ColumnClick
 
         ' Verifică dacă a fost creat obiectul
         If lvwColumnSorter Is Nothing Then
@@ -214,10 +215,10 @@ Public Class frmRefacturareMultipla
                         itmXX.SubItems.Add("")
                     End If
                     itmXX.SubItems.Add(ListView1.Items(i).SubItems(4).Text) ' cumpărător
-                    itmXX.SubItems.Add(ListView1.Items(i).SubItems(5).Text) ' cod reg. com.
                     itmXX.SubItems.Add(ListView1.Items(i).SubItems(6).Text) ' cif/cnp
-                    itmXX.SubItems.Add(ListView1.Items(i).SubItems(7).Text) ' sediul
+                    itmXX.SubItems.Add(ListView1.Items(i).SubItems(5).Text) ' cod reg. com.
                     itmXX.SubItems.Add(ListView1.Items(i).SubItems(8).Text) ' judetul
+                    itmXX.SubItems.Add(ListView1.Items(i).SubItems(7).Text) ' sediul
                     itmXX.SubItems.Add(ListView1.Items(i).SubItems(14).Text) ' total
                     itmXX.SubItems.Add(ListView1.Items(i).SubItems(15).Text) ' valuta
                     itmXX.SubItems.Add(ListView1.Items(i).SubItems(16).Text) ' moneda national
