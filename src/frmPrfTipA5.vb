@@ -274,10 +274,9 @@ Public Class frmPrfTipA5
         If bTextLeiSingular Then
             e.Graphics.DrawString("Monedă: LEI", TextFont9, pBrush, PDim, PrintPoz)
         Else
-            ' This currency line tests column 13, while the amounts below test column 15 for the
-            ' rate. The label shows "(1 <currency> = <col. 15> LEI)" only when column 13 is not 1
-            ' and bTextLeiDublu is set.
-            If CDbl(lvInvoice.SelectedItems(0).SubItems(13).Text) <> 1 Then
+            ' The label shows "(1 <currency> = <col. 15> LEI)" only when the rate in column 15 is
+            ' not 1 and bTextLeiDublu is set.
+            If CDbl(lvInvoice.SelectedItems(0).SubItems(15).Text) <> 1 Then
                 If bTextLeiDublu Then
                     e.Graphics.DrawString("Monedă: " & lvInvoice.SelectedItems(0).SubItems(14).Text & " (1 " & lvInvoice.SelectedItems(0).SubItems(14).Text & " = " & lvInvoice.SelectedItems(0).SubItems(15).Text & " LEI)", TextFont9, pBrush, PDim, PrintPoz)
                 Else

@@ -316,9 +316,8 @@ Public Class frmPrfTipA7
 
         rect3 = New RectangleF(xRectStart + 295, yRectStart + 35, 160, 35)
         e.Graphics.DrawRectangle(cPen, Rectangle.Truncate(rect3))
-        ' The item's own Text holds the invoice number, SubItems(1) the series and SubItems(2) the
-        ' date.
-        e.Graphics.DrawString("Seria: " & lstView.SelectedItems(0).SubItems(1).Text & vbCrLf & "Nr. facturii: " & lstView.SelectedItems(0).Text & vbCrLf & "Data (ziua, luna, anul): " & lstView.SelectedItems(0).SubItems(2).Text, newFontTextReg, cBrush, rect3, format1)
+        ' The item's own Text holds the proforma number and SubItems(1) the date.
+        e.Graphics.DrawString("Număr: " & lstView.SelectedItems(0).Text & vbCrLf & "Data (ziua, luna, anul): " & lstView.SelectedItems(0).SubItems(1).Text, newFontTextReg, cBrush, rect3, format1)
 
         format1.Alignment = StringAlignment.Near
 
