@@ -139,12 +139,12 @@ Public Class frmCumpTip
         Dim font4 As New Font("Arial", 9, FontStyle.Regular, GraphicsUnit.Point)
 
         ' The total is computed only on the first page of a run, because pageTotal is zeroed
-        ' whenever a run ends. For example, 25 items gives Ceiling(25 / 10) = 3. nNrOfPages is
+        ' whenever a run ends. For example, 25 items gives Ceiling(25 / 11) = 3. nNrOfPages is
         ' also filled here, and the page buttons depend on it, so they bound nothing until the
         ' preview has rendered once.
         If pageTotal = 0 Then
             linesPerPage = 10
-            pageTotal = Math.Ceiling(lstLista.Items.Count / linesPerPage)
+            pageTotal = Math.Ceiling(lstLista.Items.Count / (linesPerPage + 1))
             nNrOfPages = pageTotal
             ToolStripStatusLabel2.Text = "Număr de pagini: " & pageTotal
         End If

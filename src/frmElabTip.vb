@@ -139,8 +139,8 @@ Public Class frmElabTip
         ' pageCount, so the next preview or print starts again at page one.
         If pageTotal = 0 Then
             linesPerPage = 30
-            ' This is the ceiling of Count / 30, so 65 items give 3 pages.
-            pageTotal = Math.Ceiling(lstLista.Items.Count / linesPerPage) 'total pages to print
+            ' This is the ceiling of Count / 31, so 65 items give 3 pages.
+            pageTotal = Math.Ceiling(lstLista.Items.Count / (linesPerPage + 1)) 'total pages to print
             nNrOfPages = pageTotal
             ToolStripStatusLabel2.Text = "Număr de pagini: " & pageTotal
         End If

@@ -139,7 +139,7 @@ Public Class frmProdServTip
             ' it. nNrOfPages keeps the count for the navigation buttons after pageTotal is
             ' cleared.
             linesPerPage = 30
-            pageTotal = Math.Ceiling(CDbl(lstLista.Items.Count()) / linesPerPage)
+            pageTotal = Math.Ceiling(CDbl(lstLista.Items.Count()) / (linesPerPage + 1))
             nNrOfPages = pageTotal
             ToolStripStatusLabel2.Text = "Număr de pagini: " & pageTotal
         End If

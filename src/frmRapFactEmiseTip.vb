@@ -167,7 +167,7 @@ Public Class frmRapFactEmiseTip
         If pageTotal = 0 Then
             linesPerPage = 29
 
-            pageTotal = CInt(Math.Ceiling(lstLista.Items.Count / linesPerPage))
+            pageTotal = CInt(Math.Ceiling((lstLista.Items.Count + 1) / (linesPerPage + 1)))
             ' This is kept apart from pageTotal because pageTotal is cleared at the end of every
             ' run, while the navigation buttons still need the count.
             nNrOfPages = pageTotal

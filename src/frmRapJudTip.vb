@@ -156,8 +156,8 @@ Public Class frmRapJudTip
         ' or print rather than on every page.
         If pageTotal = 0 Then
             linesPerPage = 10
-            ' Example: 25 items give Math.Ceiling(2.5) = 3.
-            pageTotal = Math.Ceiling(frmRapJud.ListView1.Items.Count / linesPerPage)
+            ' Example: 25 items and the total row give Math.Ceiling(26 / 11) = 3.
+            pageTotal = Math.Ceiling((frmRapJud.ListView1.Items.Count + 1) / (linesPerPage + 1))
             ' nNrOfPages keeps the count for the navigation buttons, because pageTotal is cleared
             ' to 0 when the run ends.
             nNrOfPages = pageTotal

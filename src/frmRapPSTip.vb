@@ -152,7 +152,7 @@ Public Class frmRapPSTip
         If pageTotal = 0 Then
             linesPerPage = 10
             ' Math.Ceiling returns a Double, which is converted to Integer on assignment.
-            pageTotal = Math.Ceiling(frmRapPS.ListView1.Items.Count / linesPerPage)
+            pageTotal = Math.Ceiling((frmRapPS.ListView1.Items.Count + 1) / (linesPerPage + 1))
             nNrOfPages = pageTotal
             ToolStripStatusLabel2.Text = "Număr de pagini: " & pageTotal
         End If
