@@ -137,8 +137,8 @@ Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.D
         ' linesPerPage is set, so it must run before the grid loop uses it.
         If pageTotal = 0 Then
             linesPerPage = 30
-            ' Math.Ceiling returns a Double, which is narrowed to Integer here. The totals take one
-            ' row after the items. For example, 40 items and the totals / 31 = 1.32, which gives 2.
+            ' Math.Ceiling returns a Double, which is narrowed to Integer here. The totals take the
+            ' row after the items. For example, 40 items and the totals: 41 / 31 = 1.32, which gives 2.
             pageTotal = Math.Ceiling((frmRapCump.ListView1.Items.Count + 1) / (linesPerPage + 1))
             nNrOfPages = pageTotal
             ToolStripStatusLabel2.Text = "Număr de pagini: " & pageTotal
