@@ -42,6 +42,7 @@ Public Class frmAvzTipA4
         ' Nothing is printed unless the user confirms the dialog.
         If PrintDialog1.ShowDialog() = DialogResult.OK Then
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
 

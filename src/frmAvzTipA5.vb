@@ -44,6 +44,7 @@ Public Class frmAvzTipA5
             ' printing.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
 
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

@@ -49,6 +49,7 @@ Public Class frmAvzTipA7
             ' The printer settings chosen in the dialog are applied to the document before
             ' printing.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

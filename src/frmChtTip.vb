@@ -37,6 +37,7 @@ Public Class frmChtTip
             ' The dialog's choices are copied onto the document so the chosen printer and copies
             ' apply.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

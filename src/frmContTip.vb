@@ -32,6 +32,7 @@ Public Class frmContTip
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Carries the printer chosen in the dialog over to the document before printing.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

@@ -23,6 +23,7 @@ Public Class frmCumpTip
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The chosen printer settings are copied back so Print uses them.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

@@ -24,6 +24,7 @@ Public Class frmElabTip
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Copies the chosen printer and its settings back to the document before printing.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

@@ -38,6 +38,7 @@ Public Class frmPrfTipA5
             ' The settings chosen in the dialog, such as the printer and copies, are copied back
             ' before printing.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

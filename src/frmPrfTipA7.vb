@@ -62,6 +62,7 @@ Public Class frmPrfTipA7
         If Me.PrintDialog1.ShowDialog() = DialogResult.OK Then
             ' Print raises PrintPage again, rendering from the current selection and settings.
             Me.PrintDocument1.PrinterSettings = Me.PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             Me.PrintDocument1.Print()
         End If
 

@@ -25,6 +25,7 @@ Public Class frmProdServTip
         If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             'Tipăreşte:
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

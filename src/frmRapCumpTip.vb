@@ -21,6 +21,7 @@ Public Class frmRapCumpTip
         PrintDialog1.Document = PrintDocument1
         If PrintDialog1.ShowDialog = DialogResult.OK Then
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

@@ -29,6 +29,7 @@ Public Class frmRapFactEmiseTip
         If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' Copy the dialog's choices back so Print uses the printer the user picked.
             PrintDocument1.PrinterSettings = Me.PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

@@ -34,6 +34,7 @@ Public Class frmRapJudTip
             ' Print reruns PrintPage from the first page. This relies on the preview run having
             ' reset pageCount and pageTotal.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
 

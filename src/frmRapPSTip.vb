@@ -32,6 +32,7 @@ Public Class frmRapPSTip
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
             ' Print runs PrintPage again from the start; this relies on the counters having been
             ' reset when the preview render finished.
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

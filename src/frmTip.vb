@@ -63,6 +63,7 @@ Public Class frmTip
             ' Hands the confirmed printer and copy settings to the document before Print, which
             ' runs PrintPage again for the printer.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

@@ -75,6 +75,7 @@ Public Class frmTip1
             ' from the start again, because the counters were reset after the preview pass.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
             ' Tipareste factura.
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

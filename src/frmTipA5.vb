@@ -55,6 +55,7 @@ Public Class frmTipA5
         If (PrintDialog1.ShowDialog = _
             Windows.Forms.DialogResult.OK) Then
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
 

@@ -64,6 +64,7 @@ Public Class frmTipA5_1
     If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
       ' Copies the dialog settings back so Print uses the printer and copy count the user chose.
       PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+      PrintDocument1.PrintController = New Printing.StandardPrintController
       PrintDocument1.Print()
     End If
   End Sub

@@ -56,6 +56,7 @@ Public Class frmTipA7
             ' The chosen printer and copy count are copied back to the document before printing,
             ' so the dialog's choices take effect.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

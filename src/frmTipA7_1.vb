@@ -63,6 +63,7 @@ Public Class frmTipA7_1
         If PrintDialog1.ShowDialog = DialogResult.OK Then
             ' The settings chosen in the dialog are copied to the document before printing.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

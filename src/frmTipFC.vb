@@ -72,6 +72,7 @@ Public Class frmTipFC
             ' This copies the chosen printer and FromPage/ToPage onto the document, where
             ' BeginPrint and PrintPage read the range.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

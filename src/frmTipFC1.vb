@@ -83,6 +83,7 @@ Public Class frmTipFC1
             ' Copying the dialog's settings carries the chosen FromPage and ToPage into the
             ' document, where BeginPrint and the paging logic read them.
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
 
         End If

@@ -119,6 +119,40 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
+    Public Sub PrintFromThePreviewReachesThePrinter()
+        Import(0, "fac", Invoice())
+        f.ListView1.Items(0).Selected = True
+        Dim nJobs As Integer = CompletedJobs()
+        d.Answer(Function(x)
+                     If Not TypeOf x Is invoiceXP.frmTip1 Then Return False
+                     x.BeginInvoke(New Action(Sub()
+                                                  CType(x, invoiceXP.frmTip1).ToolStripButton1.PerformClick()
+                                                  x.Close()
+                                              End Sub))
+                     Return True
+                 End Function)
+        d.Answer(Function(x)
+                     If x.GetType().Name.StartsWith("frm") Then Return False
+                     x.DialogResult = DialogResult.OK
+                     Return True
+                 End Function)
+        f.ToolStripButton11.PerformClick()
+        For i = 1 To 100
+            If CompletedJobs() > nJobs Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Greater(CompletedJobs(), nJobs)
+    End Sub
+
+    ''' <summary>The jobs that CUPS's PDF printer has finished.</summary>
+    Private Shared Function CompletedJobs() As Integer
+        Dim p As Process = Process.Start(New ProcessStartInfo("lpstat", "-W completed -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim sOut As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return sOut.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+    End Function
+
+    <Test>
     Public Sub EmptyListAndNoSelectionAreRefused()
         d.Reply(DialogResult.OK)
         f.ToolStripButton11.PerformClick()
