@@ -1,23 +1,15 @@
 ''' <summary>The Administrare lists, each opened from its frmMain item and worked through its own buttons.</summary>
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
+<TestFixture>
 Public Class AdminTests
-    Private f As invoiceXP.frmMain
-    Private sPrint As String
-
-    <SetUp>
-    Public Sub OpenMainWindow()
-        Settings.Clear()
-        sPrint = ""
-        f = invoiceXP.My.MyProject.Forms.frmMain
-        f.Show()
-    End Sub
+    Inherits MainWindowFixture
+    Private sPrint As String = ""
 
     <TearDown>
-    Public Sub CloseMainWindow()
+    Public Sub CloseListForms()
         With invoiceXP.My.MyProject.Forms
             .frmCump = Nothing : .frmDlg = Nothing : .frmProdServ = Nothing : .frmElab = Nothing : .frmCont = Nothing
-            .frmMain = Nothing
         End With
+        sPrint = ""
     End Sub
 
     ''' <summary>Fills the boxes in column order and clicks Adaugă.</summary>

@@ -1,19 +1,12 @@
 ''' <summary>Instrumente › Configurare... (frmDate), through frmMain's item and the dialog's own controls.</summary>
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
+<TestFixture>
 Public Class ConfigTests
-    Private Const IBAN As String = "RO49AAAA1B31007593840000"
-    Private f As invoiceXP.frmMain
+    Inherits MainWindowFixture
 
-    <SetUp>
-    Public Sub OpenMainWindow()
-        Settings.Clear()
-        f = invoiceXP.My.MyProject.Forms.frmMain
-        f.Show()
-    End Sub
+    Private Const IBAN As String = "RO49AAAA1B31007593840000"
 
     <TearDown>
-    Public Sub CloseMainWindow()
-        invoiceXP.My.MyProject.Forms.frmMain = Nothing
+    Public Sub ClearVatFlag()
         invoiceXP.GeneralProc.bPlatitorTVA = False
     End Sub
 
@@ -54,11 +47,11 @@ Public Class ConfigTests
     <Test>
     Public Sub InvalidIbanIsRefusedAndNothingSaved()
         Using d As New Dialogs
-            d.Answer(Function(x) Later(x, Sub(dlg)
+            d.Later(Of invoiceXP.frmDate)(Sub(dlg)
                                               dlg.txtDenumire.Text = "Firma Test SRL"
                                               dlg.txtIBAN2.Text = "RO00AAAA1B31007593840000"
                                               dlg.btnOK.PerformClick()
-                                          End Sub)).Reply(DialogResult.OK).Shown(Of invoiceXP.frmDate)()
+                                          End Sub).Reply(DialogResult.OK).Shown(Of invoiceXP.frmDate)()
             f.DateIdentificareFurnizorToolStripMenuItem.PerformClick()
             StringAssert.Contains("RO00AAAA1B31007593840000", d.Messages.Single())
             Assert.AreEqual("", New invoiceXP.AppSettings(invoiceXP.AppSettings.Config.PrivateFile).GetSetting("Denumire"))
@@ -71,10 +64,10 @@ Public Class ConfigTests
         File.WriteAllBytes(sImagine, {1, 2, 3})
         Dim sTmp As String = Path.Combine(Path.GetDirectoryName(GetType(invoiceXP.frmDate).Assembly.Location), "logo.tmp")
         Using d As New Dialogs
-            d.Answer(Function(x) Later(x, Sub(dlg)
+            d.Later(Of invoiceXP.frmDate)(Sub(dlg)
                                                   dlg.TabControl1.SelectedTab = dlg.TabPage4
                                                   dlg.btnLogo.PerformClick()
-                                              End Sub)).File(sImagine).Shown(Of invoiceXP.frmDate)(Sub(x) x.btnOK.PerformClick())
+                                              End Sub).File(sImagine).Shown(Of invoiceXP.frmDate)(Sub(x) x.btnOK.PerformClick())
             f.DateIdentificareFurnizorToolStripMenuItem.PerformClick()
             Assert.AreEqual("DA", New invoiceXP.AppSettings(invoiceXP.AppSettings.Config.PrivateFile).GetSetting("Logo"))
             CollectionAssert.AreEqual({1, 2, 3}, File.ReadAllBytes(sTmp))
@@ -89,12 +82,4 @@ Public Class ConfigTests
         End Using
         File.Delete(sTmp)
     End Sub
-
-    ''' <summary>Runs the action on the open frmDate after the answering tick, so that a dialog it opens is answered next.</summary>
-    Private Shared Function Later(ByVal x As Form, ByVal action As Action(Of invoiceXP.frmDate)) As Boolean
-        Dim dlg As invoiceXP.frmDate = TryCast(x, invoiceXP.frmDate)
-        If dlg Is Nothing Then Return False
-        dlg.BeginInvoke(New Action(Sub() action(dlg)))
-        Return True
-    End Function
 End Class

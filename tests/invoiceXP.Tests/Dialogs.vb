@@ -50,6 +50,16 @@ Public Class Dialogs
                       End Function)
     End Function
 
+    ''' <summary>The next modal form of this type runs the action once this tick is over, so that the dialogs the
+    ''' action opens are answered by the next answers; the form stays open.</summary>
+    Public Function Later(Of T As Form)(ByVal action As Action(Of T)) As Dialogs
+        Return Answer(Function(f)
+                          If Not TypeOf f Is T Then Return False
+                          f.BeginInvoke(New MethodInvoker(Sub() action(CType(f, T))))
+                          Return True
+                      End Function)
+    End Function
+
     Public Shared Function FindControl(ByVal parent As Control, ByVal test As Func(Of Control, Boolean)) As Control
         For Each c As Control In parent.Controls
             If test(c) Then Return c

@@ -1,32 +1,15 @@
 ''' <summary>Instrumente › Şterge Duplicate on each tab, through frmMain's item and the dialog's own buttons.</summary>
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
+<TestFixture>
 Public Class DuplicateTests
-    Private f As invoiceXP.frmMain
-
-    <SetUp>
-    Public Sub OpenMainWindow()
-        Settings.Clear()
-        f = invoiceXP.My.MyProject.Forms.frmMain
-        f.Show()
-    End Sub
+    Inherits MainWindowFixture
 
     <TearDown>
-    Public Sub CloseMainWindow()
+    Public Sub CloseDuplicateForms()
         invoiceXP.My.MyProject.Forms.frmDupl = Nothing
         invoiceXP.My.MyProject.Forms.frmPrfDupl = Nothing
         invoiceXP.My.MyProject.Forms.frmChtDupl = Nothing
         invoiceXP.My.MyProject.Forms.frmAvzDupl = Nothing
         invoiceXP.My.MyProject.Forms.frmInvDupl = Nothing
-        invoiceXP.My.MyProject.Forms.frmMain = Nothing
-    End Sub
-
-    ''' <summary>Runs an action of the open dialog from its own message loop, so the next answer can reply to the message box it opens.</summary>
-    Private Shared Sub Buttons(Of T As Form)(ByVal d As Dialogs, ByVal action As Action(Of T))
-        d.Answer(Function(x)
-                     If Not TypeOf x Is T Then Return False
-                     x.BeginInvoke(action, x)
-                     Return True
-                 End Function).Reply(DialogResult.OK)
     End Sub
 
     ''' <summary>Imports the list, searches with one option on the tab, checks all the copies listed and
@@ -36,15 +19,15 @@ Public Class DuplicateTests
             d.File(sFile)
             f.DeschideFoaieToolStripMenuItem.PerformClick()
             f.TabControl1.SelectedIndex = iTab
-            Buttons(Of T)(d, Sub(x)
+            d.Later(Of T)(Sub(x)
                                  x.RadioButton2.Checked = Not bExact
                                  x.Button1.PerformClick()
-                             End Sub)
-            Buttons(Of T)(d, Sub(x)
+                             End Sub).Reply(DialogResult.OK)
+            d.Later(Of T)(Sub(x)
                                  x.Button4.PerformClick()
                                  x.Button2.PerformClick()
                                  x.Close()
-                             End Sub)
+                             End Sub).Reply(DialogResult.OK)
             f.CautăUplicateToolStripMenuItem.PerformClick()
             Return d.Messages
         End Using

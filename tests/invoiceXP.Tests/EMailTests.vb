@@ -3,9 +3,9 @@ Imports System.Net.Sockets
 Imports invoiceXP
 
 ''' <summary>Each report sent by e-mail (frmEMail) to a local aiosmtpd that keeps the messages in a maildir.</summary>
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
+<TestFixture>
 Public Class EMailTests
-    Private f As frmMain
+    Inherits MainWindowFixture
     Private oServer As Process
     Private nPort As Integer
     Private sMaildir As String
@@ -34,18 +34,10 @@ Public Class EMailTests
 
     <SetUp>
     Public Sub OpenInvoiceList()
-        Settings.Clear()
-        f = invoiceXP.My.MyProject.Forms.frmMain
-        f.Show()
         Using d As New Dialogs
             d.File(ListFile("fac", Invoice()))
             f.DeschideFoaieToolStripMenuItem.PerformClick()
         End Using
-    End Sub
-
-    <TearDown>
-    Public Sub CloseMainWindow()
-        invoiceXP.My.MyProject.Forms.frmMain = Nothing
     End Sub
 
     Private Shared Function FreePort() As Integer
@@ -54,15 +46,6 @@ Public Class EMailTests
         FreePort = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
     End Function
-
-    ''' <summary>The next modal form of this type runs the action once its dialog loop is running again.</summary>
-    Private Shared Sub Later(Of T As Form)(ByVal d As Dialogs, ByVal action As Action(Of T))
-        d.Answer(Function(x)
-                     If Not TypeOf x Is T Then Return False
-                     x.BeginInvoke(Sub() action(CType(x, T)))
-                     Return True
-                 End Function)
-    End Sub
 
     Private Sub Fill(ByVal m As frmEMail, ByVal nTo As Integer, ByVal sTo As String)
         m.TextBox1.Text = "127.0.0.1"
@@ -75,9 +58,9 @@ Public Class EMailTests
     ''' <summary>Opens the report from its menu item and selection form, sends it, and returns the HTML attached to the received message.</summary>
     Private Function Send(Of TSel As Form, TRap As Form)(ByVal oItem As ToolStripMenuItem, ByVal open As Action(Of TSel), ByVal email As Action(Of TRap)) As String
         Using d As New Dialogs
-            Later(d, open)
-            Later(d, email)
-            Later(Of frmEMail)(d, Sub(m) Fill(m, nPort, "client@example.com"))
+            d.Later(open)
+            d.Later(email)
+            d.Later(Of frmEMail)(Sub(m) Fill(m, nPort, "client@example.com"))
             d.Reply(DialogResult.OK).Shown(Of TRap)().Shown(Of TSel)()
             oItem.PerformClick()
             Assert.AreEqual({"Mesajul a fost expediat."}, d.Messages)
@@ -130,13 +113,13 @@ Public Class EMailTests
         Dim nClosed As Integer = FreePort()
         Dim sServer As String = Nothing
         Using d As New Dialogs
-            Later(Of frmRapSelCump)(d, Sub(s) Pick(s.ListBox1, s.Button1))
-            Later(Of frmRapCump)(d, Sub(r) r.ToolStripButton2.PerformClick())
-            Later(Of frmEMail)(d, Sub(m) Fill(m, nClosed, ""))
+            d.Later(Of frmRapSelCump)(Sub(s) Pick(s.ListBox1, s.Button1))
+            d.Later(Of frmRapCump)(Sub(r) r.ToolStripButton2.PerformClick())
+            d.Later(Of frmEMail)(Sub(m) Fill(m, nClosed, ""))
             d.Reply(DialogResult.OK)
-            Later(Of frmEMail)(d, Sub(m) Fill(m, nClosed, "client@example.com"))
+            d.Later(Of frmEMail)(Sub(m) Fill(m, nClosed, "client@example.com"))
             d.Reply(DialogResult.OK).Shown(Of frmEMail)()
-            Later(Of frmRapCump)(d, Sub(r) r.ToolStripButton2.PerformClick())
+            d.Later(Of frmRapCump)(Sub(r) r.ToolStripButton2.PerformClick())
             d.Shown(Of frmEMail)(Sub(m) sServer = m.TextBox1.Text & ":" & m.TextBox2.Text & " " & m.TextBox3.Text)
             d.Shown(Of frmRapCump)().Shown(Of frmRapSelCump)()
             f.CumpărătoriToolStripMenuItem1.PerformClick()

@@ -1,23 +1,19 @@
 Imports System.Runtime.Serialization.Formatters.Binary
 
 ''' <summary>The main window's own jobs, through frmMain's items as a user clicks them.</summary>
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
+<TestFixture>
 Public Class MainWindowTests
-    Private f As invoiceXP.frmMain
+    Inherits MainWindowFixture
     Private d As Dialogs
 
     <SetUp>
-    Public Sub OpenMainWindow()
-        Settings.Clear()
-        f = invoiceXP.My.MyProject.Forms.frmMain
-        f.Show()
+    Public Sub StartAnswering()
         d = New Dialogs
     End Sub
 
     <TearDown>
-    Public Sub CloseMainWindow()
+    Public Sub StopAnswering()
         d.Dispose()
-        invoiceXP.My.MyProject.Forms.frmMain = Nothing
     End Sub
 
     Private Function List(ByVal nTab As Integer) As ListView
@@ -123,14 +119,10 @@ Public Class MainWindowTests
         Import(0, "fac", Invoice())
         f.ListView1.Items(0).Selected = True
         Dim nJobs As Integer = CompletedJobs()
-        d.Answer(Function(x)
-                     If Not TypeOf x Is invoiceXP.frmTip1 Then Return False
-                     x.BeginInvoke(New Action(Sub()
-                                                  CType(x, invoiceXP.frmTip1).ToolStripButton1.PerformClick()
-                                                  x.Close()
-                                              End Sub))
-                     Return True
-                 End Function)
+        d.Later(Of invoiceXP.frmTip1)(Sub(p)
+                                          p.ToolStripButton1.PerformClick()
+                                          p.Close()
+                                      End Sub)
         d.Answer(Function(x)
                      If x.GetType().Name.StartsWith("frm") Then Return False
                      x.DialogResult = DialogResult.OK

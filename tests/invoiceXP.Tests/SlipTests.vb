@@ -1,21 +1,9 @@
 Imports System.Drawing.Printing
 
 ''' <summary>The slips of issue 8, each through the program's own items, buttons and print code.</summary>
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
+<TestFixture>
 Public Class SlipTests
-    Private f As invoiceXP.frmMain
-
-    <SetUp>
-    Public Sub OpenMainWindow()
-        Settings.Clear()
-        f = invoiceXP.My.MyProject.Forms.frmMain
-        f.Show()
-    End Sub
-
-    <TearDown>
-    Public Sub CloseMainWindow()
-        invoiceXP.My.MyProject.Forms.frmMain = Nothing
-    End Sub
+    Inherits MainWindowFixture
 
     ''' <summary>Imports the rows as a list file of the list's tab, shows that tab and selects a row (none for -1).</summary>
     Private Sub Import(ByVal d As Dialogs, ByVal lv As ListView, ByVal iRow As Integer, ByVal ParamArray items() As ListViewItem)
@@ -23,15 +11,6 @@ Public Class SlipTests
         d.File(ListFile({"fac", "prf", "cht"}(f.TabControl1.SelectedIndex), items))
         f.DeschideFoaieToolStripMenuItem.PerformClick()
         If iRow >= 0 Then lv.Items(iRow).Selected = True
-    End Sub
-
-    ''' <summary>The next modal form of type T gets the action once this timer tick is over, so it may open dialogs.</summary>
-    Private Shared Sub Press(Of T As Form)(ByVal d As Dialogs, ByVal action As Action(Of T))
-        d.Answer(Function(fm)
-                     If Not TypeOf fm Is T Then Return False
-                     fm.BeginInvoke(New MethodInvoker(Sub() action(CType(fm, T))))
-                     Return True
-                 End Function)
     End Sub
 
     ''' <summary>The text that the document prints, through PostScript to a file and ghostscript's ps2ascii.</summary>
@@ -105,12 +84,12 @@ Public Class SlipTests
         Dim nRows As Integer, sPrinted As String = Nothing
         Using d As New Dialogs
             Import(d, f.ListView1, -1, rows.ToArray())
-            Press(Of invoiceXP.frmRapFactEmiseSel)(d, Sub(s)
+            d.Later(Of invoiceXP.frmRapFactEmiseSel)(Sub(s)
                                                           s.DateTimePicker1.Value = New Date(2024, 3, 15)
                                                           s.Button5.PerformClick()
                                                           s.Button1.PerformClick()
                                                       End Sub)
-            Press(Of invoiceXP.frmRapFactEmise)(d, Sub(r)
+            d.Later(Of invoiceXP.frmRapFactEmise)(Sub(r)
                                                        nRows = r.ListView1.Items.Count
                                                        r.ToolStripButton11.PerformClick()
                                                    End Sub)
@@ -142,10 +121,10 @@ Public Class SlipTests
     Public Sub BuyerAndCountySelectionsWarnOfTheirOwnLists()
         Using d As New Dialogs
             Import(d, f.ListView1, -1, Invoice())
-            Press(Of invoiceXP.frmRapSelCump)(d, Sub(s) s.Button1.PerformClick())
+            d.Later(Of invoiceXP.frmRapSelCump)(Sub(s) s.Button1.PerformClick())
             d.Reply(DialogResult.OK).Shown(Of invoiceXP.frmRapSelCump)()
             f.CumpărătoriToolStripMenuItem1.PerformClick()
-            Press(Of invoiceXP.frmRapSelJud)(d, Sub(s) s.Button1.PerformClick())
+            d.Later(Of invoiceXP.frmRapSelJud)(Sub(s) s.Button1.PerformClick())
             d.Reply(DialogResult.OK).Shown(Of invoiceXP.frmRapSelJud)()
             f.JudeteToolStripMenuItem.PerformClick()
             CollectionAssert.AreEqual({"Selectaţi un cumpărător mai întâi!", "Selectaţi un judeţ mai întâi!"}, d.Messages)
@@ -159,7 +138,7 @@ Public Class SlipTests
         Dim sFirst As String = Nothing
         Using d As New Dialogs
             Import(d, f.ListView1, -1, paid, Invoice())
-            Press(Of invoiceXP.frmRefacturareMultipla)(d, Sub(r)
+            d.Later(Of invoiceXP.frmRefacturareMultipla)(Sub(r)
                                                               GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(r.ListView1, {New ColumnClickEventArgs(0)})
                                                               sFirst = r.ListView1.Items(0).Text
                                                               r.ListView1.Items(1).Checked = True

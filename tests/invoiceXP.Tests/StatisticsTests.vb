@@ -1,30 +1,7 @@
 ''' <summary>Chart options (frmOptStat), chart print (frmStatTip) and the histogram's scale.</summary>
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
+<TestFixture>
 Public Class StatisticsTests
-    Private f As invoiceXP.frmMain
-
-    <SetUp>
-    Public Sub OpenMainWindow()
-        Settings.Clear()
-        f = invoiceXP.My.MyProject.Forms.frmMain
-        f.Show()
-    End Sub
-
-    <TearDown>
-    Public Sub CloseMainWindow()
-        invoiceXP.My.MyProject.Forms.frmMain = Nothing
-    End Sub
-
-    ''' <summary>On a modal form of type T, runs the check and then clicks the item once this tick is over.</summary>
-    Private Shared Function Click(Of T As Form)(ByVal item As Func(Of T, Object), Optional ByVal check As Action(Of T) = Nothing) As Func(Of Form, Boolean)
-        Return Function(x)
-                   If Not TypeOf x Is T Then Return False
-                   If check IsNot Nothing Then check(CType(x, T))
-                   Dim o As Object = item(CType(x, T))
-                   x.BeginInvoke(New MethodInvoker(Sub() o.PerformClick()))
-                   Return True
-               End Function
-    End Function
+    Inherits MainWindowFixture
 
     ''' <summary>Answers frmOptStat's ColorDialog with this colour.</summary>
     Private Shared Function Colour(ByVal c As Color) As Func(Of Form, Boolean)
@@ -47,10 +24,13 @@ Public Class StatisticsTests
         Dim nTab As Integer = -1, bChart As Bitmap = Nothing
         Using d As New Dialogs
             d.File(ListFile("fac", Invoice(), Invoice("1002")))
-            d.Answer(Click(Of invoiceXP.frmStat)(Function(s) s.ToolStripButton5))
-            d.Answer(Click(Of invoiceXP.frmOptStat)(Function(o) o.Button5, Sub(o) nTab = o.TabControl1.SelectedIndex))
+            d.Later(Of invoiceXP.frmStat)(Sub(s) s.ToolStripButton5.PerformClick())
+            d.Later(Of invoiceXP.frmOptStat)(Sub(o)
+                                                  nTab = o.TabControl1.SelectedIndex
+                                                  o.Button5.PerformClick()
+                                              End Sub)
             d.Answer(Colour(Color.Blue))
-            d.Answer(Click(Of invoiceXP.frmOptStat)(Function(o) o.Button10))
+            d.Later(Of invoiceXP.frmOptStat)(Sub(o) o.Button10.PerformClick())
             d.Shown(Of invoiceXP.frmStat)(Sub(s) bChart = DirectCast(Dialogs.FindControl(s, Function(c) TypeOf c Is PictureBox), PictureBox).Image)
             OpenHistogram()
         End Using
@@ -63,9 +43,15 @@ Public Class StatisticsTests
     Public Sub PiePreviewFollowsItsColourAndCancelSavesNothing()
         Dim cPreview As Color
         Using d As New Dialogs
-            d.Answer(Click(Of invoiceXP.frmOptStat)(Function(o) o.Button7, Sub(o) o.TabControl1.SelectTab(1)))
+            d.Later(Of invoiceXP.frmOptStat)(Sub(o)
+                                                  o.TabControl1.SelectTab(1)
+                                                  o.Button7.PerformClick()
+                                              End Sub)
             d.Answer(Colour(Color.Green))
-            d.Answer(Click(Of invoiceXP.frmOptStat)(Function(o) o.Button11, Sub(o) cPreview = o.PictureBox1.BackColor))
+            d.Later(Of invoiceXP.frmOptStat)(Sub(o)
+                                                  cPreview = o.PictureBox1.BackColor
+                                                  o.Button11.PerformClick()
+                                              End Sub)
             f.OptiuniStatisticiToolStripMenuItem.PerformClick()
         End Using
         Assert.AreEqual(Color.Green.ToArgb(), cPreview.ToArgb())
@@ -77,7 +63,7 @@ Public Class StatisticsTests
         Dim nPages As Integer, bInk As Boolean
         Using d As New Dialogs
             d.File(ListFile("fac", Invoice(), Invoice("1002")))
-            d.Answer(Click(Of invoiceXP.frmStat)(Function(s) s.ToolStripButton2))
+            d.Later(Of invoiceXP.frmStat)(Sub(s) s.ToolStripButton2.PerformClick())
             d.Shown(Of invoiceXP.frmStatTip)(Sub(t)
                                                   Dim pc As New Printing.PreviewPrintController
                                                   t.PrintDocument1.PrintController = pc
