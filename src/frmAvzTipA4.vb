@@ -247,7 +247,7 @@ Public Class frmAvzTipA4
         'Logo, sloganul si fundalul sunt doar pentru FACTURI
         If SettingsXML.GetSetting("Logo") = "DA" Then
             Dim sFile As String = System.IO.Path.GetDirectoryName _
-                    (System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+                    (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If System.IO.File.Exists(sFile) Then 'Exista imaginea logo-ului
                 PBLogo.Image = New Bitmap(sFile)
                 rect10 = New RectangleF(mLeft + 270, mTop + 5, 210, 80) 'Ramasorul pentru imaginea logo-ului
@@ -257,7 +257,7 @@ Public Class frmAvzTipA4
 
         If SettingsXML.GetSetting("Fundal") = "DA" Then
             Dim sFile As String = System.IO.Path.GetDirectoryName _
-                    (System.Reflection.Assembly.GetExecutingAssembly.Location) & "\fundal.tmp"
+                    (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If System.IO.File.Exists(sFile) Then 'Exista imaginea fundalului
                 PBFundal.Image = New Bitmap(sFile)
                 ' The background is drawn before the table grid and text so they paint over it.

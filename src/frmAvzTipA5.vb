@@ -237,7 +237,7 @@ Public Class frmAvzTipA5
         ' Only the exact text "DA" turns the logo on.
         If frmNewConfig.GetSetting("Logo") = "DA" Then
             Dim sLogo As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) _
-                                                                    & "\" & "logo" & ".tmp"
+                                                                    & "/" & "logo" & ".tmp"
 
             If File.Exists(sLogo) = True Then
                 ' The logo file beside the executable is read again on every PrintPage call, so a
@@ -296,7 +296,7 @@ Public Class frmAvzTipA5
         ' Adăugăm un fundal dacă este cazul.
         If frmNewConfig.GetSetting("Fundal") = "DA" Then
             Dim sFundal As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) _
-                                                                & "\" & "fundal" & ".tmp"
+                                                                & "/" & "fundal" & ".tmp"
 
             If File.Exists(sFundal) = True Then
                 PBFundal.Image = New Bitmap(sFundal)

@@ -268,7 +268,7 @@ Public Class frmAvzTipA7
         Dim sExpeditie() As String
         If st.GetSetting("Fundal") = "DA" Then
             Dim sPath As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) & _
-            "\fundal.tmp"
+            "/fundal.tmp"
             If IO.File.Exists(sPath) Then
                 ' A Bitmap loaded from a file keeps that file open while it lives. Each render
                 ' creates a new one and puts it in PBFundal.Image.

@@ -271,7 +271,7 @@ Public Class frmChtTip
         e.Graphics.DrawString("Casier,", fontGeneral12, mybrush, rectF1, printformat)
 
         If oiniFile.GetSetting("Logo") = "DA" Then
-            Dim imageFileName As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+            Dim imageFileName As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If System.IO.File.Exists(imageFileName) Then
                 PBLogo.Image = New System.Drawing.Bitmap(imageFileName)
                 rectF1 = New RectangleF(x + 530, intDataLineBottom + 10, 210, 80)

@@ -9,8 +9,8 @@ Imports System.Reflection
 Public Class frmDate
 
     ' The print forms read the logo and the background from these files beside the executable.
-    Private ReadOnly sLogo As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
-    Private ReadOnly sFundal As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "\fundal.tmp"
+    Private ReadOnly sLogo As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
+    Private ReadOnly sFundal As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
 
     Private Sub frmDate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Dispose()

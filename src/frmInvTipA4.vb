@@ -218,7 +218,7 @@ Public Class frmInvTipA4
         If oAS.GetSetting("Logo") = "DA" Then
             ' The logo is read from logo.tmp beside the executable. A missing file just skips the
             ' logo. PBLogo is hidden and only holds the image.
-            sLogo = (Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)) + "\logo.tmp"
+            sLogo = (Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)) + "/logo.tmp"
             If File.Exists(sLogo) Then
                 PBLogo.Image = CType(New Bitmap(sLogo), Image)
                 pRect = New RectangleF(leftMargin, rightMargin, 210, 80)
@@ -231,7 +231,7 @@ Public Class frmInvTipA4
         If oAS.GetSetting("Fundal") = "DA" Then
             ' The background is drawn before the table and the totals, so their text prints over
             ' it.
-            sFundal = (Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)) + "\fundal.tmp"
+            sFundal = (Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)) + "/fundal.tmp"
             If File.Exists(sFundal) Then
                 PBFundal.Image = CType(New Bitmap(sFundal), Image)
                 ' The left edge is 193 and the width 435, so its centre is about 410, the middle

@@ -255,7 +255,7 @@ Public Class frmPrfTipA4
             ' logo.tmp and fundal.tmp are read from the executable's folder. If the file is
             ' missing, the image is skipped without notice even when the setting is "DA". The
             ' hidden PictureBoxes only hold the loaded bitmaps.
-            Dim sFilePath1 As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+            Dim sFilePath1 As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If File.Exists(sFilePath1) Then
                 PBLogo.Image = New Bitmap(sFilePath1)
                 rectF2 = New RectangleF(x + 270, y + 5, 210, 80)
@@ -266,7 +266,7 @@ Public Class frmPrfTipA4
         ' Drawn before the title and the table so that later text lands on top of the background
         ' image.
         If appset.GetSetting("Fundal") = "DA" Then
-            Dim sFilePath2 As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "\fundal.tmp"
+            Dim sFilePath2 As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If File.Exists(sFilePath2) Then
                 PBFundal.Image = New Bitmap(sFilePath2)
                 rectF2 = New RectangleF(x + 158, y + 470, 435, 130)

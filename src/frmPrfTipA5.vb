@@ -239,7 +239,7 @@ Public Class frmPrfTipA5
         If CFG.GetSetting("Logo") = "DA" Then
             ' The logo is loaded from logo.tmp next to the executable on every page draw. A Bitmap
             ' built from a file keeps that file open while the image is alive.
-            Dim LogoFileName As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+            Dim LogoFileName As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If IO.File.Exists(LogoFileName) Then
                 PBLogo.Image = New Bitmap(LogoFileName)
                 PDim = New RectangleF(fx1 + 270, fy1 + 5, 210, 80)
@@ -291,7 +291,7 @@ Public Class frmPrfTipA5
         ' The background is drawn before the item grid and rows, so table lines and text appear on
         ' top of it. Its rectangle covers the item area.
         If CFG.GetSetting("Fundal") = "DA" Then
-            Dim FundalFileName As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) & "\fundal.tmp"
+            Dim FundalFileName As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If IO.File.Exists(FundalFileName) Then
                 PBFundal.Image = New Bitmap(FundalFileName)
 

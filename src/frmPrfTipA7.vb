@@ -355,7 +355,7 @@ Public Class frmPrfTipA7
             ' The background image is read from fundal.tmp beside the executable and is skipped if
             ' the file is absent. It is drawn before the table so the grid and text print over it.
             ' A Bitmap made from a file keeps that file locked while the image is alive.
-            Dim tmpFile As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\" & "fundal" & ".tmp"
+            Dim tmpFile As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/" & "fundal" & ".tmp"
             If File.Exists(tmpFile) Then
                 Me.PBFundal.Image = New System.Drawing.Bitmap(tmpFile)
                 rect3 = New RectangleF(xRectStart + 158, yRectStart + 90, 435, 130)

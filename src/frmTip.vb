@@ -298,7 +298,7 @@ Public Class frmTip
             ' The image is read from logo.tmp beside the executing assembly every time a page is
             ' rendered. When the file is missing the logo is skipped. PBLogo is hidden and only
             ' holds the bitmap.
-            Dim sLogoPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\logo.tmp"
+            Dim sLogoPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/logo.tmp"
             If File.Exists(sLogoPath) Then
                 ' Placed in the middle column, x 305 to 515 and y 40 to 120, above the title,
                 ' which starts at 125.
@@ -310,7 +310,7 @@ Public Class frmTip
 
         Dim sBackPath As String
         If setAppPath.GetSetting("Fundal") = "DA" Then
-            sBackPath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\fundal.tmp"
+            sBackPath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/fundal.tmp"
             If File.Exists(sBackPath) Then
                 PBFundal.Image = New Bitmap(sBackPath)
                 ' A row with a receipt number uses the shorter table, so the background moves up
@@ -1987,7 +1987,7 @@ Public Class frmTip
             If setAppPath.GetSetting("Logo") = "DA" Then
                 ' The logo is loaded again from the file and drawn at the receipt's top right, x
                 ' 565 to 775.
-                Dim sLogoPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\logo.tmp"
+                Dim sLogoPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/logo.tmp"
                 If File.Exists(sLogoPath) Then
                     PBLogo.Image = New Bitmap(sLogoPath)
                     rctF = New RectangleF(leftMargin + 530, topMargin + (nEch4) + 10, 210, 80)

@@ -327,7 +327,7 @@ Public Class frmTip1
         If objAppSettings.GetSetting("Logo") = "DA" Then
             Dim cFN As String
             ' logo.tmp is read from the folder of the running assembly.
-            cFN = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+            cFN = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If IO.File.Exists(cFN) Then
                 ' A Bitmap built from a file keeps that file open while the image is alive, and
                 ' PBLogo gets a new image on every page draw.
@@ -340,7 +340,7 @@ Public Class frmTip1
         ' Denumire fundal.
         If objAppSettings.GetSetting("Fundal") = "DA" Then
             Dim cFN As String
-            cFN = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\fundal.tmp"
+            cFN = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If IO.File.Exists(cFN) Then
                 PBFundal.Image = New Bitmap(cFN)
                 ' The background image sits inside the table body: 359 below print_y when a
@@ -2025,7 +2025,7 @@ Public Class frmTip1
                 ' The receipt repeats the header logo at its top right (x 530–740), under the same
                 ' setting and file.
                 Dim cFN As String
-                cFN = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+                cFN = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 If IO.File.Exists(cFN) Then
                     PBLogo.Image = New Bitmap(cFN)
                     drawRec = New RectangleF(print_x + 530, print_y + NNrLin + 10, 210, 80)

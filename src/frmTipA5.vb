@@ -296,7 +296,7 @@ Public Class frmTipA5
 
             If objLogo.GetSetting("Logo") = "DA" Then
                 'need to check the image path
-                Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+                Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 ' A missing logo.tmp beside the executable silently omits the logo.
                 If System.IO.File.Exists(stmp) Then
                     PBLogo.Image = New Bitmap(stmp)
@@ -418,7 +418,7 @@ Public Class frmTipA5
 
             If objLogo.GetSetting("Logo") = "DA" Then
                 'need to check the image path
-                Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+                Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 If System.IO.File.Exists(stmp) Then
                     PBLogo.Image = New Bitmap(stmp)
                     myRectangelTva = New RectangleF(x + 270, y + 5, 210, 80)
@@ -490,7 +490,7 @@ Public Class frmTipA5
         'background picture
         If objLogo.GetSetting("Fundal") = "DA" Then
             'need to check the image path
-            Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\fundal.tmp"
+            Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If System.IO.File.Exists(stmp) Then
                 PBFundal.Image = New Bitmap(stmp)
                 ' These offsets centre the 435-wide image in the invoice width: (580 − 435) / 2 ≈

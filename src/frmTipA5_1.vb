@@ -291,7 +291,7 @@ Public Class frmTipA5_1
       If ASet.GetSetting("Logo") = "DA" Then
         Dim logoPath As String
         logoPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & _
-        "\" & "logo.tmp"
+        "/" & "logo.tmp"
         ' The logo is read from logo.tmp beside the executable, and a missing file is skipped. A
         ' new Bitmap is loaded on every page render.
         If File.Exists(logoPath) Then
@@ -408,7 +408,7 @@ Public Class frmTipA5_1
       If ASet.GetSetting("Logo") = "DA" Then
         Dim logoPath As String
         logoPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & _
-        "\" & "logo.tmp"
+        "/" & "logo.tmp"
         If File.Exists(logoPath) Then
           Me.PBLogo.Image = New Bitmap(logoPath)
           rectF1 = New RectangleF(LeftMargin + 270, TopMargin + 5, 210, 80)
@@ -479,7 +479,7 @@ Public Class frmTipA5_1
     If ASet.GetSetting("Fundal") = "DA" Then
       Dim logoPath As String
       logoPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & _
-      "\" & "fundal.tmp"
+      "/" & "fundal.tmp"
       ' The background is drawn before the item table, so table lines and text land on top of it.
       If File.Exists(logoPath) Then
         Me.PBFundal.Image = New Bitmap(logoPath)

@@ -458,7 +458,7 @@ Public Class frmTipA7
             ' fundal.tmp is read from the executable's folder on every page render. When the file
             ' is missing nothing is drawn and no error is raised. It is drawn before the table so
             ' that grid lines and text land on top of the picture.
-            Dim destFile As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\fundal.tmp"
+            Dim destFile As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/fundal.tmp"
             If File.Exists(destFile) Then
                 Me.PBFundal.Image = New Bitmap(destFile)
                 If LVFact.SelectedItems(0).SubItems(17).Text <> "" Then

@@ -450,7 +450,7 @@ Public Class frmTipA7_1
         ' of it. It is 435 by 130 and centred over the invoice width: (580 - 435) / 2 ≈ 72, or
         ' (750 - 435) / 2 ≈ 158.
         If mySettings.GetSetting("Fundal") = "DA" Then
-            sLogoFileName = GetDirectoryName(GetExecutingAssembly.Location) & "\fundal.tmp"
+            sLogoFileName = GetDirectoryName(GetExecutingAssembly.Location) & "/fundal.tmp"
             ' If fundal.tmp is missing next to the executable, the background is skipped and the
             ' invoice prints without it.
             If File.Exists(sLogoFileName) Then

@@ -286,7 +286,7 @@ Public Class frmTipFC
             ' executable; otherwise it is skipped silently.
             If config.GetSetting("Logo") = "DA" Then
                 Dim sTmpFile As String = System.IO.Path.GetDirectoryName _
-                (System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+                (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 If System.IO.File.Exists(sTmpFile) Then
                     PBLogo.Image = New Bitmap(sTmpFile)
                     rectf = New RectangleF(x + 270, y + 5, 210, 80)
@@ -296,7 +296,7 @@ Public Class frmTipFC
 
             If config.GetSetting("Fundal") = "DA" Then
                 Dim sTmpFile As String = System.IO.Path.GetDirectoryName _
-                (System.Reflection.Assembly.GetExecutingAssembly.Location) & "\fundal.tmp"
+                (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
                 If System.IO.File.Exists(sTmpFile) Then
                     PBFundal.Image = New Bitmap(sTmpFile)
                     ' The background image sits higher (y + 359) when the receipt number in
@@ -1221,7 +1221,7 @@ Public Class frmTipFC
             ' centre.
             If config.GetSetting("Logo") = "DA" Then
                 Dim sTmpFile As String = System.IO.Path.GetDirectoryName _
-                (System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+                (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 If System.IO.File.Exists(sTmpFile) Then
                     PBLogo.Image = New Bitmap(sTmpFile)
                     rectf = New RectangleF(x + 530, y + 10, 210, 80)

@@ -371,7 +371,7 @@ Public Class frmTipFC1
 
                 ' The logo is read from logo.tmp next to the executable, and only when the Logo
                 ' setting is "DA".
-                Dim sLogoPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+                Dim sLogoPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
 
                 If IO.File.Exists(sLogoPath) = True Then
                     ' A Bitmap made from a file keeps that file open while the image lives, and
@@ -387,7 +387,7 @@ Public Class frmTipFC1
 
                 ' The background image is read from fundal.tmp next to the executable, and only
                 ' when the Fundal setting is "DA".
-                Dim sFundalPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\fundal.tmp"
+                Dim sFundalPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
 
                 If IO.File.Exists(sFundalPath) = True Then
                     PBFundal.Image = New System.Drawing.Bitmap(sFundalPath)
@@ -1413,7 +1413,7 @@ Public Class frmTipFC1
 
             If AppS.GetSetting("Logo") = "DA" Then
 
-                Dim sLogoPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\logo.tmp"
+                Dim sLogoPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
 
                 If IO.File.Exists(sLogoPath) = True Then
                     PBLogo.Image = New System.Drawing.Bitmap(sLogoPath)

@@ -145,6 +145,28 @@ Public Class MainWindowTests
     End Function
 
     <Test>
+    Public Sub TheLogoOfTheSettingsPrintsOnTheInvoice()
+        Dim sLogo As String = Path.Combine(Path.GetDirectoryName(GetType(invoiceXP.frmMain).Assembly.Location), "logo.tmp")
+        Using b As New Bitmap(60, 60)
+            Graphics.FromImage(b).Clear(Color.Red)
+            b.Save(sLogo, Imaging.ImageFormat.Png)
+        End Using
+        Settings.Save("Logo", "DA")
+        Import(0, "fac", Invoice())
+        f.ListView1.Items(0).Selected = True
+        Dim page As Bitmap = Nothing
+        d.Shown(Of invoiceXP.frmTip1)(Sub(p)
+                                          Dim pc As New Printing.PreviewPrintController
+                                          p.PrintDocument1.PrintController = pc
+                                          p.PrintDocument1.Print()
+                                          page = New Bitmap(pc.GetPreviewPageInfo()(0).Image)
+                                      End Sub)
+        f.ToolStripButton11.PerformClick()
+        File.Delete(sLogo)
+        Assert.IsTrue(Enumerable.Range(0, page.Height \ 3).Any(Function(y) Enumerable.Range(0, page.Width).Any(Function(x) page.GetPixel(x, y).ToArgb() = Color.Red.ToArgb())))
+    End Sub
+
+    <Test>
     Public Sub EmptyListAndNoSelectionAreRefused()
         d.Reply(DialogResult.OK)
         f.ToolStripButton11.PerformClick()
