@@ -189,6 +189,8 @@ Public Class frmPrfDupl
     ''' The designer's result columns are the proforma list's; another list gets its own from frmMain.
     ''' </summary>
     Private Sub frmPrfDupl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Lays the controls out again for the size the form has once its font has scaled it.
+        frmPrfDupl_Resize(sender, e)
         If ListView1.Columns.Count = Lista.Columns.Count Then Exit Sub
         ListView1.Columns.Clear()
         For Each c As ColumnHeader In Lista.Columns
