@@ -215,6 +215,12 @@ Public Class MainWindowTests
     End Sub
 
     <Test>
+    Public Sub ExitClosesTheMainWindow()
+        f.IesireToolStripMenuItem.PerformClick()
+        Assert.IsTrue(f.IsDisposed)
+    End Sub
+
+    <Test>
     Public Sub LicenceKeysAreRefused()
         Assert.IsFalse(invoiceXP.Serial.authKey("", "SC Furnizor SRL"))
         Assert.IsFalse(invoiceXP.Serial.authKey("ABCD", "SC Furnizor SRL"))

@@ -80,6 +80,26 @@ Public Class StatisticsTests
         Assert.IsTrue(bInk)
     End Sub
 
+    <Test>
+    Public Sub ValueChartOfTheChosenYearIsDrawn()
+        Dim nColours As Integer
+        Using d As New Dialogs
+            d.File(ListFile("fac", Invoice(), Invoice("1002", sTotal:="240")))
+            d.Later(Of invoiceXP.frmStatValAnul)(Sub(a)
+                                                     a.ListBox1.SelectedIndex = 0
+                                                     a.Button1.PerformClick()
+                                                 End Sub)
+            d.Shown(Of invoiceXP.frmStatVal)(Sub(v)
+                                                 Dim b As Bitmap = DirectCast(Dialogs.FindControl(v, Function(c) TypeOf c Is PictureBox), PictureBox).Image
+                                                 nColours = (From x In Enumerable.Range(0, b.Width \ 4) From y In Enumerable.Range(0, b.Height \ 4) Select b.GetPixel(x * 4, y * 4).ToArgb()).Distinct().Count()
+                                             End Sub)
+            d.Shown(Of invoiceXP.frmStatValAnul)()
+            f.DeschideFoaieToolStripMenuItem.PerformClick()
+            f.HistogramaToolStripMenuItem2.PerformClick()
+        End Using
+        Assert.Greater(nColours, 2)
+    End Sub
+
     <TestCase(12, 15), TestCase(1190, 2000)>
     Public Sub BarsAreScaledToTheAxis(ByVal nValue As Integer, ByVal nAxisTop As Integer)
         Dim pb As New PictureBox With {.Size = New Size(594, 368)}
