@@ -445,37 +445,38 @@ Module GeneralProc
         Try
             theForm.Cursor = Cursors.WaitCursor
 
-            Dim objReader As New Xml.XmlTextReader("http://www.bnro.ro/nbrfxrates.xml")
-            ' Ignore lets a DOCTYPE in the feed be skipped instead of throwing.
-            objReader.DtdProcessing = Xml.DtdProcessing.Ignore
+            Using objReader As New Xml.XmlTextReader("http://www.bnro.ro/nbrfxrates.xml")
+                ' Ignore lets a DOCTYPE in the feed be skipped instead of throwing.
+                objReader.DtdProcessing = Xml.DtdProcessing.Ignore
 
-            While objReader.Read()
-                Select Case objReader.NodeType
-                    Case Xml.XmlNodeType.Element
-                        If objReader.Name = "Rate" Then
+                While objReader.Read()
+                    Select Case objReader.NodeType
+                        Case Xml.XmlNodeType.Element
+                            If objReader.Name = "Rate" Then
 
-                            While objReader.MoveToNextAttribute()
-                                ' Every attribute of a Rate element is compared with the combobox
-                                ' text, and the first match wins.
-                                If objReader.Value = cbox.Text Then
-                                    If objReader.Value = "HUF" Then
-                                        nud.Value = Convert.ToDecimal(CType(objReader.ReadString(), Double) / 1000000)
-                                    ElseIf objReader.Value = "JPY" Then
-                                        nud.Value = Convert.ToDecimal(CType(objReader.ReadString(), Double) / 1000000)
-                                    Else
-                                        nud.Value = Convert.ToDecimal(CType(objReader.ReadString(), Double) / 10000)
+                                While objReader.MoveToNextAttribute()
+                                    ' Every attribute of a Rate element is compared with the combobox
+                                    ' text, and the first match wins.
+                                    If objReader.Value = cbox.Text Then
+                                        If objReader.Value = "HUF" Then
+                                            nud.Value = Convert.ToDecimal(CType(objReader.ReadString(), Double) / 1000000)
+                                        ElseIf objReader.Value = "JPY" Then
+                                            nud.Value = Convert.ToDecimal(CType(objReader.ReadString(), Double) / 1000000)
+                                        Else
+                                            nud.Value = Convert.ToDecimal(CType(objReader.ReadString(), Double) / 10000)
+                                        End If
+                                        ' There is no Finally, so the cursor must be reset here before
+                                        ' the early exit.
+                                        theForm.Cursor = Cursors.Arrow
+                                        Exit Sub
                                     End If
-                                    ' There is no Finally, so the cursor must be reset here before
-                                    ' the early exit.
-                                    theForm.Cursor = Cursors.Arrow
-                                    Exit Sub
-                                End If
-                            End While
+                                End While
 
-                        End If
+                            End If
 
-                End Select
-            End While
+                    End Select
+                End While
+            End Using
 
             ' "LEI" is set to 1 only after no Rate attribute has matched.
             If cbox.Text = "LEI" Then nud.Value = 1
