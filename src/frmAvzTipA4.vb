@@ -249,6 +249,7 @@ Public Class frmAvzTipA4
             Dim sFile As String = System.IO.Path.GetDirectoryName _
                     (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If System.IO.File.Exists(sFile) Then 'Exista imaginea logo-ului
+                If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
                 PBLogo.Image = New Bitmap(sFile)
                 rect10 = New RectangleF(mLeft + 270, mTop + 5, 210, 80) 'Ramasorul pentru imaginea logo-ului
                 e.Graphics.DrawImage(PBLogo.Image, rect10)
@@ -259,6 +260,7 @@ Public Class frmAvzTipA4
             Dim sFile As String = System.IO.Path.GetDirectoryName _
                     (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If System.IO.File.Exists(sFile) Then 'Exista imaginea fundalului
+                If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
                 PBFundal.Image = New Bitmap(sFile)
                 ' The background is drawn before the table grid and text so they paint over it.
                 rect10 = New RectangleF(mLeft + 158, mTop + 470, 435, 130) 'Ramasorul pentru imaginea fundalului
@@ -411,6 +413,7 @@ Public Class frmAvzTipA4
 
         For i = 1 To X
             'Numar curent nu este pentru avize deoarece se va iei direct din baza de date
+            Sf.Dispose()
             Sf = New StringFormat(StringFormatFlags.NoClip)
             Sf.Alignment = StringAlignment.Center
             ' Row i starts at mTop + 276 + (i - 1) × row height. For example, row 3 at 30 points
@@ -418,12 +421,14 @@ Public Class frmAvzTipA4
             rect10 = New RectangleF(mLeft, mTop + 276 + ((i - 1) * nNrLiniiText), 40, nNrLiniiText)
             e.Graphics.DrawString(i, fontTitle2, myBrush, rect10, Sf)
 
+            Sf.Dispose()
             Sf = New StringFormat(StringFormatFlags.NoClip)
             Sf.Alignment = StringAlignment.Near
             rect10 = New RectangleF(mLeft + 40, mTop + 276 + ((i - 1) * nNrLiniiText), 362, nNrLiniiText)
             e.Graphics.DrawString(lines(Y), fontTitle2, myBrush, rect10, Sf)
             Y += 1
 
+            Sf.Dispose()
             Sf = New StringFormat(StringFormatFlags.NoClip)
             Sf.Alignment = StringAlignment.Center
             rect10 = New RectangleF(mLeft + 402, mTop + 276 + ((i - 1) * nNrLiniiText), 40, nNrLiniiText)
@@ -508,6 +513,11 @@ Public Class frmAvzTipA4
 
         myBrush.Dispose()
         myPen2.Dispose()
+        Sf.Dispose()
+        fontTitleTitle.Dispose()
+        fontTitle1.Dispose()
+        fontTitle2.Dispose()
+        fontTitle3.Dispose()
 
         ' Reset the counters after the last page so the next preview refresh or print starts again
         ' from page 1.
