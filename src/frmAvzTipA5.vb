@@ -243,7 +243,10 @@ Public Class frmAvzTipA5
                 ' The logo file beside the executable is read again on every PrintPage call, so a
                 ' change between preview and print shows in the printout. It sits at x + 270,
                 ' between the supplier block (260 wide) and the buyer block at x + 490.
-                PBLogo.Image = New Bitmap(sLogo)
+                If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
+                Using bmpLogo As New Bitmap(sLogo)
+                    PBLogo.Image = New Bitmap(bmpLogo)
+                End Using
 
                 e.Graphics.DrawImage(PBLogo.Image, New RectangleF(x + 270, y + 5, 210, 80))
 
@@ -299,7 +302,10 @@ Public Class frmAvzTipA5
                                                                 & "/" & "fundal" & ".tmp"
 
             If File.Exists(sFundal) = True Then
-                PBFundal.Image = New Bitmap(sFundal)
+                If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
+                Using bmpFundal As New Bitmap(sFundal)
+                    PBFundal.Image = New Bitmap(bmpFundal)
+                End Using
 
                 ' The background is drawn after the header but before the table, so the table
                 ' lines and text paint over it.
@@ -392,6 +398,7 @@ Public Class frmAvzTipA5
         iNumar = iNumar / 5
 
         For k = 1 To iNumar
+            myFormat.Dispose()
             myFormat = New StringFormat(StringFormatFlags.NoClip)
             myFormat.Alignment = StringAlignment.Center
             ' Row k starts (k - 1) * nSpatiereLinii below the top of the product box. With the
@@ -399,11 +406,13 @@ Public Class frmAvzTipA5
             ' uses NoClip, so it is not cut at the box edge.
             e.Graphics.DrawString(k, fontNormal7, CuloareText, New RectangleF(x, y + 205 + (k - 1) * nSpatiereLinii, 40, nSpatiereLinii), myFormat)
 
+            myFormat.Dispose()
             myFormat = New StringFormat(StringFormatFlags.NoClip)
             myFormat.Alignment = StringAlignment.Near
             e.Graphics.DrawString(str(j), fontNormal7, CuloareText, New RectangleF(x + 40, y + 205 + (k - 1) * nSpatiereLinii, 362, nSpatiereLinii), myFormat)
             j += 1
 
+            myFormat.Dispose()
             myFormat = New StringFormat(StringFormatFlags.NoClip)
             myFormat.Alignment = StringAlignment.Center
             e.Graphics.DrawString(str(j), fontNormal7, CuloareText, New RectangleF(x + 402, y + 205 + (k - 1) * nSpatiereLinii, 40, nSpatiereLinii), myFormat)
@@ -475,6 +484,11 @@ Public Class frmAvzTipA5
 
         CuloareText.Dispose()
         CuloareLinii.Dispose()
+        myFormat.Dispose()
+        fontNormalBold10.Dispose()
+        fontNormalBold8.Dispose()
+        fontNormal7.Dispose()
+        fontNormal6.Dispose()
 
 
         ' pageCount and pageTotal go back to 0 after the last page. The preview control and Print
