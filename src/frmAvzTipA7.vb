@@ -271,8 +271,12 @@ Public Class frmAvzTipA7
             "/fundal.tmp"
             If IO.File.Exists(sPath) Then
                 ' A Bitmap loaded from a file keeps that file open while it lives. Each render
-                ' creates a new one and puts it in PBFundal.Image.
-                PBFundal.Image = New Bitmap(sPath)
+                ' copies it into a new image for PBFundal.Image and releases the previous one.
+                Dim oldImg As Image = PBFundal.Image
+                Using bmpFile As New Bitmap(sPath)
+                    PBFundal.Image = New Bitmap(bmpFile)
+                End Using
+                If oldImg IsNot Nothing Then oldImg.Dispose()
                 rect = New RectangleF(nStart + 158, nTop + 90, 435, 130)
                 e.Graphics.DrawImage(PBFundal.Image, rect)
             End If
@@ -471,6 +475,10 @@ Public Class frmAvzTipA7
         e.Graphics.DrawString("Tipărit cu invoiceXP", fnt, br, rect, strfmt)
         br.Dispose()
         penframe.Dispose()
+        fntContinut.Dispose()
+        fntContinutMic.Dispose()
+        fntData.Dispose()
+        fnt.Dispose()
 
         pageCount += 1 'increment the page counter
         '------------------------------------------------------------------------------------
