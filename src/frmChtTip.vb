@@ -118,7 +118,7 @@ Public Class frmChtTip
         Dim intDataLineBottom As Single = 35
         Dim nNr As String = ""
         Dim nr As Integer = 1
-        Dim x1 As Byte
+        Dim x1 As Integer
         Dim far As String = ""
         Dim selectedListView As System.Windows.Forms.ListView
 
@@ -273,15 +273,21 @@ Public Class frmChtTip
         If oiniFile.GetSetting("Logo") = "DA" Then
             Dim imageFileName As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If System.IO.File.Exists(imageFileName) Then
+                If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
                 PBLogo.Image = New System.Drawing.Bitmap(imageFileName)
                 rectF1 = New RectangleF(x + 530, intDataLineBottom + 10, 210, 80)
                 e.Graphics.DrawImage(PBLogo.Image, rectF1)
             End If
         End If
 
-        ' A new brush and pen are built on every page call, so they are released here.
+        ' A new brush, pen, fonts and format are built on every page call, so they are released here.
         mybrush.Dispose()
         myPen.Dispose()
+        fontHeading.Dispose()
+        fontAjutaruul.Dispose()
+        fontGeneral12.Dispose()
+        fontGeneral10.Dispose()
+        printformat.Dispose()
 
         pageCount += 1
         ' pageCount rises by two per page, so with pageTotal fixed at 1 the first page always ends
