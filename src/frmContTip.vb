@@ -63,7 +63,8 @@ Public Class frmContTip
     End Sub
 
     Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
-        ' Relies on nNrOfPages having been set by a rendered preview.
+        ' Relies on nNrOfPages having been set by a rendered preview; does nothing while it is 0.
+        If nNrOfPages = 0 Then Exit Sub
         PrintPreviewControl1.StartPage = nNrOfPages - 1
         DisplayPage = nNrOfPages - 1
         ToolStripStatusLabel1.Text = "Pagina curentă: " & DisplayPage + 1
