@@ -220,7 +220,11 @@ Public Class frmInvTipA4
             ' logo. PBLogo is hidden and only holds the image.
             sLogo = (Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)) + "/logo.tmp"
             If File.Exists(sLogo) Then
-                PBLogo.Image = CType(New Bitmap(sLogo), Image)
+                Dim oldLogo As Image = PBLogo.Image
+                Using bmpLogo As New Bitmap(sLogo)
+                    PBLogo.Image = CType(New Bitmap(bmpLogo), Image)
+                End Using
+                If oldLogo IsNot Nothing Then oldLogo.Dispose()
                 pRect = New RectangleF(leftMargin, rightMargin, 210, 80)
                 e.Graphics.DrawImage(PBLogo.Image, pRect)
             End If
@@ -233,7 +237,11 @@ Public Class frmInvTipA4
             ' it.
             sFundal = (Path.GetDirectoryName([Assembly].GetExecutingAssembly.Location)) + "/fundal.tmp"
             If File.Exists(sFundal) Then
-                PBFundal.Image = CType(New Bitmap(sFundal), Image)
+                Dim oldFundal As Image = PBFundal.Image
+                Using bmpFundal As New Bitmap(sFundal)
+                    PBFundal.Image = CType(New Bitmap(bmpFundal), Image)
+                End Using
+                If oldFundal IsNot Nothing Then oldFundal.Dispose()
                 ' The left edge is 193 and the width 435, so its centre is about 410, the middle
                 ' of the 35–785 content width.
                 pRect = New RectangleF(leftMargin + 158, rightMargin + 470, 435, 130)
@@ -423,6 +431,7 @@ Public Class frmInvTipA4
         ' is assigned back to an Integer, so a count that is not a multiple of four is rounded.
         nNrFilesPerPage = nNrFilesPerPage / 4
         For i = 1 To nNrFilesPerPage
+            drawFormat.Dispose()
             drawFormat = New StringFormat(StringFormatFlags.NoClip)
             drawFormat.Alignment = StringAlignment.Center
             ' The row's top is 35 + 365 + (i - 1) * row height. With height 30, row 3 starts at
@@ -432,12 +441,14 @@ Public Class frmInvTipA4
             e.Graphics.DrawString(cugitor(felCititCugit), p3Font, p, pRect, drawFormat)
             felCititCugit = felCititCugit + 1
 
+            drawFormat.Dispose()
             drawFormat = New StringFormat(StringFormatFlags.NoClip)
             drawFormat.Alignment = StringAlignment.Near
             pRect = New RectangleF(leftMargin + 125, rightMargin + 365 + ((i - 1) * nManualRowHeight), 375, nManualRowHeight)
             e.Graphics.DrawString(cugitor(felCititCugit), p3Font, p, pRect, drawFormat)
             felCititCugit = felCititCugit + 1
 
+            drawFormat.Dispose()
             drawFormat = New StringFormat(StringFormatFlags.NoClip)
             drawFormat.Alignment = StringAlignment.Center
             'Exchange Units + String
@@ -541,6 +552,11 @@ Public Class frmInvTipA4
         ' page.
         p.Dispose()
         c.Dispose()
+        p1Font.Dispose()
+        p2Font.Dispose()
+        p3Font.Dispose()
+        p4Font.Dispose()
+        drawFormat.Dispose()
 
 
         ' The counters reset after the last page, so the next render starts again from page 1.
