@@ -358,9 +358,10 @@ Partial Public Class frmMain
         OpenFileDialog1.RestoreDirectory = True
 
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            Dim st As Object = Nothing 'Stream
             Try
                 Dim s As New BinaryFormatter
-                Dim st As Object = New System.IO.FileStream(OpenFileDialog1.FileName, System.IO.FileMode.Open) 'Stream
+                st = New System.IO.FileStream(OpenFileDialog1.FileName, System.IO.FileMode.Open) 'Stream
 
                 Select Case Mid(OpenFileDialog1.FileName, OpenFileDialog1.FileName.Length - 2, 3)
                     Case "fac"
@@ -375,9 +376,10 @@ Partial Public Class frmMain
                         ListView5.Items.AddRange(s.Deserialize(st).ToArray(GetType(ListViewItem)))
                 End Select
 
-                st.Close()
             Catch ex As Exception
                 MessageBox.Show("A apărut o eroare în timp ce încercam să deschid fisierul!", "Eroare la deschidere", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Finally
+                If st IsNot Nothing Then st.Close()
             End Try
 
         End If
