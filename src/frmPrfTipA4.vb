@@ -257,7 +257,10 @@ Public Class frmPrfTipA4
             ' hidden PictureBoxes only hold the loaded bitmaps.
             Dim sFilePath1 As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If File.Exists(sFilePath1) Then
-                PBLogo.Image = New Bitmap(sFilePath1)
+                If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
+                Using bmpTmp As New Bitmap(sFilePath1)
+                    PBLogo.Image = New Bitmap(bmpTmp)
+                End Using
                 rectF2 = New RectangleF(x + 270, y + 5, 210, 80)
                 e.Graphics.DrawImage(PBLogo.Image, rectF2)
             End If
@@ -268,7 +271,10 @@ Public Class frmPrfTipA4
         If appset.GetSetting("Fundal") = "DA" Then
             Dim sFilePath2 As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If File.Exists(sFilePath2) Then
-                PBFundal.Image = New Bitmap(sFilePath2)
+                If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
+                Using bmpTmp As New Bitmap(sFilePath2)
+                    PBFundal.Image = New Bitmap(bmpTmp)
+                End Using
                 rectF2 = New RectangleF(x + 158, y + 470, 435, 130)
                 e.Graphics.DrawImage(PBFundal.Image, rectF2)
             End If
@@ -474,6 +480,7 @@ Public Class frmPrfTipA4
             ' then rate, back to value, then VAT value). They end one past the seventh field,
             ' ready for the next item, so the net step per item must stay +7.
             For i = 1 To nNrPropCTX
+                drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Center
                 ' Row i starts at y + 276 + (i − 1) × row height; with the default 30, row 3
@@ -483,12 +490,14 @@ Public Class frmPrfTipA4
                 rectF2 = New RectangleF(x, y + 276 + ((i - 1) * fCotaTVA), 40, fCotaTVA)
                 e.Graphics.DrawString(i, f3, sBrush, rectF2, drawFormat)
 
+                drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Near
                 rectF2 = New RectangleF(x + 40, y + 276 + ((i - 1) * fCotaTVA), 142, fCotaTVA)
                 e.Graphics.DrawString(sCtx1(nCounterCTX), f3, sBrush, rectF2, drawFormat)
 
                 nCounterCTX = nCounterCTX + 1
+                drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Center
                 rectF2 = New RectangleF(x + 182, y + 276 + ((i - 1) * fCotaTVA), 40, fCotaTVA)
@@ -533,7 +542,7 @@ Public Class frmPrfTipA4
                         If bPrintCurr Then
                             e.Graphics.DrawString(CDbl(sCtx1(nCounterCTX)).ToString(sZecimale) & " " & lstv1.SelectedItems(0).SubItems(14).Text & vbCrLf & "[" & ((sCtx1(nCounterCTX - 1) * lstv1.SelectedItems(0).SubItems(15).Text).ToString(sZecimale)) * sCtx1(nCounterCTX - 2) & " LEI]", f3, sBrush, rectF2, drawFormat)
                         Else
-                            e.Graphics.DrawString(sCtx1(nCounterCTX - 1) * sCtx1(nCounterCTX - 2), f3, sBrush, rectF2, drawFormat)
+                            e.Graphics.DrawString(CDbl(sCtx1(nCounterCTX)).ToString(sZecimale), f3, sBrush, rectF2, drawFormat)
                         End If
                     End If
                 End If
@@ -622,10 +631,10 @@ Public Class frmPrfTipA4
             e.Graphics.DrawRectangle(sPen, Rectangle.Truncate(rectF2))
             If lstv1.SelectedItems(0).SubItems(15).Text <> 1 Then
                 If bPrintRON Then
-                    e.Graphics.DrawString(dTVAunit, f3, sBrush, rectF2, drawFormat)
+                    e.Graphics.DrawString(dTVAunit.ToString(sZecimale), f3, sBrush, rectF2, drawFormat)
                 Else
                     If bPrintCurr Then
-                        e.Graphics.DrawString(dTVAunitR.ToString(sZecimale) & " " & lstv1.SelectedItems(0).SubItems(14).Text & vbCrLf & "[" & dTVAunit & " LEI]", f3, sBrush, rectF2, drawFormat)
+                        e.Graphics.DrawString(dTVAunitR.ToString(sZecimale) & " " & lstv1.SelectedItems(0).SubItems(14).Text & vbCrLf & "[" & dTVAunit.ToString(sZecimale) & " LEI]", f3, sBrush, rectF2, drawFormat)
                     Else
                         e.Graphics.DrawString(dTVAunitR.ToString(sZecimale), f3, sBrush, rectF2, drawFormat)
                     End If
@@ -759,17 +768,20 @@ Public Class frmPrfTipA4
             ' Same seven-field item layout as the VAT table. Here the rate and VAT value fields
             ' are skipped by the final +1 and +2, so the net step per item is still +7.
             For i = 1 To nNrPropCTX
+                drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Center
                 rectF2 = New RectangleF(x, y + 276 + ((i - 1) * fCotaTVA), 40, fCotaTVA)
                 e.Graphics.DrawString(i, f3, sBrush, rectF2, drawFormat)
 
+                drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Near
                 rectF2 = New RectangleF(x + 40, y + 276 + ((i - 1) * fCotaTVA), 362, fCotaTVA)
                 e.Graphics.DrawString(sCtx1(nCounterCTX), f3, sBrush, rectF2, drawFormat)
 
                 nCounterCTX = nCounterCTX + 1
+                drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Center
                 rectF2 = New RectangleF(x + 402, y + 276 + ((i - 1) * fCotaTVA), 40, fCotaTVA)
@@ -804,7 +816,7 @@ Public Class frmPrfTipA4
                         If bPrintCurr Then
                             e.Graphics.DrawString(CDbl(sCtx1(nCounterCTX)).ToString(sZecimale) & " " & lstv1.SelectedItems(0).SubItems(14).Text & vbCrLf & "[" & ((sCtx1(nCounterCTX - 1) * lstv1.SelectedItems(0).SubItems(15).Text).ToString(sZecimale)) * sCtx1(nCounterCTX - 2) & " LEI]", f3, sBrush, rectF2, drawFormat)
                         Else
-                            e.Graphics.DrawString(((sCtx1(nCounterCTX - 1) * lstv1.SelectedItems(0).SubItems(15).Text).ToString(sZecimale)) * sCtx1(nCounterCTX - 2), f3, sBrush, rectF2, drawFormat)
+                            e.Graphics.DrawString(CDbl(sCtx1(nCounterCTX)).ToString(sZecimale), f3, sBrush, rectF2, drawFormat)
                         End If
                     End If
                 Else
@@ -891,6 +903,11 @@ Public Class frmPrfTipA4
 
         sBrush.Dispose()
         sPen.Dispose()
+        f1.Dispose()
+        f2.Dispose()
+        f3.Dispose()
+        f4.Dispose()
+        drawFormat.Dispose()
 
         ' With pageTotal at 1, this always ends the document after one page. The reset lets the
         ' next run, for example Print() after the preview, recompute from scratch.
