@@ -241,7 +241,11 @@ Public Class frmPrfTipA5
             ' built from a file keeps that file open while the image is alive.
             Dim LogoFileName As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If IO.File.Exists(LogoFileName) Then
-                PBLogo.Image = New Bitmap(LogoFileName)
+                Dim oldLogo As Image = PBLogo.Image
+                Using bmpLogo As New Bitmap(LogoFileName)
+                    PBLogo.Image = New Bitmap(bmpLogo)
+                End Using
+                If oldLogo IsNot Nothing Then oldLogo.Dispose()
                 PDim = New RectangleF(fx1 + 270, fy1 + 5, 210, 80)
                 e.Graphics.DrawImage(PBLogo.Image, PDim)
             End If
@@ -293,7 +297,11 @@ Public Class frmPrfTipA5
         If CFG.GetSetting("Fundal") = "DA" Then
             Dim FundalFileName As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If IO.File.Exists(FundalFileName) Then
-                PBFundal.Image = New Bitmap(FundalFileName)
+                Dim oldFundal As Image = PBFundal.Image
+                Using bmpFundal As New Bitmap(FundalFileName)
+                    PBFundal.Image = New Bitmap(bmpFundal)
+                End Using
+                If oldFundal IsNot Nothing Then oldFundal.Dispose()
 
                 PDim = New RectangleF(fx1 + 158, fy1 + 210, 435, 130)
                 e.Graphics.DrawImage(PBFundal.Image, PDim)
@@ -811,6 +819,10 @@ Public Class frmPrfTipA5
 
         pBrush.Dispose()
         pPen.Dispose()
+        TextFont12B.Dispose()
+        TextFont10B.Dispose()
+        TextFont9.Dispose()
+        TextFont8.Dispose()
 
         ' Both counters go back to 0 after the last page. The next preview refresh or Print call
         ' then starts again at the pageTotal = 0 branch above.
