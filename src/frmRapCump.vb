@@ -126,9 +126,12 @@ Public Class frmRapCump
         SaveFileDialog1.RestoreDirectory = True
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
-                ' Names not ending in ".html" are ignored without a message.
-                If Microsoft.VisualBasic.Right(SaveFileDialog1.FileName, 5) = ".html" Then
+                ' Names not ending in ".html" (any letter case) are not exported and a message is shown.
+                If SaveFileDialog1.FileName.EndsWith(".html", StringComparison.OrdinalIgnoreCase) Then
                     ExportFile.ExportaHTML(SaveFileDialog1.FileName, ListView1, Text)
+                Else
+                    MessageBox.Show("Fişierul nu a fost exportat: numele trebuie să se termine cu extensia .html.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _
+                        MessageBoxDefaultButton.Button1)
                 End If
             Catch ex As Exception
                 MessageBox.Show("A apărut o eroare în timp ce încercam să export fişierul.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _
