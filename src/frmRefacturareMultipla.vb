@@ -142,7 +142,7 @@ Public Class frmRefacturareMultipla
             If ListView1.Items(i).Checked = True Then
                 Dim itmX As New ListViewItem
                 If aSet.GetSetting("nNumarFacturi") = "" Then
-                    itmX.Text = "1"
+                    itmX.Text = CStr(frmMain.ListView1.Items.Count + 1)
                 Else
                     ' The new number is the main list's row count plus the stored start value.
                     ' Each new invoice is added to that list before the next checked row, so the
@@ -176,7 +176,7 @@ Public Class frmRefacturareMultipla
                 itmX.SubItems.Add(ListView1.Items(i).SubItems(16).Text) ' moneda national
                 If ListView1.Items(i).SubItems(17).Text <> "" Then
                     If aSet.GetSetting("nNumarChitante") = "" Then
-                        itmX.SubItems.Add("1")
+                        itmX.SubItems.Add(CStr(frmMain.ListView3.Items.Count + 1))
                     Else
                         itmX.SubItems.Add(CStr((frmMain.ListView3.Items.Count) + Val(aSet.GetSetting("nNumarChitante"))))
                     End If
@@ -200,7 +200,7 @@ Public Class frmRefacturareMultipla
                 If ListView1.Items(i).SubItems(17).Text <> "" Then
                     Dim itmXX As New ListViewItem
                     If aSet.GetSetting("nNumarChitante") = "" Then
-                        itmXX.Text = "1"
+                        itmXX.Text = CStr(frmMain.ListView3.Items.Count + 1)
                     Else
                         itmXX.Text = CStr((frmMain.ListView3.Items.Count) + Val(aSet.GetSetting("nNumarChitante")))
                     End If
@@ -223,7 +223,7 @@ Public Class frmRefacturareMultipla
                     itmXX.SubItems.Add(ListView1.Items(i).SubItems(15).Text) ' valuta
                     itmXX.SubItems.Add(ListView1.Items(i).SubItems(16).Text) ' moneda national
                     itmXX.SubItems.Add("contravaloarea facturii seria " & TextBox2.Text & " numărul " & _
-                                       CStr((frmMain.ListView1.Items.Count - 1) + Val(aSet.GetSetting("nNumarFacturi"))) & _
+                                       itmX.Text & _
                                        "/" & DateTimePicker1.Text)
                     frmMain.ListView3.Items.Add(itmXX)
                 End If
