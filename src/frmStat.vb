@@ -78,11 +78,11 @@ Public Class frmStat
                 Dim drawFont As New Font("Arial", 16, FontStyle.Bold)
 
                 'setez semnificatia denumirii
-                Dim drawX As Integer = CInt(newPic.Width / 2)
+                Dim drawX As Integer = CInt((newPic.Width - g.MeasureString(frmMain.ListBox1.Items(nrInregistrari).ToString, drawFont).Width) / 2)
 
                 If settings.GetSetting("CuloareTitlu") = "" Then
-                    ' drawX is CInt(594 / 2) = 297. DrawString uses it as the left edge of the
-                    ' title, which is drawn 10 px from the top.
+                    ' drawX is the left edge that centres the title in the box. DrawString uses it
+                    ' as the left edge of the title, which is drawn 10 px from the top.
                     g.DrawString(frmMain.ListBox1.Items(nrInregistrari).ToString, drawFont, Brushes.Black, drawX, 10)
                 Else
                     Dim drawSolidBrush As New System.Drawing.SolidBrush(Color.FromArgb(settings.GetSetting("CuloareTitlu")))
@@ -91,6 +91,7 @@ Public Class frmStat
                     ' brush and must not be disposed.
                     drawSolidBrush.Dispose()
                 End If
+                drawFont.Dispose()
 
                 ' The data list is shared by all tabs, so it is emptied before each entry. Without
                 ' this, the bars of earlier tabs would remain in the list.
@@ -353,6 +354,16 @@ Public Class frmStat
 
     End Sub
 
+    Private Sub StergeTaburile()
+        Dim oldTabControl As Control = Me.Controls("TabControl1")
+        If oldTabControl Is Nothing Then Exit Sub
+        Me.Controls.Remove(oldTabControl)
+        For Each pic As PictureBox In myPicBoxCollection
+            If pic.Image IsNot Nothing Then pic.Image.Dispose()
+        Next
+        oldTabControl.Dispose()
+    End Sub
+
     Private Sub frmMainStat_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Dispose()
     End Sub
@@ -460,7 +471,7 @@ nextstep:
 
         ' Runs after the modal options dialog closes, so the tabs are rebuilt with the new colour
         ' settings.
-        Me.Controls.Remove(Me.Controls("TabControl1"))
+        StergeTaburile()
 
         ' These strings must match the items of ToolStripComboBox2 exactly, diacritic included.
         ' Any other text leaves bGraphType unchanged.
@@ -489,7 +500,7 @@ nextstep:
             Exit Sub
         End If
 
-        Me.Controls.Remove(Me.Controls("TabControl1"))
+        StergeTaburile()
 
         Select Case ToolStripComboBox2.Text
             Case "Histogramă"
@@ -506,8 +517,8 @@ nextstep:
     Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
 
         ' Before the first drawing there is no control with this name, so the lookup returns
-        ' Nothing and Remove does nothing.
-        Me.Controls.Remove(Me.Controls("TabControl1"))
+        ' Nothing and nothing is removed.
+        StergeTaburile()
 
         ' The selected index is the period code expected by DeseneazaTaburile.
         DeseneazaTaburile(ToolStripComboBox1.SelectedIndex)
