@@ -77,9 +77,8 @@ Public Class frmStatVal
                 'Deseneaza axele si bonturile grafice
                 g = GetGraphics(PictureBox1)
                 Dim myFont As New Font("Arial", 16, FontStyle.Bold)
-                ' 594 / 2 = 297, so the title starts at the middle of the box rather than being
-                ' centred on it.
-                Dim startX As Integer = PictureBox1.Width / 2
+                ' The title is centred on the box.
+                Dim startX As Integer = (PictureBox1.Width - g.MeasureString(frmStatValAnul.ListBox2.Items(i).ToString, myFont).Width) / 2
 
                 If opt.GetSetting("CuloareTitlu") = "" Then
                     g.DrawString(frmStatValAnul.ListBox2.Items(i).ToString, myFont, Brushes.Black, startX, 10)
@@ -90,6 +89,7 @@ Public Class frmStatVal
                     g.DrawString(frmStatValAnul.ListBox2.Items(i).ToString, myFont, sb, startX, 10)
                     sb.Dispose()
                 End If
+                myFont.Dispose()
 
                 ' Cleared for each tab so each histogram holds only this entry's periods. The
                 ' drawing calls below take no data argument, so they must come after this list is
@@ -536,7 +536,7 @@ Public Class frmStatVal
 
         ' The old tab control must go before DeseneazaTaburile adds a new one with the same name,
         ' or a lookup by that name could find the old one.
-        Me.Controls.Remove(Me.Controls.Item("TabControl1"))
+        StergeTaburile()
 
         ' bGraphType is taken again from the combo text, which must match the item strings
         ' exactly, diacritics included. Any other text leaves it unchanged.
@@ -558,7 +558,7 @@ Public Class frmStatVal
             Exit Sub
         End If
 
-        Me.Controls.Remove(Me.Controls.Item("TabControl1"))
+        StergeTaburile()
 
         ' The text must match the combo items exactly; any other text leaves bGraphType as it was.
         Select Case CType(ToolStripComboBox2.Text, String)
@@ -572,8 +572,18 @@ Public Class frmStatVal
 
     Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
         ' This also runs from Load for the first draw, when there is no TabControl1 yet.
-        Me.Controls.Remove(Me.Controls.Item("TabControl1"))
+        StergeTaburile()
         DeseneazaTaburile(CType(ToolStripComboBox1.SelectedIndex, Byte))
+    End Sub
+
+    Private Sub StergeTaburile()
+        Dim tc As Control = Me.Controls.Item("TabControl1")
+        If tc Is Nothing Then Exit Sub
+        Me.Controls.Remove(tc)
+        tc.Dispose()
+        For Each pb As PictureBox In myPicBoxCollection
+            If pb.Image IsNot Nothing Then pb.Image.Dispose()
+        Next
     End Sub
 
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
