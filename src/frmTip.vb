@@ -302,6 +302,7 @@ Public Class frmTip
             If File.Exists(sLogoPath) Then
                 ' Placed in the middle column, x 305 to 515 and y 40 to 120, above the title,
                 ' which starts at 125.
+                If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
                 PBLogo.Image = New Bitmap(sLogoPath)
                 rctF = New RectangleF(leftMargin + 270, topMargin + 5, 210, 80)
                 e.Graphics.DrawImage(PBLogo.Image, rctF)
@@ -312,6 +313,7 @@ Public Class frmTip
         If setAppPath.GetSetting("Fundal") = "DA" Then
             sBackPath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/fundal.tmp"
             If File.Exists(sBackPath) Then
+                If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
                 PBFundal.Image = New Bitmap(sBackPath)
                 ' A row with a receipt number uses the shorter table, so the background moves up
                 ' (359 instead of 470 below the top margin) to stay inside the item area.
@@ -1566,7 +1568,7 @@ Public Class frmTip
                         End If
                     End If
                 Else
-                    e.Graphics.DrawString(TotalProduse.ToString(sZecimale), Font2, CuloareText0, rctF, StrFrmt)
+                    e.Graphics.DrawString(TotalProduse.ToString("#,##0.00"), Font2, CuloareText0, rctF, StrFrmt)
                 End If
 
                 StrFrmt.Alignment = StringAlignment.Near
@@ -1847,6 +1849,7 @@ Public Class frmTip
             e.Graphics.DrawRectangle(CuloareLinii, Rectangle.Truncate(rctF))
             ' Unlike the invoice header, each supplier line here appears only when its setting is
             ' not empty, and no bank accounts are listed.
+            strFac = ""
             If Not setAppPath.GetSetting("Denumire") = "" Then
                 If bDemoVersion Then
                     strFac = "Furnizor: " + setAppPath.GetSetting("Denumire") + " DEMO"
@@ -1989,6 +1992,7 @@ Public Class frmTip
                 ' 565 to 775.
                 Dim sLogoPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/logo.tmp"
                 If File.Exists(sLogoPath) Then
+                    If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
                     PBLogo.Image = New Bitmap(sLogoPath)
                     rctF = New RectangleF(leftMargin + 530, topMargin + (nEch4) + 10, 210, 80)
                     e.Graphics.DrawImage(PBLogo.Image, rctF)
@@ -2001,6 +2005,10 @@ Public Class frmTip
         ' The brush and pen are created on every page, so they are released at the end of each
         ' page.
         CuloareLinii.Dispose()
+        Font1.Dispose()
+        Font2.Dispose()
+        Font3.Dispose()
+        Font4.Dispose()
 
 
         ' Ends the run after pageTotal pages. Resetting pageCount and pageTotal to 0 means the
