@@ -331,7 +331,9 @@ Public Class frmTip1
             If IO.File.Exists(cFN) Then
                 ' A Bitmap built from a file keeps that file open while the image is alive, and
                 ' PBLogo gets a new image on every page draw.
+                Dim oldImg As Image = PBLogo.Image
                 PBLogo.Image = New Bitmap(cFN)
+                If oldImg IsNot Nothing Then oldImg.Dispose()
                 drawRec = New RectangleF(print_x + 270, print_y + 5, 210, 80)
                 e.Graphics.DrawImage(PBLogo.Image, drawRec)
             End If
@@ -342,7 +344,9 @@ Public Class frmTip1
             Dim cFN As String
             cFN = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If IO.File.Exists(cFN) Then
+                Dim oldImg As Image = PBFundal.Image
                 PBFundal.Image = New Bitmap(cFN)
+                If oldImg IsNot Nothing Then oldImg.Dispose()
                 ' The background image sits inside the table body: 359 below print_y when a
                 ' receipt shortens the table, 470 otherwise. Its x offset of 158 with width 435
                 ' centres it on the 750 content width (158 + 217.5 ≈ 375).
@@ -589,6 +593,7 @@ Public Class frmTip1
                 ' Start loop.
                 For LineNr = 1 To NrLines
                     ' Prima coloana(nr. crt.).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Center
                     ' Row y = 276 + (LineNr - 1) × row height, so row 3 at height 30 starts at
@@ -598,12 +603,14 @@ Public Class frmTip1
                     ' The Integer line number is converted to text for drawing.
                     e.Graphics.DrawString(LineNr, drawFontReg9, Culoare, drawRec, drawFormat)
                     ' A doua coloana(Denumirea produselor sau serviciilor).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Near
                     drawRec = New RectangleF(print_x + 40, print_y + 276 + (LineNr - 1) * nNrLiniiText, 254, nNrLiniiText)
                     e.Graphics.DrawString(arrStringsSplit(I), drawFontReg9, Culoare, drawRec, drawFormat)
                     I = I + 1
                     ' O coloana(U.M.).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Center
                     drawRec = New RectangleF(print_x + 294, print_y + 276 + (LineNr - 1) * nNrLiniiText, 40, nNrLiniiText)
@@ -1035,17 +1042,20 @@ Public Class frmTip1
 
                 For LineNr = 1 To NrLines
                     ' Prima coloana(nr. crt.).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Center
                     drawRec = New RectangleF(print_x, print_y + 276 + (LineNr - 1) * nNrLiniiText, 40, nNrLiniiText)
                     e.Graphics.DrawString(LineNr, drawFontReg9, Culoare, drawRec, drawFormat)
                     ' A doua coloana(Denumirea produselor sau serviciilor).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Near
                     drawRec = New RectangleF(print_x + 40, print_y + 276 + (LineNr - 1) * nNrLiniiText, 254, nNrLiniiText)
                     e.Graphics.DrawString(arrStringsSplit(I), drawFontReg9, Culoare, drawRec, drawFormat)
                     I = I + 1
                     ' O coloana(U.M.).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Center
                     drawRec = New RectangleF(print_x + 294, print_y + 276 + (LineNr - 1) * nNrLiniiText, 40, nNrLiniiText)
@@ -1419,17 +1429,20 @@ Public Class frmTip1
 
                 For LineNr = 1 To NrLines
                     ' Prima coloana(nr. crt.).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Center
                     drawRec = New RectangleF(print_x, print_y + 276 + (LineNr - 1) * nNrLiniiText, 40, nNrLiniiText)
                     e.Graphics.DrawString(LineNr, drawFontReg9, Culoare, drawRec, drawFormat)
                     ' A doua coloana(Denumirea produselor sau serviciilor).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Near
                     drawRec = New RectangleF(print_x + 40, print_y + 276 + (LineNr - 1) * nNrLiniiText, 362, nNrLiniiText)
                     e.Graphics.DrawString(arrStringsSplit(I), drawFontReg9, Culoare, drawRec, drawFormat)
                     I = I + 1
                     ' O coloana(U.M.).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Center
                     drawRec = New RectangleF(print_x + 402, print_y + 276 + (LineNr - 1) * nNrLiniiText, 40, nNrLiniiText)
@@ -1697,17 +1710,20 @@ Public Class frmTip1
 
                 For LineNr = 1 To NrLines
                     ' Prima coloana(nr. crt.).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Center
                     drawRec = New RectangleF(print_x, print_y + 276 + (LineNr - 1) * nNrLiniiText, 40, nNrLiniiText)
                     e.Graphics.DrawString(LineNr, drawFontReg9, Culoare, drawRec, drawFormat)
                     ' A doua coloana(Denumirea produselor sau serviciilor).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Near
                     drawRec = New RectangleF(print_x + 40, print_y + 276 + (LineNr - 1) * nNrLiniiText, 362, nNrLiniiText)
                     e.Graphics.DrawString(arrStringsSplit(I), drawFontReg9, Culoare, drawRec, drawFormat)
                     I = I + 1
                     ' O coloana(U.M.).
+                    drawFormat.Dispose()
                     drawFormat = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
                     drawFormat.Alignment = StringAlignment.Center
                     drawRec = New RectangleF(print_x + 402, print_y + 276 + (LineNr - 1) * nNrLiniiText, 40, nNrLiniiText)
@@ -1882,10 +1898,10 @@ Public Class frmTip1
             e.Graphics.DrawRectangle(CuloareL, Rectangle.Truncate(drawRec))
 
             ' Datele despre furnizor.
+            DateFurnizor = ""
             If objAppSettings.GetSetting("Denumire") <> "" Then
-                ' When the Denumire setting is empty, this block is skipped. DateFurnizor then
-                ' still holds the whole supplier text built for the invoice header, and the
-                ' receipt lines below are appended to that text.
+                ' When the Denumire setting is empty, this block is skipped and DateFurnizor
+                ' holds only the receipt lines below.
                 If bDemoVersion = True Then
                     DateFurnizor = "Furnizor: " & objAppSettings.GetSetting("Denumire") & " DEMO"
                 Else
@@ -2027,7 +2043,9 @@ Public Class frmTip1
                 Dim cFN As String
                 cFN = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 If IO.File.Exists(cFN) Then
+                    Dim oldImg As Image = PBLogo.Image
                     PBLogo.Image = New Bitmap(cFN)
+                    If oldImg IsNot Nothing Then oldImg.Dispose()
                     drawRec = New RectangleF(print_x + 530, print_y + NNrLin + 10, 210, 80)
                     e.Graphics.DrawImage(PBLogo.Image, drawRec)
                 End If
@@ -2041,6 +2059,11 @@ Public Class frmTip1
         ' The brush and pen are created anew from the colour settings on every page draw, so they
         ' are released at the end of each call.
         CuloareL.Dispose()
+        drawFontBld18.Dispose()
+        drawFontBld11.Dispose()
+        drawFontReg9.Dispose()
+        drawFontReg8.Dispose()
+        drawFormat.Dispose()
 
         ' Test pentru preview.
         pageCount = pageCount + 1
