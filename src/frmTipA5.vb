@@ -299,6 +299,7 @@ Public Class frmTipA5
                 Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 ' A missing logo.tmp beside the executable silently omits the logo.
                 If System.IO.File.Exists(stmp) Then
+                    If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
                     PBLogo.Image = New Bitmap(stmp)
                     ' The logo is stretched to 210 × 80 whatever its aspect ratio.
                     myRectangelTva = New RectangleF(x + 185, y + 5, 210, 80)
@@ -420,6 +421,7 @@ Public Class frmTipA5
                 'need to check the image path
                 Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 If System.IO.File.Exists(stmp) Then
+                    If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
                     PBLogo.Image = New Bitmap(stmp)
                     myRectangelTva = New RectangleF(x + 270, y + 5, 210, 80)
                     e.Graphics.DrawImage(PBLogo.Image, myRectangelTva)
@@ -492,6 +494,7 @@ Public Class frmTipA5
             'need to check the image path
             Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If System.IO.File.Exists(stmp) Then
+                If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
                 PBFundal.Image = New Bitmap(stmp)
                 ' These offsets centre the 435-wide image in the invoice width: (580 − 435) / 2 ≈
                 ' 72 with a receipt, and (750 − 435) / 2 ≈ 158 without.
@@ -668,6 +671,7 @@ Public Class frmTipA5
                 ' leave a exactly 7 fields further on, or every later item reads the wrong
                 ' columns.
                 For nLin = 1 To nloop
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Center
                     ' Row n starts at y + 205 + (n − 1) × row height. At the default 24, row 3
@@ -676,6 +680,7 @@ Public Class frmTipA5
                     myRectangelTva = New RectangleF(x, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 30, nNrTotalRowPrint)
                     e.Graphics.DrawString(nLin, pfontD, sbColor, myRectangelTva, format)
 
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Near
                     myRectangelTva = New RectangleF(x + 30, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 140, nNrTotalRowPrint)
@@ -684,6 +689,7 @@ Public Class frmTipA5
                     e.Graphics.DrawString(aStr_msg(a), pfontD, sbColor, myRectangelTva, format)
                     a = a + 1
 
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Center
                     myRectangelTva = New RectangleF(x + 170, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 40, nNrTotalRowPrint)
@@ -1066,17 +1072,20 @@ Public Class frmTipA5
 
                 ' The same 7-field walk as in the narrow VAT layout, with wider cells.
                 For nLin = 1 To nloop
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Center
                     myRectangelTva = New RectangleF(x, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 40, nNrTotalRowPrint)
                     e.Graphics.DrawString(nLin, pfontD, sbColor, myRectangelTva, format)
 
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Near
                     myRectangelTva = New RectangleF(x + 40, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 142, nNrTotalRowPrint)
                     e.Graphics.DrawString(aStr_msg(a), pfontD, sbColor, myRectangelTva, format)
                     a = a + 1
 
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Center
                     myRectangelTva = New RectangleF(x + 182, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 40, nNrTotalRowPrint)
@@ -1271,7 +1280,7 @@ Public Class frmTipA5
                         End If
                     End If
                 Else
-                    e.Graphics.DrawString(totaltvadd.ToString(GeneralProc.sZecimale), pfontD, sbColor, myRectangelTva, format)
+                    e.Graphics.DrawString(totaltvadd.ToString("#,##0.00"), pfontD, sbColor, myRectangelTva, format)
                 End If
 
                 'Total de plata(col 6 + col 7)
@@ -1395,17 +1404,20 @@ Public Class frmTipA5
                 nloop = nloop / 7
 
                 For nLin = 1 To nloop
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Center
                     myRectangelTva = New RectangleF(x, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 30, nNrTotalRowPrint)
                     e.Graphics.DrawString(nLin, pfontD, sbColor, myRectangelTva, format)
 
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Near
                     myRectangelTva = New RectangleF(x + 30, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 300, nNrTotalRowPrint)
                     e.Graphics.DrawString(aStr_msg(a), pfontD, sbColor, myRectangelTva, format)
                     a = a + 1
 
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Center
                     myRectangelTva = New RectangleF(x + 330, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 40, nNrTotalRowPrint)
@@ -1628,17 +1640,20 @@ Public Class frmTipA5
                 nloop = nloop / 7
 
                 For nLin = 1 To nloop
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Center
                     myRectangelTva = New RectangleF(x, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 40, nNrTotalRowPrint)
                     e.Graphics.DrawString(nLin, pfontD, sbColor, myRectangelTva, format)
 
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Near
                     myRectangelTva = New RectangleF(x + 40, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 362, nNrTotalRowPrint)
                     e.Graphics.DrawString(aStr_msg(a), pfontD, sbColor, myRectangelTva, format)
                     a = a + 1
 
+                    format.Dispose()
                     format = New System.Drawing.StringFormat(Drawing.StringFormatFlags.NoClip)
                     format.Alignment = Drawing.StringAlignment.Center
                     myRectangelTva = New RectangleF(x + 402, y + 205 + ((nLin - 1) * nNrTotalRowPrint), 40, nNrTotalRowPrint)
@@ -1779,6 +1794,7 @@ Public Class frmTipA5
 
             ' Unlike the header, the receipt's supplier block adds only the settings that are not
             ' empty.
+            ddbT = ""
             If objLogo.GetSetting("Denumire") <> "" Then
                 If GeneralProc.bDemoVersion Then
                     ddbT = "Furnizor: " & objLogo.GetSetting("Denumire") & " DEMO"
@@ -1901,9 +1917,15 @@ Public Class frmTipA5
             e.Graphics.DrawString("Casier,", pfontD, sbColor, myRectangelTva, format)
 
         End If
-        ' The brush and pen are created on every page, so they are released on every page.
+        ' The brush, pen, fonts and format are created on every page, so they are released on
+        ' every page.
         sbColor.Dispose()
         pLine.Dispose()
+        pfont.Dispose()
+        pfontT.Dispose()
+        pfontD.Dispose()
+        pfontD6.Dispose()
+        format.Dispose()
 
         ' HasMorePages stays False after the first page because pageTotal is always 1 here.
         pageCount = pageCount + 1
