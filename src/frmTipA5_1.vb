@@ -295,7 +295,10 @@ Public Class frmTipA5_1
         ' The logo is read from logo.tmp beside the executable, and a missing file is skipped. A
         ' new Bitmap is loaded on every page render.
         If File.Exists(logoPath) Then
-          Me.PBLogo.Image = New Bitmap(logoPath)
+          If Me.PBLogo.Image IsNot Nothing Then Me.PBLogo.Image.Dispose()
+          Using bmpFile As New Bitmap(logoPath)
+            Me.PBLogo.Image = New Bitmap(bmpFile)
+          End Using
           rectF1 = New RectangleF(LeftMargin + 185, TopMargin + 5, 210, 80)
           e.Graphics.DrawImage(PBLogo.Image, rectF1)
         End If
@@ -410,7 +413,10 @@ Public Class frmTipA5_1
         logoPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & _
         "/" & "logo.tmp"
         If File.Exists(logoPath) Then
-          Me.PBLogo.Image = New Bitmap(logoPath)
+          If Me.PBLogo.Image IsNot Nothing Then Me.PBLogo.Image.Dispose()
+          Using bmpFile As New Bitmap(logoPath)
+            Me.PBLogo.Image = New Bitmap(bmpFile)
+          End Using
           rectF1 = New RectangleF(LeftMargin + 270, TopMargin + 5, 210, 80)
           e.Graphics.DrawImage(PBLogo.Image, rectF1)
         End If
@@ -482,7 +488,10 @@ Public Class frmTipA5_1
       "/" & "fundal.tmp"
       ' The background is drawn before the item table, so table lines and text land on top of it.
       If File.Exists(logoPath) Then
-        Me.PBFundal.Image = New Bitmap(logoPath)
+        If Me.PBFundal.Image IsNot Nothing Then Me.PBFundal.Image.Dispose()
+        Using bmpFile As New Bitmap(logoPath)
+          Me.PBFundal.Image = New Bitmap(bmpFile)
+        End Using
         ' Centres the 435-wide background in the item area: (580 - 435) / 2 ≈ 72 in the narrow
         ' layout and (750 - 435) / 2 ≈ 158 in the wide one.
         If ListView1.SelectedItems(0).SubItems(17).Text <> "" Then
@@ -615,6 +624,7 @@ Public Class frmTipA5_1
         For cLine = 1 To NrR
           ' A new StringFormat for each cell resets the alignment. NoClip lets long names run past
           ' the cell.
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Center
           ' Row cLine starts at TopMargin + 205 + (cLine - 1) × nNrLiniiText. Example: row 3 at
@@ -623,12 +633,14 @@ Public Class frmTipA5_1
           ' and any later rows are drawn past its bottom edge.
           rectF1 = New RectangleF(LeftMargin, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 30, nNrLiniiText)
           e.Graphics.DrawString(cLine, font2, brush, rectF1, sf)
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Near
           rectF1 = New RectangleF(LeftMargin + 30, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 220, nNrLiniiText)
           e.Graphics.DrawString(aBucat(NrCrt), font2, brush, rectF1, sf)
           NrCrt = NrCrt + 1
           '**********************************************************************************************************
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Center
           rectF1 = New RectangleF(LeftMargin + 250, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 40, nNrLiniiText)
@@ -963,16 +975,19 @@ Public Class frmTipA5_1
         e.Graphics.DrawString("Cotă T.V.A.: " & aBucat(5), font2, brush, rectF1, sf)
         '**********************************************************************************************************
         For cLine = 1 To NrR
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Center
           rectF1 = New RectangleF(LeftMargin, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 30, nNrLiniiText)
           e.Graphics.DrawString(cLine, font2, brush, rectF1, sf)
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Near
           rectF1 = New RectangleF(LeftMargin + 30, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 390, nNrLiniiText)
           e.Graphics.DrawString(aBucat(NrCrt), font2, brush, rectF1, sf)
           NrCrt = NrCrt + 1
           '**********************************************************************************************************
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Center
           rectF1 = New RectangleF(LeftMargin + 420, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 40, nNrLiniiText)
@@ -1255,16 +1270,19 @@ Public Class frmTipA5_1
         ' though this layout does not print them.
         NrR = NrR / 7
         For cLine = 1 To NrR
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Center
           rectF1 = New RectangleF(LeftMargin, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 30, nNrLiniiText)
           e.Graphics.DrawString(cLine, font2, brush, rectF1, sf)
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Near
           rectF1 = New RectangleF(LeftMargin + 30, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 300, nNrLiniiText)
           e.Graphics.DrawString(aBucat(NrCrt), font2, brush, rectF1, sf)
           NrCrt = NrCrt + 1
           '**********************************************************************************************************
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Center
           rectF1 = New RectangleF(LeftMargin + 330, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 40, nNrLiniiText)
@@ -1446,15 +1464,18 @@ Public Class frmTipA5_1
         ' Same seven-field record count as the other three layouts.
         NrR = NrR / 7
         For cLine = 1 To NrR
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Center
           rectF1 = New RectangleF(LeftMargin, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 40, nNrLiniiText)
           e.Graphics.DrawString(cLine, font2, brush, rectF1, sf)
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Near
           rectF1 = New RectangleF(LeftMargin + 40, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 362, nNrLiniiText)
           e.Graphics.DrawString(aBucat(NrCrt), font2, brush, rectF1, sf)
           NrCrt = NrCrt + 1
+          sf.Dispose()
           sf = New StringFormat(StringFormatFlags.NoClip)
           sf.Alignment = StringAlignment.Center
           rectF1 = New RectangleF(LeftMargin + 402, TopMargin + 205 + (cLine - 1) * nNrLiniiText, 40, nNrLiniiText)
@@ -1580,9 +1601,9 @@ Public Class frmTipA5_1
       ' the invoice bottom: Top 345 plus the 100-high footer boxes.
       rectF1 = New RectangleF(LeftMargin + 580, TopMargin, 170, 445)
       e.Graphics.DrawRectangle(pen, Rectangle.Truncate(rectF1))
-      ' Unlike the invoice header, empty settings are skipped here. When Denumire is empty,
-      ' sLeftAdress still holds the invoice supplier block built above, and the lines below are
-      ' appended to it.
+      ' Unlike the invoice header, empty settings are skipped here. When Denumire is empty, the
+      ' supplier text holds only the lines below.
+      sLeftAdress = ""
       If ASet.GetSetting("Denumire") <> "" Then
         If bDemoVersion Then
           sLeftAdress = "Furnizor: " & ASet.GetSetting("Denumire") & " DEMO"
@@ -1705,6 +1726,11 @@ Public Class frmTipA5_1
     End If
     brush.Dispose()
     pen.Dispose()
+    sf.Dispose()
+    font.Dispose()
+    font1.Dispose()
+    font2.Dispose()
+    font3.Dispose()
 
     '*******************************************************************************************************************
     'Counting the pages
