@@ -460,7 +460,10 @@ Public Class frmTipA7
             ' that grid lines and text land on top of the picture.
             Dim destFile As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/fundal.tmp"
             If File.Exists(destFile) Then
-                Me.PBFundal.Image = New Bitmap(destFile)
+                If Me.PBFundal.Image IsNot Nothing Then Me.PBFundal.Image.Dispose()
+                Using bmpFundal As New Bitmap(destFile)
+                    Me.PBFundal.Image = New Bitmap(bmpFundal)
+                End Using
                 If LVFact.SelectedItems(0).SubItems(17).Text <> "" Then
                     ' Centres the 435-wide picture under the table. (580 - 435) / 2 = 72.5 gives
                     ' 72 with a receipt, and (750 - 435) / 2 = 157.5 gives 158 without.
@@ -629,6 +632,7 @@ Public Class frmTipA7
 
                     ' Alignment changes from column to column, so each cell starts from a new
                     ' StringFormat with NoClip.
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 1. Nr. de ordine
@@ -638,6 +642,7 @@ Public Class frmTipA7
                     ' not clipped, so rows do not stop at the body's bottom line.
                     e.Graphics.DrawString(s, f3, myBrush, rect, sf)
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Near
                     'Inserează în pagină datele 2. Denumirea produsului 
@@ -646,6 +651,7 @@ Public Class frmTipA7
 
                     j27C = j27C + 1
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 3. U.M.
@@ -1050,6 +1056,7 @@ Public Class frmTipA7
                 j27B = j27B / 7
                 For s = 1 To j27B    'Parcurge numărul total de înregistrări
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 1. Nr. de ordine
@@ -1058,6 +1065,7 @@ Public Class frmTipA7
                     e.Graphics.DrawString(s, f3, myBrush, rect, sf)
                     'Dreptunghi D
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Near
                     'Inserează în pagină datele 2. Denumirea produsului 
@@ -1066,6 +1074,7 @@ Public Class frmTipA7
 
                     j27C = j27C + 1
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 3. U.M.
@@ -1407,6 +1416,7 @@ Public Class frmTipA7
                 j27B = j27B / 7
                 For s = 1 To j27B    'Parcurge numărul total de înregistrări
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 1. Nr. de ordine
@@ -1415,6 +1425,7 @@ Public Class frmTipA7
                     e.Graphics.DrawString(s, f3, myBrush, rect, sf)
                     'Dreptunghi I
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Near
                     'Inserează în pagină datele 2. Denumirea produsului 
@@ -1423,6 +1434,7 @@ Public Class frmTipA7
 
                     j27C = j27C + 1
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 3. U.M.
@@ -1648,6 +1660,7 @@ Public Class frmTipA7
                 j27B = j27B / 7
                 For s = 1 To j27B    'Parcurge numărul total de înregistrări
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 1. Nr. de ordine
@@ -1656,6 +1669,7 @@ Public Class frmTipA7
                     e.Graphics.DrawString(s, f3, myBrush, rect, sf)
                     'Dreptunghi N
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Near
                     'Inserează în pagină datele 2. Denumirea produsului 
@@ -1664,6 +1678,7 @@ Public Class frmTipA7
 
                     j27C = j27C + 1
 
+                    sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 3. U.M.
@@ -1809,6 +1824,7 @@ Public Class frmTipA7
 
             ' Unlike the invoice header, the receipt lists only the supplier settings that are
             ' filled in, and shows no bank data.
+            sFurnizor = ""
             If Config1.GetSetting("Denumire") <> "" Then
                 If bDemoVersion = True Then
                     sFurnizor = "Furnizor: " & Config1.GetSetting("Denumire") & " DEMO"
@@ -1931,6 +1947,11 @@ Public Class frmTipA7
         myBrush.Dispose()
         ' The brush and pen are created anew on every page render, so they are released here.
         myPen.Dispose()
+        f1.Dispose()
+        f2.Dispose()
+        f3.Dispose()
+        fMic.Dispose()
+        sf.Dispose()
 
         ' Every render is one page. pageCount reaches 1, equals pageTotal and both reset to 0. The
         ' preview pass and a following print pass therefore each start clean.
