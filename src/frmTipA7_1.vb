@@ -454,6 +454,7 @@ Public Class frmTipA7_1
             ' If fundal.tmp is missing next to the executable, the background is skipped and the
             ' invoice prints without it.
             If File.Exists(sLogoFileName) Then
+                If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
                 PBFundal.Image = New Bitmap(sLogoFileName)
                 If lstDate.SelectedItems(0).SubItems(17).Text <> "" Then
                     rectF = New RectangleF(x + 72, y + 90, 435, 130)
@@ -1515,6 +1516,7 @@ Public Class frmTipA7_1
             rectF = New RectangleF(x + 580, y, 170, 320)
             e.Graphics.DrawRectangle(newPen, Rectangle.Truncate(rectF))
             ' The receipt's supplier block lists only the settings that are not empty.
+            strTMP = ""
             If mySettings.GetSetting("Denumire") <> "" Then
                 If bDemoVersion Then
                     strTMP = "Furnizor: " & mySettings.GetSetting("Denumire") & " DEMO"
@@ -1634,6 +1636,10 @@ Public Class frmTipA7_1
         ' The brush and pen are created anew for each page and released here once drawing is done.
         brush1.Dispose()
         newPen.Dispose()
+        invFont.Dispose()
+        invFontTitle2.Dispose()
+        invFontTitle1.Dispose()
+        invFontTitle.Dispose()
 
         'Pagina pe cale de a fi tiparita 
         pageCount = pageCount + 1
