@@ -288,7 +288,9 @@ Public Class frmTipFC
                 Dim sTmpFile As String = System.IO.Path.GetDirectoryName _
                 (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 If System.IO.File.Exists(sTmpFile) Then
+                    Dim oldLogo As Image = PBLogo.Image
                     PBLogo.Image = New Bitmap(sTmpFile)
+                    If oldLogo IsNot Nothing Then oldLogo.Dispose()
                     rectf = New RectangleF(x + 270, y + 5, 210, 80)
                     e.Graphics.DrawImage(PBLogo.Image, rectf)
                 End If
@@ -298,6 +300,7 @@ Public Class frmTipFC
                 Dim sTmpFile As String = System.IO.Path.GetDirectoryName _
                 (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
                 If System.IO.File.Exists(sTmpFile) Then
+                    If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
                     PBFundal.Image = New Bitmap(sTmpFile)
                     ' The background image sits higher (y + 359) when the receipt number in
                     ' subitem 17 is set, and lower (y + 470) when it is empty.
@@ -1223,7 +1226,9 @@ Public Class frmTipFC
                 Dim sTmpFile As String = System.IO.Path.GetDirectoryName _
                 (System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 If System.IO.File.Exists(sTmpFile) Then
+                    Dim oldLogo As Image = PBLogo.Image
                     PBLogo.Image = New Bitmap(sTmpFile)
+                    If oldLogo IsNot Nothing Then oldLogo.Dispose()
                     rectf = New RectangleF(x + 530, y + 10, 210, 80)
                     e.Graphics.DrawImage(PBLogo.Image, rectf)
                 End If
@@ -1233,6 +1238,10 @@ Public Class frmTipFC
         ' The brush and pen are built from settings on each call and released on each call.
         brush.Dispose()
         MyPen.Dispose()
+        myFont5.Dispose()
+        myFont4.Dispose()
+        myFont3.Dispose()
+        myFont2.Dispose()
         ' Check whether more pages must be printed
         pageCount = pageCount + 1
 
