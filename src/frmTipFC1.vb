@@ -376,6 +376,7 @@ Public Class frmTipFC1
                 If IO.File.Exists(sLogoPath) = True Then
                     ' A Bitmap made from a file keeps that file open while the image lives, and
                     ' the image is reassigned on every render.
+                    If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
                     PBLogo.Image = New System.Drawing.Bitmap(sLogoPath)
                     rect = New RectangleF(xLoc + 270, yLoc + 5, 210, 80)
                     e.Graphics.DrawImage(PBLogo.Image, rect)
@@ -390,6 +391,7 @@ Public Class frmTipFC1
                 Dim sFundalPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
 
                 If IO.File.Exists(sFundalPath) = True Then
+                    If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
                     PBFundal.Image = New System.Drawing.Bitmap(sFundalPath)
 
                     ' Subitem 17 is the receipt number. When it is set, the background image is
@@ -620,6 +622,7 @@ Public Class frmTipFC1
                 '************
 
                 For ctr = 1 To nKTva
+                    format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Center
 
@@ -628,6 +631,7 @@ Public Class frmTipFC1
                     rect = New RectangleF(xLoc, yLoc + 276 + (ctr - 1) * nNrLiniiText, 40, nNrLiniiText)
                     e.Graphics.DrawString(ctr, stringFont2, FDarkBrush, rect, format1)
 
+                    format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Near
 
@@ -635,6 +639,7 @@ Public Class frmTipFC1
                     e.Graphics.DrawString(sKZTva(nKTva2), stringFont2, FDarkBrush, rect, format1)
                     nKTva2 = nKTva2 + 1
 
+                    format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Center
 
@@ -1038,12 +1043,14 @@ Public Class frmTipFC1
                 nKTva = nKTva / 7
 
                 For ctr = 1 To nKTva
+                    format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Center
 
                     rect = New RectangleF(xLoc, yLoc + 276 + (ctr - 1) * nNrLiniiText, 40, nNrLiniiText)
                     e.Graphics.DrawString(ctr, stringFont2, FDarkBrush, rect, format1)
 
+                    format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Near
 
@@ -1051,6 +1058,7 @@ Public Class frmTipFC1
                     e.Graphics.DrawString(sKZTva(nKTva2), stringFont2, FDarkBrush, rect, format1)
                     nKTva2 = nKTva2 + 1
 
+                    format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Center
 
@@ -1217,6 +1225,7 @@ Public Class frmTipFC1
             rect = New RectangleF(xLoc + 526, yLoc + dYang + 136, 224, 20)
             format1.Alignment = StringAlignment.Far
             e.Graphics.DrawString("Tipărit cu invoiceXP", stringFont3, FDarkBrush, rect, format1)
+            format1.Dispose()
 
         Else
 
@@ -1416,6 +1425,7 @@ Public Class frmTipFC1
                 Dim sLogoPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
 
                 If IO.File.Exists(sLogoPath) = True Then
+                    If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()
                     PBLogo.Image = New System.Drawing.Bitmap(sLogoPath)
                     rect = New RectangleF(xLoc + 530, yLoc + 10, 210, 80)
                     e.Graphics.DrawImage(PBLogo.Image, rect)
@@ -1423,12 +1433,18 @@ Public Class frmTipFC1
 
             End If
 
+            format1.Dispose()
+
         End If
 
         ' Brush and pen are created on every page from the colour settings, so they are released
         ' here.
         FDarkBrush.Dispose()
         VPen.Dispose()
+        stringFont1.Dispose()
+        stringFont1a.Dispose()
+        stringFont2.Dispose()
+        stringFont3.Dispose()
 
         ' Every page advances pageCount. While printing, pages continue until pageCount reaches
         ' the dialog's ToPage. In preview they continue until pageTotal, which is 2. When the run
