@@ -32,10 +32,10 @@ Partial Public Class frmMain
         If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             Try
                 ' Mid is 1-based, so starting at Length - 2 takes the last three characters:
-                ' "document.fac" has length 12, and Mid(name, 10, 3) gives "fac". The match is
-                ' case-sensitive, and a name whose ending fits no case writes nothing and shows no
-                ' message.
-                Select Case Mid(SaveFileDialog1.FileName, SaveFileDialog1.FileName.Length - 2, 3)
+                ' "document.fac" has length 12, and Mid(name, 10, 3) gives "fac". The match ignores
+                ' letter case, and a name whose ending fits no case is not exported and a message is
+                ' shown.
+                Select Case LCase(Mid(SaveFileDialog1.FileName, SaveFileDialog1.FileName.Length - 2, 3))
                     ' The binary branches pick their list by extension, not by the active tab.
                     ' Choosing ".fac" while another tab is open still writes ListView1.
                     Case "fac"
@@ -87,6 +87,8 @@ Partial Public Class frmMain
                         ExportFile.ListviewToCSV(LWexport, SaveFileDialog1.FileName, True)
                     Case "xml"
                         ExportFile.ExportXML(SaveFileDialog1.FileName, LWexport)
+                    Case Else
+                        MessageBox.Show("Fişierul nu a fost exportat: extensia numelui nu este cunoscută.", "Eroare la salvare", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 End Select
             Catch ex As Exception
                 ' Every failure in any export branch ends here with the same message, and the

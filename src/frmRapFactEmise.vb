@@ -165,9 +165,8 @@ Public Class frmRapFactEmise
         SaveFileDialog1.RestoreDirectory = True
         If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
             Try
-                ' The match is case-sensitive, so a name not ending in ".html" exports nothing and
-                ' shows no message.
-                If Microsoft.VisualBasic.Right(SaveFileDialog1.FileName, 5) = ".html" Then
+                ' Names not ending in ".html" (any letter case) are not exported and a message is shown.
+                If SaveFileDialog1.FileName.EndsWith(".html", StringComparison.OrdinalIgnoreCase) Then
                     Select Case TabControl1.SelectedIndex
                         Case 0
                             ExportFile.ExportaHTMLRapFactEmise(SaveFileDialog1.FileName, ListView1, Me.Text)
@@ -176,6 +175,9 @@ Public Class frmRapFactEmise
                         Case 2
                             ExportFile.ExportaHTMLRapFactEmise(SaveFileDialog1.FileName, ListView3, Me.Text)
                     End Select
+                Else
+                    MessageBox.Show("Fişierul nu a fost exportat: numele trebuie să se termine cu extensia .html.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _
+                        MessageBoxDefaultButton.Button1)
                 End If
             Catch ex As Exception
                 MessageBox.Show("A apărut o eroare în timp ce încercam să export fişierul.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)

@@ -155,10 +155,12 @@ Public Class frmRapPS
 
         Try
 
-            ' Only a file name ending in ".html" is exported; any other name does nothing and
-            ' shows no message.
-            If Strings.Right(SaveFileDialog1.FileName, 5) = ".html" Then
+            ' Names not ending in ".html" (any letter case) are not exported and a message is shown.
+            If SaveFileDialog1.FileName.EndsWith(".html", StringComparison.OrdinalIgnoreCase) Then
                 ExportFile.ExportaHTML(SaveFileDialog1.FileName, ListView1, Me.Text)
+            Else
+                MessageBox.Show("Fişierul nu a fost exportat: numele trebuie să se termine cu extensia .html.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _
+                    MessageBoxDefaultButton.Button1)
             End If
 
         Catch ex As Exception
