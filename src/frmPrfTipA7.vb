@@ -357,6 +357,7 @@ Public Class frmPrfTipA7
             ' A Bitmap made from a file keeps that file locked while the image is alive.
             Dim tmpFile As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/" & "fundal" & ".tmp"
             If File.Exists(tmpFile) Then
+                If Me.PBFundal.Image IsNot Nothing Then Me.PBFundal.Image.Dispose()
                 Me.PBFundal.Image = New System.Drawing.Bitmap(tmpFile)
                 rect3 = New RectangleF(xRectStart + 158, yRectStart + 90, 435, 130)
                 e.Graphics.DrawImage(Me.PBFundal.Image, rect3)
@@ -499,6 +500,7 @@ Public Class frmPrfTipA7
             x = x / 7
 
             For NrCrt = 1 To x
+                format1.Dispose()
                 format1 = New StringFormat(StringFormatFlags.NoClip)
                 format1.Alignment = StringAlignment.Center
                 ' Row n starts at 125 + (n - 1) × nLineSpaceText, so at the default 24, row 4
@@ -506,6 +508,7 @@ Public Class frmPrfTipA7
                 rect3 = New RectangleF(xRectStart, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText), 40, nLineSpaceText)
                 e.Graphics.DrawString(NrCrt, newFontTextReg, cBrush, rect3, format1)
 
+                format1.Dispose()
                 format1 = New StringFormat(StringFormatFlags.NoClip)
                 format1.Alignment = StringAlignment.Near
                 rect3 = New RectangleF(xRectStart + 40, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText), 142, nLineSpaceText)
@@ -513,6 +516,7 @@ Public Class frmPrfTipA7
 
                 i = i + 1
 
+                format1.Dispose()
                 format1 = New StringFormat(StringFormatFlags.NoClip)
                 format1.Alignment = StringAlignment.Center
                 rect3 = New RectangleF(xRectStart + 182, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText), 40, nLineSpaceText)
@@ -794,11 +798,13 @@ Public Class frmPrfTipA7
             x = x / 7
 
             For NrCrt = 1 To x
+                format1.Dispose()
                 format1 = New StringFormat(StringFormatFlags.NoClip)
                 format1.Alignment = StringAlignment.Center
                 rect3 = New RectangleF(xRectStart, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText), 40, nLineSpaceText)
                 e.Graphics.DrawString(NrCrt, newFontTextReg, cBrush, rect3, format1)
 
+                format1.Dispose()
                 format1 = New StringFormat(StringFormatFlags.NoClip)
                 format1.Alignment = StringAlignment.Near
                 rect3 = New RectangleF(xRectStart + 40, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText), 362, nLineSpaceText)
@@ -806,6 +812,7 @@ Public Class frmPrfTipA7
 
                 i = i + 1
 
+                format1.Dispose()
                 format1 = New StringFormat(StringFormatFlags.NoClip)
                 format1.Alignment = StringAlignment.Center
                 rect3 = New RectangleF(xRectStart + 402, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText), 40, nLineSpaceText)
@@ -936,6 +943,11 @@ Public Class frmPrfTipA7
         ' The brush and pen are built from settings on each page and released here.
         cBrush.Dispose()
         cPen.Dispose()
+        newFontTextBold.Dispose()
+        newFontTextBold8.Dispose()
+        newFontTextReg.Dispose()
+        newFontTextReg6.Dispose()
+        format1.Dispose()
 
         ' determine whether to print more pages
         pageCount = pageCount + 1
