@@ -51,6 +51,7 @@ Public Class frmCumpTip
     End Sub
 
     Private Sub ToolStripButton5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
+        If nNrOfPages = 0 Then Exit Sub
         PrintPreviewControl1.StartPage = nNrOfPages - 1
         DisplayPage = nNrOfPages - 1
         ToolStripStatusLabel1.Text = "Pagina curentă: " & DisplayPage + 1

@@ -56,6 +56,7 @@ Public Class frmElabTip
 
     Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
         'ultima pagina
+        If nNrOfPages = 0 Then Exit Sub
         PrintPreviewControl1.StartPage = nNrOfPages - 1
         DisplayPage = nNrOfPages - 1
         ToolStripStatusLabel1.Text = "Pagina curentă: " & CStr(DisplayPage + 1)
