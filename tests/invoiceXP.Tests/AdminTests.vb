@@ -91,6 +91,28 @@ Public Class AdminTests
         Assert.AreEqual(0, nRows)
     End Sub
 
+    <Test>
+    Public Sub LastPageButtonOfAnEmptyListStaysOnItsPage()
+        Dim errors As New List(Of String)
+        For Each item As ToolStripMenuItem In {f.CumpărătoriToolStripMenuItem, f.ProduseserviciiToolStripMenuItem, f.CompletatDeToolStripMenuItem, f.ConturiToolStripMenuItem}
+            Using d As New Dialogs, m As New Dialogs
+                m.Answer(Function(p)
+                             If Not p.Name.EndsWith("Tip") Then Return False
+                             Try
+                                 CType(Dialogs.FindControl(p, Function(c) TypeOf c Is ToolStrip AndAlso CType(c, ToolStrip).Items.ContainsKey("ToolStripButton5")), ToolStrip).Items("ToolStripButton5").PerformClick()
+                             Catch ex As Exception
+                                 errors.Add(p.Name & ": " & ex.Message)
+                             End Try
+                             p.Close()
+                             Return True
+                         End Function)
+                d.Shown(Of invoiceXP.frmLista)(Sub(x) x.Button5.PerformClick())
+                item.PerformClick()
+            End Using
+        Next
+        CollectionAssert.IsEmpty(errors)
+    End Sub
+
     ''' <summary>Adds the entry on the list form the item opens, opens it again and prints the whole list.</summary>
     Private Function AddedKeptPrinted(ByVal item As ToolStripMenuItem, ByVal ParamArray values() As String) As String
         Dim sKept As String = ""

@@ -58,6 +58,7 @@ Public Class MainWindowTests
         StringAssert.Contains("Reprezentând", sCsv)
         StringAssert.Contains("contravaloare factura ABC 1001", sCsv)
         StringAssert.Contains("contravaloare factura ABC 1001", File.ReadAllText(Export("xml")))
+        StringAssert.Contains("contravaloare factura ABC 1001", File.ReadAllText(Export("CSV")))
     End Sub
 
     <Test>

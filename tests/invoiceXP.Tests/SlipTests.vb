@@ -1,6 +1,6 @@
 Imports System.Drawing.Printing
 
-''' <summary>The slips of issue 8, each through the program's own items, buttons and print code.</summary>
+''' <summary>Slips of the print forms, reports and re-invoicing, each through the program's own items, buttons and print code.</summary>
 <TestFixture>
 Public Class SlipTests
     Inherits MainWindowFixture
@@ -152,6 +152,86 @@ Public Class SlipTests
         For i As Integer = 3 To 7
             Assert.AreEqual(want.SubItems(i).Text, f.ListView3.Items(0).SubItems(i).Text, "column " & i)
         Next
+    End Sub
+
+    <Test>
+    Public Sub ReinvoicingWithoutStartNumbersNumbersOnFromEachList()
+        Dim paid() As ListViewItem = {Invoice("1001"), Invoice("1002")}
+        For Each it As ListViewItem In paid
+            it.SubItems(17).Text = "55" : it.SubItems(18).Text = "CH" : it.SubItems(19).Text = "15.03.2024"
+        Next
+        Using d As New Dialogs
+            Import(d, f.ListView1, -1, paid)
+            d.Later(Of invoiceXP.frmRefacturareMultipla)(Sub(r)
+                                                              For Each it As ListViewItem In r.ListView1.Items
+                                                                  it.Checked = True
+                                                              Next
+                                                              r.Button1.PerformClick()
+                                                          End Sub)
+            d.Reply(DialogResult.OK)
+            f.ToolStripMenuItem54.PerformClick()
+        End Using
+        CollectionAssert.AreEqual({"1001", "1002", "3", "4"}, f.ListView1.Items.Cast(Of ListViewItem).Select(Function(it) it.Text))
+        CollectionAssert.AreEqual({"1", "2"}, f.ListView3.Items.Cast(Of ListViewItem).Select(Function(it) it.Text))
+        StringAssert.Contains("numărul 3/", f.ListView3.Items(0).SubItems(11).Text)
+    End Sub
+
+    <Test>
+    Public Sub ReceiptPrintsTheSupplierOnceWhenTheNameIsNotSet()
+        Settings.Save("IBAN1", "RO99TEST")
+        Dim paid() As ListViewItem = {Invoice("1001"), Invoice("1002", "Produs A|buc|2|50|100|19%|19|Produs B|kg|2|10|20|5%|1|", "140")}
+        For Each it As ListViewItem In paid
+            it.SubItems(17).Text = "55" : it.SubItems(18).Text = "CH" : it.SubItems(19).Text = "15.03.2024"
+        Next
+        Dim counts As New List(Of String)
+        Using d As New Dialogs
+            Import(d, f.ListView1, -1, paid)
+            For Each sSize As String In {"1", "2", "3"}
+                Settings.Save("dimFacChit", sSize)
+                For Each it As ListViewItem In f.ListView1.Items
+                    it.Selected = True
+                    d.Answer(Function(p)
+                                 counts.Add(p.GetType().Name & " " & (Printed(CType(Dialogs.FindControl(p, Function(c) TypeOf c Is PrintPreviewControl), PrintPreviewControl).Document).Split({"RO99TEST"}, StringSplitOptions.None).Length - 1))
+                                 p.Close()
+                                 Return True
+                             End Function)
+                    f.ToolStripButton11.PerformClick()
+                    it.Selected = False
+                Next
+            Next
+        End Using
+        CollectionAssert.AreEqual({"frmTip1 1", "frmTip 1", "frmTipA5_1 1", "frmTipA5 1", "frmTipA7_1 1", "frmTipA7 1"}, counts)
+    End Sub
+
+    <Test>
+    Public Sub BuyersReportExportsAsHtmlWhateverTheCaseOfTheExtension()
+        Dim sFile As String = Path.Combine(TempFolder(), "raport.HTML")
+        Using d As New Dialogs
+            Import(d, f.ListView1, -1, Invoice())
+            d.Later(Of invoiceXP.frmRapSelCump)(Sub(s)
+                                                     s.ListBox1.SelectedIndex = 0
+                                                     s.Button1.PerformClick()
+                                                 End Sub)
+            d.Later(Of invoiceXP.frmRapCump)(Sub(r) r.ToolStripButton1.PerformClick())
+            d.File(sFile).Shown(Of invoiceXP.frmRapCump)().Shown(Of invoiceXP.frmRapSelCump)()
+            f.CumpărătoriToolStripMenuItem1.PerformClick()
+        End Using
+        StringAssert.Contains("<td>Produs A</td>", File.ReadAllText(sFile))
+    End Sub
+
+    <Test>
+    Public Sub ForeignCurrencyProformaWithoutVatPrintsItsLineValueInItsCurrency()
+        Dim row As ListViewItem = Proforma()
+        row.SubItems(11).Text = "Produs A|buc|2|50.5|101|Neplătitor T.V.A.|0|"
+        row.SubItems(14).Text = "EUR" : row.SubItems(15).Text = "5"
+        Dim sPrinted As String = Nothing
+        Using d As New Dialogs
+            Import(d, f.ListView2, 0, row)
+            d.Shown(Of invoiceXP.frmPrfTipA4)(Sub(p) sPrinted = Printed(p.PrintDocument1))
+            f.ToolStripButton11.PerformClick()
+        End Using
+        StringAssert.Contains("Monedă: EUR", sPrinted)
+        StringAssert.DoesNotContain("505", sPrinted)
     End Sub
 
     <Test>
