@@ -137,7 +137,7 @@ Public Class frmAvzTipA5
         End If
 
         ' Citim opţiunile de configurare pentru formularul avizului de însoţire a mărfii.
-        Dim frmNewConfig As New AppSettings(AppSettings.Config.PrivateFile)
+        Dim oSettings As New AppSettings(AppSettings.Config.PrivateFile)
 
         Dim fontNormalBold10 As New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Point)
         Dim fontNormalBold8 As New Font("Arial", 8, FontStyle.Bold, GraphicsUnit.Point)
@@ -145,13 +145,13 @@ Public Class frmAvzTipA5
         Dim fontNormal6 As New Font("Arial", 6, FontStyle.Regular, GraphicsUnit.Point)
 
         ' Setăm spaţierea liniilor facturii
-        If frmNewConfig.GetSetting("nNrLiniiText") = "" Then
+        If oSettings.GetSetting("nNrLiniiText") = "" Then
             nSpatiereLinii = 24
         Else
             ' Each text line counts as 12 units, so a setting of "2" gives 24, the same as the
             ' default. CByte throws OverflowException above 255, that is for any setting over
             ' 21.25.
-            nSpatiereLinii = CByte(Val(frmNewConfig.GetSetting("nNrLiniiText")) * 12)
+            nSpatiereLinii = CByte(Val(oSettings.GetSetting("nNrLiniiText")) * 12)
         End If
 
         ' pageTotal is only ever 0 or 1 in this class, so every preview or print run renders
@@ -166,21 +166,21 @@ Public Class frmAvzTipA5
         Dim CuloareText As SolidBrush
 
         ' Culoarea textului facturii
-        If frmNewConfig.GetSetting("CuloareTextFac") = "" Then
+        If oSettings.GetSetting("CuloareTextFac") = "" Then
             CuloareText = New SolidBrush(Color.Black)
         Else
             ' The colour is stored as an ARGB integer in text form. CInt throws if the text is not
             ' numeric.
-            CuloareText = New SolidBrush(Color.FromArgb(CInt(frmNewConfig.GetSetting("CuloareTextFac"))))
+            CuloareText = New SolidBrush(Color.FromArgb(CInt(oSettings.GetSetting("CuloareTextFac"))))
         End If
 
         Dim CuloareLinii As Pen
 
         ' Culoarea liniilor facturii
-        If frmNewConfig.GetSetting("CuloareLiniiFac") = "" Then
+        If oSettings.GetSetting("CuloareLiniiFac") = "" Then
             CuloareLinii = New Pen(Color.Black)
         Else
-            CuloareLinii = New Pen(Color.FromArgb(CInt(frmNewConfig.GetSetting("CuloareLiniiFac"))))
+            CuloareLinii = New Pen(Color.FromArgb(CInt(oSettings.GetSetting("CuloareLiniiFac"))))
         End If
 
         Dim myFormat As StringFormat
@@ -196,46 +196,46 @@ Public Class frmAvzTipA5
         ' In demo mode the name comes from the Denumire setting with " DEMO" added, rather than
         ' from sDenumireFirma.
         If bDemoVersion = True Then
-            sDenumire = "Furnizor: " & frmNewConfig.GetSetting("Denumire") & " DEMO"
+            sDenumire = "Furnizor: " & oSettings.GetSetting("Denumire") & " DEMO"
         Else
             sDenumire = "Furnizor: " & sDenumireFirma
         End If
-        sDenumire = sDenumire & vbNewLine & "Nr. Reg. Com.: " & frmNewConfig.GetSetting("NrRegCom")
-        sDenumire = sDenumire & vbNewLine & "C.I.F.: " & frmNewConfig.GetSetting("CIF")
-        sDenumire = sDenumire & vbNewLine & "Sediul: " & frmNewConfig.GetSetting("Sediul")
-        sDenumire = sDenumire & vbNewLine & "Judeţul: " & frmNewConfig.GetSetting("Judetul")
-        If frmNewConfig.GetSetting("Valuta1") <> "" Then
-            sDenumire = sDenumire & vbNewLine & "IBAN (" & frmNewConfig.GetSetting("Valuta1") & "): " & frmNewConfig.GetSetting("IBAN1")
+        sDenumire = sDenumire & vbNewLine & "Nr. Reg. Com.: " & oSettings.GetSetting("NrRegCom")
+        sDenumire = sDenumire & vbNewLine & "C.I.F.: " & oSettings.GetSetting("CIF")
+        sDenumire = sDenumire & vbNewLine & "Sediul: " & oSettings.GetSetting("Sediul")
+        sDenumire = sDenumire & vbNewLine & "Judeţul: " & oSettings.GetSetting("Judetul")
+        If oSettings.GetSetting("Valuta1") <> "" Then
+            sDenumire = sDenumire & vbNewLine & "IBAN (" & oSettings.GetSetting("Valuta1") & "): " & oSettings.GetSetting("IBAN1")
         Else
-            sDenumire = sDenumire & vbNewLine & "IBAN: " & frmNewConfig.GetSetting("IBAN1")
+            sDenumire = sDenumire & vbNewLine & "IBAN: " & oSettings.GetSetting("IBAN1")
         End If
-        sDenumire = sDenumire & vbNewLine & "Banca: " & frmNewConfig.GetSetting("Banca1")
-        If frmNewConfig.GetSetting("IBAN2") <> "" Then
-            If frmNewConfig.GetSetting("Valuta2") <> "" Then
-                sDenumire = sDenumire & vbNewLine & "IBAN (" & frmNewConfig.GetSetting("Valuta2") & "): " & frmNewConfig.GetSetting("IBAN2")
+        sDenumire = sDenumire & vbNewLine & "Banca: " & oSettings.GetSetting("Banca1")
+        If oSettings.GetSetting("IBAN2") <> "" Then
+            If oSettings.GetSetting("Valuta2") <> "" Then
+                sDenumire = sDenumire & vbNewLine & "IBAN (" & oSettings.GetSetting("Valuta2") & "): " & oSettings.GetSetting("IBAN2")
             Else
-                sDenumire = sDenumire & vbNewLine & "IBAN: " & frmNewConfig.GetSetting("IBAN2")
+                sDenumire = sDenumire & vbNewLine & "IBAN: " & oSettings.GetSetting("IBAN2")
             End If
-            sDenumire = sDenumire & vbNewLine & "Banca: " & frmNewConfig.GetSetting("Banca2")
+            sDenumire = sDenumire & vbNewLine & "Banca: " & oSettings.GetSetting("Banca2")
         End If
-        If frmNewConfig.GetSetting("IBAN3") <> "" Then
-            If frmNewConfig.GetSetting("Valuta3") <> "" Then
-                sDenumire = sDenumire & vbNewLine & "IBAN (" & frmNewConfig.GetSetting("Valuta3") & "): " & frmNewConfig.GetSetting("IBAN3")
+        If oSettings.GetSetting("IBAN3") <> "" Then
+            If oSettings.GetSetting("Valuta3") <> "" Then
+                sDenumire = sDenumire & vbNewLine & "IBAN (" & oSettings.GetSetting("Valuta3") & "): " & oSettings.GetSetting("IBAN3")
             Else
-                sDenumire = sDenumire & vbNewLine & "IBAN: " & frmNewConfig.GetSetting("IBAN3")
+                sDenumire = sDenumire & vbNewLine & "IBAN: " & oSettings.GetSetting("IBAN3")
             End If
-            sDenumire = sDenumire & vbNewLine & "Banca: " & frmNewConfig.GetSetting("Banca3")
+            sDenumire = sDenumire & vbNewLine & "Banca: " & oSettings.GetSetting("Banca3")
         End If
-        sDenumire = sDenumire & vbNewLine & "Capital social: " & frmNewConfig.GetSetting("CapitalSocial")
-        If frmNewConfig.GetSetting("PunctDeLucru") <> "" Then
-            sDenumire = sDenumire & vbNewLine & "Punct de lucru: " & frmNewConfig.GetSetting("PunctDeLucru")
+        sDenumire = sDenumire & vbNewLine & "Capital social: " & oSettings.GetSetting("CapitalSocial")
+        If oSettings.GetSetting("PunctDeLucru") <> "" Then
+            sDenumire = sDenumire & vbNewLine & "Punct de lucru: " & oSettings.GetSetting("PunctDeLucru")
         End If
         ' AlteInformatii is always added as the last line, even when the setting is empty.
-        sDenumire = sDenumire & vbNewLine & frmNewConfig.GetSetting("AlteInformatii")
+        sDenumire = sDenumire & vbNewLine & oSettings.GetSetting("AlteInformatii")
         e.Graphics.DrawString(sDenumire, fontNormal7, CuloareText, New RectangleF(x, y, 260, 170), myFormat)
 
         ' Only the exact text "DA" turns the logo on.
-        If frmNewConfig.GetSetting("Logo") = "DA" Then
+        If oSettings.GetSetting("Logo") = "DA" Then
             Dim sLogo As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) _
                                                                     & "/" & "logo" & ".tmp"
 
@@ -297,7 +297,7 @@ Public Class frmAvzTipA5
         e.Graphics.DrawString("Monedă: LEI", fontNormal7, CuloareText, New RectangleF(x + 572, y + 158, 178, 9), myFormat)
 
         ' Adăugăm un fundal dacă este cazul.
-        If frmNewConfig.GetSetting("Fundal") = "DA" Then
+        If oSettings.GetSetting("Fundal") = "DA" Then
             Dim sFundal As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) _
                                                                 & "/" & "fundal" & ".tmp"
 
@@ -427,11 +427,11 @@ Public Class frmAvzTipA5
             ' printed and summed as it stands.
             nSuma1 += CDbl(str(j))
             j += 1
-            If frmNewConfig.GetSetting("bLinieDesp") <> "" Then
+            If oSettings.GetSetting("bLinieDesp") <> "" Then
                 ' The setting text is converted to Boolean here. "True" and "False" work, while
                 ' other non-numeric text throws InvalidCastException. The outer check keeps an
                 ' empty setting from reaching this conversion.
-                If frmNewConfig.GetSetting("bLinieDesp") = True Then
+                If oSettings.GetSetting("bLinieDesp") = True Then
                     ' The line is drawn at the top of each row, so the line for row 1 falls on the
                     ' top edge of the box.
                     e.Graphics.DrawLine(CuloareLinii, x, y + 205 + ((k - 1) * nSpatiereLinii), x + 750, y + 205 + ((k - 1) * nSpatiereLinii))

@@ -127,13 +127,13 @@ Public Class frmChtTip
         ' factor, 11 purpose.
         If bCautaTip = True Then selectedListView = frmChtCauta.ListView1 Else selectedListView = frmMain.ListView3
 
-        Dim oiniFile As New AppSettings(AppSettings.Config.PrivateFile)
+        Dim oSettings As New AppSettings(AppSettings.Config.PrivateFile)
         Dim fontHeading As New Font("Arial", 18, FontStyle.Bold, GraphicsUnit.Point)
         Dim fontAjutaruul As New Font("Arial", 11, FontStyle.Bold, GraphicsUnit.Point)
         Dim fontGeneral12 As New Font("Arial", 9, FontStyle.Regular, GraphicsUnit.Point)
         Dim fontGeneral10 As New Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Point)
 
-        If oiniFile.GetSetting("nNrLiniiText") = "" Then x1 = 30 Else x1 = Val(oiniFile.GetSetting("nNrLiniiText")) * 15
+        If oSettings.GetSetting("nNrLiniiText") = "" Then x1 = 30 Else x1 = Val(oSettings.GetSetting("nNrLiniiText")) * 15
         ' pageTotal is only ever set to 1 here. It is cleared at the end of each run, so every
         ' preview and every print sets it again and refreshes nNrOfPages and the status label.
         If pageTotal = 0 Then
@@ -143,32 +143,32 @@ Public Class frmChtTip
         End If
 
         Dim mybrush As System.Drawing.SolidBrush
-        If oiniFile.GetSetting("CuloareTextFac") = "" Then
+        If oSettings.GetSetting("CuloareTextFac") = "" Then
             mybrush = New SolidBrush(Color.Black)
         Else
             ' The setting is converted implicitly to an ARGB Integer, and non-numeric text throws.
-            mybrush = New SolidBrush(Color.FromArgb(oiniFile.GetSetting("CuloareTextFac")))
+            mybrush = New SolidBrush(Color.FromArgb(oSettings.GetSetting("CuloareTextFac")))
         End If
 
         Dim myPen As Pen
-        If oiniFile.GetSetting("CuloareLiniiFac") = "" Then
+        If oSettings.GetSetting("CuloareLiniiFac") = "" Then
             myPen = New Pen(Color.Black)
         Else
-            myPen = New Pen(Color.FromArgb(oiniFile.GetSetting("CuloareLiniiFac")))
+            myPen = New Pen(Color.FromArgb(oSettings.GetSetting("CuloareLiniiFac")))
         End If
 
         Dim bTipDoarLEI As Boolean
-        If oiniFile.GetSetting("bTipDoarLEI") = "" Then
+        If oSettings.GetSetting("bTipDoarLEI") = "" Then
             bTipDoarLEI = False
         Else
             ' The text must convert to Boolean, such as "True", "False" or a number.
-            bTipDoarLEI = oiniFile.GetSetting("bTipDoarLEI")
+            bTipDoarLEI = oSettings.GetSetting("bTipDoarLEI")
         End If
         Dim bTipEchivLEI As Boolean
-        If oiniFile.GetSetting("bTipEchivLEI") = "" Then
+        If oSettings.GetSetting("bTipEchivLEI") = "" Then
             bTipEchivLEI = False
         Else
-            bTipEchivLEI = oiniFile.GetSetting("bTipEchivLEI")
+            bTipEchivLEI = oSettings.GetSetting("bTipEchivLEI")
         End If
 
         Dim rectF1 As New RectangleF(x, intDataLineBottom, 750, 220)
@@ -179,20 +179,20 @@ Public Class frmChtTip
         ' This outer frame of 750 by 256 encloses the supplier, heading, payer and cashier blocks.
         rectF1 = New RectangleF(x, intDataLineBottom, 750, 256)
         e.Graphics.DrawRectangle(myPen, Rectangle.Truncate(rectF1))
-        If oiniFile.GetSetting("Denumire") = "" Then
+        If oSettings.GetSetting("Denumire") = "" Then
         Else
             If bDemoVersion = True Then
-                str = "Furnizor: " & oiniFile.GetSetting("Denumire") & " DEMO"
+                str = "Furnizor: " & oSettings.GetSetting("Denumire") & " DEMO"
             Else
                 str = "Furnizor: " & sDenumireFirma
             End If
         End If
-        If oiniFile.GetSetting("NrRegCom") = "" Then Else str = str & vbCrLf & "Nr. Reg. Com.: " & oiniFile.GetSetting("NrRegCom")
-        If oiniFile.GetSetting("CIF") = "" Then Else str = str & vbCrLf & "C.I.F.: " & oiniFile.GetSetting("CIF")
-        If oiniFile.GetSetting("Sediul") = "" Then Else str = str & vbCrLf & "Sediul: " & oiniFile.GetSetting("Sediul")
-        If oiniFile.GetSetting("Judetul") = "" Then Else str = str & vbCrLf & "Judeţul: " & oiniFile.GetSetting("Judetul")
-        If oiniFile.GetSetting("CapitalSocial") = "" Then Else str = str & vbCrLf & "Capital social: " & oiniFile.GetSetting("CapitalSocial")
-        If oiniFile.GetSetting("AlteInformatii") = "" Then Else str = str & vbCrLf & oiniFile.GetSetting("AlteInformatii")
+        If oSettings.GetSetting("NrRegCom") = "" Then Else str = str & vbCrLf & "Nr. Reg. Com.: " & oSettings.GetSetting("NrRegCom")
+        If oSettings.GetSetting("CIF") = "" Then Else str = str & vbCrLf & "C.I.F.: " & oSettings.GetSetting("CIF")
+        If oSettings.GetSetting("Sediul") = "" Then Else str = str & vbCrLf & "Sediul: " & oSettings.GetSetting("Sediul")
+        If oSettings.GetSetting("Judetul") = "" Then Else str = str & vbCrLf & "Judeţul: " & oSettings.GetSetting("Judetul")
+        If oSettings.GetSetting("CapitalSocial") = "" Then Else str = str & vbCrLf & "Capital social: " & oSettings.GetSetting("CapitalSocial")
+        If oSettings.GetSetting("AlteInformatii") = "" Then Else str = str & vbCrLf & oSettings.GetSetting("AlteInformatii")
         rectF1 = New RectangleF(x, intDataLineBottom, 270, 170)
         ' NoClip lets supplier lines run past the 170-high box into the payer text, which starts
         ' at +170.
@@ -270,7 +270,7 @@ Public Class frmChtTip
         rectF1 = New RectangleF(x + 560, intDataLineBottom + 230, 190, 20)
         e.Graphics.DrawString("Casier,", fontGeneral12, mybrush, rectF1, printformat)
 
-        If oiniFile.GetSetting("Logo") = "DA" Then
+        If oSettings.GetSetting("Logo") = "DA" Then
             Dim imageFileName As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
             If System.IO.File.Exists(imageFileName) Then
                 If PBLogo.Image IsNot Nothing Then PBLogo.Image.Dispose()

@@ -192,7 +192,7 @@ Public Class frmPrfTipA7
 
         ' Settings are re-read on every render, so changed colours, spacing or flags show the next
         ' time the preview or print runs.
-        Dim objReader As New AppSettings(AppSettings.Config.PrivateFile)
+        Dim oSettings As New AppSettings(AppSettings.Config.PrivateFile)
 
         Dim newFontTextBold As New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Point)
         Dim newFontTextBold8 As New Font("Arial", 8, FontStyle.Bold, GraphicsUnit.Point)
@@ -200,14 +200,14 @@ Public Class frmPrfTipA7
         Dim newFontTextReg6 As New Font("Arial", 6, FontStyle.Regular, GraphicsUnit.Point)
 
 
-        If objReader.GetSetting("nNrLiniiText") = "" Then
+        If oSettings.GetSetting("nNrLiniiText") = "" Then
             nLineSpaceText = 24
         Else
             ' The setting counts text lines per row at 12 units each, so 2 gives 24, the same as
             ' the default when it is unset. Val reads only a leading number, so non-numeric text
             ' gives 0 and every row lands at the same y. The result is a Byte, so the setting must
             ' stay at 21 or below (22 × 12 = 264 exceeds 255 and throws).
-            nLineSpaceText = Val(objReader.GetSetting("nNrLiniiText")) * 12
+            nLineSpaceText = Val(oSettings.GetSetting("nNrLiniiText")) * 12
         End If
 
         ' pageTotal is 0 at the start of every print run because the end of this handler resets
@@ -220,19 +220,19 @@ Public Class frmPrfTipA7
         End If
 
         Dim cBrush As SolidBrush
-        If objReader.GetSetting("CuloareTextFac") = "" Then
+        If oSettings.GetSetting("CuloareTextFac") = "" Then
             cBrush = New SolidBrush(Color.Black)
         Else
             ' The stored value is an ARGB integer such as Color.ToArgb returns; -16777216 is
             ' opaque black. Non-numeric text throws in CInt.
-            cBrush = New SolidBrush(Color.FromArgb(CInt(objReader.GetSetting("CuloareTextFac"))))
+            cBrush = New SolidBrush(Color.FromArgb(CInt(oSettings.GetSetting("CuloareTextFac"))))
         End If
 
         Dim cPen As Pen
-        If objReader.GetSetting("CuloareLiniiFac") = "" Then
+        If oSettings.GetSetting("CuloareLiniiFac") = "" Then
             cPen = New Pen(Color.Black)
         Else
-            cPen = New Pen(Color.FromArgb(CInt(objReader.GetSetting("CuloareLiniiFac"))))
+            cPen = New Pen(Color.FromArgb(CInt(oSettings.GetSetting("CuloareLiniiFac"))))
         End If
 
         '**** letter head ****
@@ -240,19 +240,19 @@ Public Class frmPrfTipA7
         format1.HotkeyPrefix = Drawing.Text.HotkeyPrefix.None
 
         Dim bTipDoarLEI As Boolean
-        If objReader.GetSetting("bTipDoarLEI") = "" Then
+        If oSettings.GetSetting("bTipDoarLEI") = "" Then
             ' 0 converts to False. Non-empty values go through CBool, which accepts "True",
             ' "False" or numbers and throws on other text.
             bTipDoarLEI = 0
         Else
-            bTipDoarLEI = CBool(objReader.GetSetting("bTipDoarLEI"))
+            bTipDoarLEI = CBool(oSettings.GetSetting("bTipDoarLEI"))
         End If
 
         Dim bTipEchivLEI As Boolean
-        If objReader.GetSetting("bTipEchivLEI") = "" Then
+        If oSettings.GetSetting("bTipEchivLEI") = "" Then
             bTipEchivLEI = 0
         Else
-            bTipEchivLEI = CBool(objReader.GetSetting("bTipEchivLEI"))
+            bTipEchivLEI = CBool(oSettings.GetSetting("bTipEchivLEI"))
         End If
 
         ' PrintPage draws in the default unit of 1/100 inch, so this frame spans from 0.35 in to
@@ -262,41 +262,41 @@ Public Class frmPrfTipA7
 
         format1.Alignment = StringAlignment.Near
         If bDemoVersion Then
-            sFurnizor = "Furnizor: " & objReader.GetSetting("Denumire") & " DEMO"
+            sFurnizor = "Furnizor: " & oSettings.GetSetting("Denumire") & " DEMO"
         Else
             sFurnizor = "Furnizor: " & sDenumireFirma
         End If
-        sFurnizor = sFurnizor & vbCrLf & "Nr. Reg. Com.: " & objReader.GetSetting("NrRegCom")
-        sFurnizor = sFurnizor & vbCrLf & "C.I.F.: " & objReader.GetSetting("CIF")
-        sFurnizor = sFurnizor & vbCrLf & "Sediul: " & objReader.GetSetting("Sediul")
-        sFurnizor = sFurnizor & vbCrLf & "Judeţul: " & objReader.GetSetting("Judetul")
-        If objReader.GetSetting("Valuta1") <> "" Then
-            sFurnizor = sFurnizor & vbCrLf & "IBAN (" & objReader.GetSetting("Valuta1") & "): " & objReader.GetSetting("IBAN1")
+        sFurnizor = sFurnizor & vbCrLf & "Nr. Reg. Com.: " & oSettings.GetSetting("NrRegCom")
+        sFurnizor = sFurnizor & vbCrLf & "C.I.F.: " & oSettings.GetSetting("CIF")
+        sFurnizor = sFurnizor & vbCrLf & "Sediul: " & oSettings.GetSetting("Sediul")
+        sFurnizor = sFurnizor & vbCrLf & "Judeţul: " & oSettings.GetSetting("Judetul")
+        If oSettings.GetSetting("Valuta1") <> "" Then
+            sFurnizor = sFurnizor & vbCrLf & "IBAN (" & oSettings.GetSetting("Valuta1") & "): " & oSettings.GetSetting("IBAN1")
         Else
-            sFurnizor = sFurnizor & vbCrLf & "IBAN: " & objReader.GetSetting("IBAN1")
+            sFurnizor = sFurnizor & vbCrLf & "IBAN: " & oSettings.GetSetting("IBAN1")
         End If
-        sFurnizor = sFurnizor & vbCrLf & "Banca: " & objReader.GetSetting("Banca1")
-        If objReader.GetSetting("IBAN2") <> "" Then
-            If objReader.GetSetting("Valuta2") <> "" Then
-                sFurnizor = sFurnizor & vbCrLf & "IBAN (" & objReader.GetSetting("Valuta2") & "): " & objReader.GetSetting("IBAN2")
+        sFurnizor = sFurnizor & vbCrLf & "Banca: " & oSettings.GetSetting("Banca1")
+        If oSettings.GetSetting("IBAN2") <> "" Then
+            If oSettings.GetSetting("Valuta2") <> "" Then
+                sFurnizor = sFurnizor & vbCrLf & "IBAN (" & oSettings.GetSetting("Valuta2") & "): " & oSettings.GetSetting("IBAN2")
             Else
-                sFurnizor = sFurnizor & vbCrLf & "IBAN: " & objReader.GetSetting("IBAN2")
+                sFurnizor = sFurnizor & vbCrLf & "IBAN: " & oSettings.GetSetting("IBAN2")
             End If
-            sFurnizor = sFurnizor & vbCrLf & "Banca: " & objReader.GetSetting("Banca2")
+            sFurnizor = sFurnizor & vbCrLf & "Banca: " & oSettings.GetSetting("Banca2")
         End If
-        If objReader.GetSetting("IBAN3") <> "" Then
-            If objReader.GetSetting("Valuta3") <> "" Then
-                sFurnizor = sFurnizor & vbCrLf & "IBAN (" & objReader.GetSetting("Valuta3") & "): " & objReader.GetSetting("IBAN3")
+        If oSettings.GetSetting("IBAN3") <> "" Then
+            If oSettings.GetSetting("Valuta3") <> "" Then
+                sFurnizor = sFurnizor & vbCrLf & "IBAN (" & oSettings.GetSetting("Valuta3") & "): " & oSettings.GetSetting("IBAN3")
             Else
-                sFurnizor = sFurnizor & vbCrLf & "IBAN: " & objReader.GetSetting("IBAN3")
+                sFurnizor = sFurnizor & vbCrLf & "IBAN: " & oSettings.GetSetting("IBAN3")
             End If
-            sFurnizor = sFurnizor & vbCrLf & "Banca: " & objReader.GetSetting("Banca3")
+            sFurnizor = sFurnizor & vbCrLf & "Banca: " & oSettings.GetSetting("Banca3")
         End If
-        sFurnizor = sFurnizor & vbCrLf & "Capital social: " & objReader.GetSetting("CapitalSocial")
-        If objReader.GetSetting("PunctDeLucru") <> "" Then
-            sFurnizor = sFurnizor & vbCrLf & "Punct de lucru: " & objReader.GetSetting("PunctDeLucru")
+        sFurnizor = sFurnizor & vbCrLf & "Capital social: " & oSettings.GetSetting("CapitalSocial")
+        If oSettings.GetSetting("PunctDeLucru") <> "" Then
+            sFurnizor = sFurnizor & vbCrLf & "Punct de lucru: " & oSettings.GetSetting("PunctDeLucru")
         End If
-        sFurnizor = sFurnizor & vbCrLf & objReader.GetSetting("AlteInformatii")
+        sFurnizor = sFurnizor & vbCrLf & oSettings.GetSetting("AlteInformatii")
 
         ' The supplier block uses the left 285 of the frame. The buyer block at +465 is also 285
         ' wide and ends at 750, which leaves +295 to +455 for the title and number box.
@@ -351,7 +351,7 @@ Public Class frmPrfTipA7
         Dim SubTotalFaraTVA, SubTVA, SubTotalCuTVA As Double
 
         ' STAMPA FUNDAL
-        If objReader.GetSetting("Fundal") = "DA" Then
+        If oSettings.GetSetting("Fundal") = "DA" Then
             ' The background image is read from fundal.tmp beside the executable and is skipped if
             ' the file is absent. It is drawn before the table so the grid and text print over it.
             ' A Bitmap made from a file keeps that file locked while the image is alive.
@@ -605,8 +605,8 @@ Public Class frmPrfTipA7
                 i = i + 1
 
                 'fine print line
-                If objReader.GetSetting("bLinieDesp") <> "" Then
-                    If CBool(objReader.GetSetting("bLinieDesp")) Then
+                If oSettings.GetSetting("bLinieDesp") <> "" Then
+                    If CBool(oSettings.GetSetting("bLinieDesp")) Then
                         e.Graphics.DrawLine(cPen, xRectStart, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText), xRectStart + 750, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText))
                     End If
                 End If
@@ -869,8 +869,8 @@ Public Class frmPrfTipA7
                 i = i + 2
 
                 'fine print line
-                If objReader.GetSetting("bLinieDesp") <> "" Then
-                    If CBool(objReader.GetSetting("bLinieDesp")) Then
+                If oSettings.GetSetting("bLinieDesp") <> "" Then
+                    If CBool(oSettings.GetSetting("bLinieDesp")) Then
                         e.Graphics.DrawLine(cPen, xRectStart, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText), xRectStart + 750, yRectStart + 125 + ((NrCrt - 1) * nLineSpaceText))
                     End If
                 End If

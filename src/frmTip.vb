@@ -182,7 +182,7 @@ Public Class frmTip
         End If
 
         'setarile din Options
-        Dim setAppPath As New AppSettings(AppSettings.Config.PrivateFile)
+        Dim oSettings As New AppSettings(AppSettings.Config.PrivateFile)
 
         'definiren fonturile
         Dim Font1 As Font
@@ -202,14 +202,14 @@ Public Class frmTip
         Font4 = New Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Point)
 
         ' An empty setting gives 30 per row, the same as a setting of 2.
-        If setAppPath.GetSetting("nNrLiniiText") = "" Then
+        If oSettings.GetSetting("nNrLiniiText") = "" Then
             nTextSpaceAdd = 30
         Else
             ' Row height is the setting times 15 hundredths of an inch, e.g. 3 gives 45.
             ' nTextSpaceAdd is a Byte, so a setting above 17 (17 x 15 = 255) overflows on
             ' assignment and throws. Non-numeric text gives Val 0 and a zero row height, which
             ' stacks every row at the same place.
-            nTextSpaceAdd = Val(setAppPath.GetSetting("nNrLiniiText")) * 15
+            nTextSpaceAdd = Val(oSettings.GetSetting("nNrLiniiText")) * 15
         End If
 
         ' The first page of each run fixes the page count at one and shows it in the status strip.
@@ -221,17 +221,17 @@ Public Class frmTip
         End If
 
         'facem setarile pentru liniile de hotar (culoare, grosime)
-        If setAppPath.GetSetting("CuloareTextFac") = "" Then
+        If oSettings.GetSetting("CuloareTextFac") = "" Then
             CuloareText0 = New SolidBrush(Color.Black)
         Else
             ' The setting holds an ARGB integer as text, converted implicitly; "-16777216" is
             ' opaque black. Text that is not a number throws InvalidCastException.
-            CuloareText0 = New SolidBrush(Color.FromArgb(setAppPath.GetSetting("CuloareTextFac")))
+            CuloareText0 = New SolidBrush(Color.FromArgb(oSettings.GetSetting("CuloareTextFac")))
         End If
-        If setAppPath.GetSetting("CuloareLiniiFac") = "" Then
+        If oSettings.GetSetting("CuloareLiniiFac") = "" Then
             CuloareLinii = New Pen(Color.Black)
         Else
-            CuloareLinii = New Pen(Color.FromArgb(setAppPath.GetSetting("CuloareLiniiFac")))
+            CuloareLinii = New Pen(Color.FromArgb(oSettings.GetSetting("CuloareLiniiFac")))
         End If
 
         'tiparesc chenarul principal
@@ -248,45 +248,45 @@ Public Class frmTip
         ' In demo mode the name comes from the Denumire setting with a DEMO suffix; otherwise it
         ' comes from sDenumireFirma.
         If bDemoVersion Then
-            strFac = "Furnizor: " + setAppPath.GetSetting("Denumire") + " DEMO"
+            strFac = "Furnizor: " + oSettings.GetSetting("Denumire") + " DEMO"
         Else
             strFac = "Furnizor: " + sDenumireFirma
         End If
-        strFac = strFac + vbCrLf + "Nr. Reg. Com.: " + setAppPath.GetSetting("NrRegCom")
-        strFac = strFac + vbCrLf + "C.I.F.: " + setAppPath.GetSetting("CIF")
-        strFac = strFac + vbCrLf + "Sediul: " + setAppPath.GetSetting("Sediul")
-        strFac = strFac + vbCrLf + "Judeţul: " + setAppPath.GetSetting("Judetul")
+        strFac = strFac + vbCrLf + "Nr. Reg. Com.: " + oSettings.GetSetting("NrRegCom")
+        strFac = strFac + vbCrLf + "C.I.F.: " + oSettings.GetSetting("CIF")
+        strFac = strFac + vbCrLf + "Sediul: " + oSettings.GetSetting("Sediul")
+        strFac = strFac + vbCrLf + "Judeţul: " + oSettings.GetSetting("Judetul")
         ' The first account is always printed. Its currency code appears in brackets only when
         ' Valuta1 is set.
-        If Not setAppPath.GetSetting("Valuta1") = "" Then
-            strFac = strFac + vbCrLf + "IBAN (" & setAppPath.GetSetting("Valuta1") & "): " + setAppPath.GetSetting("IBAN1")
+        If Not oSettings.GetSetting("Valuta1") = "" Then
+            strFac = strFac + vbCrLf + "IBAN (" & oSettings.GetSetting("Valuta1") & "): " + oSettings.GetSetting("IBAN1")
         Else
-            strFac = strFac + vbCrLf + "IBAN: " + setAppPath.GetSetting("IBAN1")
+            strFac = strFac + vbCrLf + "IBAN: " + oSettings.GetSetting("IBAN1")
         End If
-        strFac = strFac + vbCrLf + "Banca: " + setAppPath.GetSetting("Banca1")
+        strFac = strFac + vbCrLf + "Banca: " + oSettings.GetSetting("Banca1")
         ' The second and third accounts, each with its bank line, appear only when their IBAN
         ' setting is not empty.
-        If Not setAppPath.GetSetting("IBAN2") = "" Then
-            If Not setAppPath.GetSetting("Valuta2") = "" Then
-                strFac = strFac + vbCrLf + "IBAN (" & setAppPath.GetSetting("Valuta2") & "): " + setAppPath.GetSetting("IBAN2")
+        If Not oSettings.GetSetting("IBAN2") = "" Then
+            If Not oSettings.GetSetting("Valuta2") = "" Then
+                strFac = strFac + vbCrLf + "IBAN (" & oSettings.GetSetting("Valuta2") & "): " + oSettings.GetSetting("IBAN2")
             Else
-                strFac = strFac + vbCrLf + "IBAN: " + setAppPath.GetSetting("IBAN2")
+                strFac = strFac + vbCrLf + "IBAN: " + oSettings.GetSetting("IBAN2")
             End If
-            strFac = strFac + vbCrLf + "Banca: " + setAppPath.GetSetting("Banca2")
+            strFac = strFac + vbCrLf + "Banca: " + oSettings.GetSetting("Banca2")
         End If
-        If Not setAppPath.GetSetting("IBAN3") = "" Then
-            If Not setAppPath.GetSetting("Valuta3") = "" Then
-                strFac = strFac + vbCrLf + "IBAN (" & setAppPath.GetSetting("Valuta3") & "): " + setAppPath.GetSetting("IBAN3")
+        If Not oSettings.GetSetting("IBAN3") = "" Then
+            If Not oSettings.GetSetting("Valuta3") = "" Then
+                strFac = strFac + vbCrLf + "IBAN (" & oSettings.GetSetting("Valuta3") & "): " + oSettings.GetSetting("IBAN3")
             Else
-                strFac = strFac + vbCrLf + "IBAN: " + setAppPath.GetSetting("IBAN3")
+                strFac = strFac + vbCrLf + "IBAN: " + oSettings.GetSetting("IBAN3")
             End If
-            strFac = strFac + vbCrLf + "Banca: " + setAppPath.GetSetting("Banca3")
+            strFac = strFac + vbCrLf + "Banca: " + oSettings.GetSetting("Banca3")
         End If
-        strFac = strFac + vbCrLf + "Capital social: " + setAppPath.GetSetting("CapitalSocial")
-        If Not setAppPath.GetSetting("PunctDeLucru") = "" Then
-            strFac = strFac + vbCrLf + "Punct de lucru: " + setAppPath.GetSetting("PunctDeLucru")
+        strFac = strFac + vbCrLf + "Capital social: " + oSettings.GetSetting("CapitalSocial")
+        If Not oSettings.GetSetting("PunctDeLucru") = "" Then
+            strFac = strFac + vbCrLf + "Punct de lucru: " + oSettings.GetSetting("PunctDeLucru")
         End If
-        strFac = strFac + vbCrLf + setAppPath.GetSetting("AlteInformatii")
+        strFac = strFac + vbCrLf + oSettings.GetSetting("AlteInformatii")
         rctF = New RectangleF(leftMargin, topMargin, 270, 220)
         ' With NoClip, text longer than the 270 x 220 box keeps drawing below it, into the item
         ' table header, instead of being cut off.
@@ -294,7 +294,7 @@ Public Class frmTip
 
         ' Logo and background are drawn before the title and the table, so the text and lines
         ' drawn later appear on top of them.
-        If setAppPath.GetSetting("Logo") = "DA" Then
+        If oSettings.GetSetting("Logo") = "DA" Then
             ' The image is read from logo.tmp beside the executing assembly every time a page is
             ' rendered. When the file is missing the logo is skipped. PBLogo is hidden and only
             ' holds the bitmap.
@@ -310,7 +310,7 @@ Public Class frmTip
         End If
 
         Dim sBackPath As String
-        If setAppPath.GetSetting("Fundal") = "DA" Then
+        If oSettings.GetSetting("Fundal") = "DA" Then
             sBackPath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/fundal.tmp"
             If File.Exists(sBackPath) Then
                 If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
@@ -378,20 +378,20 @@ Public Class frmTip
         Dim bTipDoarLEI, bTipEchivLEI, bAfiseazaMonedaPeFactura As Boolean
         ' Each flag is stored as text and converted implicitly. An empty value means False;
         ' "True", "False" and numbers convert, and any other text throws InvalidCastException.
-        If setAppPath.GetSetting("bTipDoarLEI") = "" Then
+        If oSettings.GetSetting("bTipDoarLEI") = "" Then
             bTipDoarLEI = False
         Else
-            bTipDoarLEI = setAppPath.GetSetting("bTipDoarLEI")
+            bTipDoarLEI = oSettings.GetSetting("bTipDoarLEI")
         End If
-        If setAppPath.GetSetting("bTipEchivLEI") = "" Then
+        If oSettings.GetSetting("bTipEchivLEI") = "" Then
             bTipEchivLEI = False
         Else
-            bTipEchivLEI = setAppPath.GetSetting("bTipEchivLEI")
+            bTipEchivLEI = oSettings.GetSetting("bTipEchivLEI")
         End If
-        If setAppPath.GetSetting("bAfiseazaMonedaPeFactura") = "" Then
+        If oSettings.GetSetting("bAfiseazaMonedaPeFactura") = "" Then
             bAfiseazaMonedaPeFactura = False
         Else
-            bAfiseazaMonedaPeFactura = setAppPath.GetSetting("bAfiseazaMonedaPeFactura")
+            bAfiseazaMonedaPeFactura = oSettings.GetSetting("bAfiseazaMonedaPeFactura")
         End If
         StrFrmt.Alignment = StringAlignment.Far
         ' Right-aligned in x 510 to 750, so the currency line ends flush with the frame's right
@@ -540,8 +540,8 @@ Public Class frmTip
                     ' 352 = 628. With single-spaced mentions 276 + 307 = 583 = 628 - 45. With
                     ' double-spaced mentions 276 + 262 = 538 = 628 - 90. The 45 and 90 must stay
                     ' equal to poz below.
-                    If Not setAppPath.GetSetting("bSpatiuDblMent") = "" Then
-                        If setAppPath.GetSetting("bSpatiuDblMent") = True Then
+                    If Not oSettings.GetSetting("bSpatiuDblMent") = "" Then
+                        If oSettings.GetSetting("bSpatiuDblMent") = True Then
                             nLinieV = 607 - 345
                         Else
                             nLinieV = 607 - 300
@@ -791,8 +791,8 @@ Public Class frmTip
                     cntA = cntA + 1
 
                     'tiparesc linie despartitoare daca e cazul
-                    If Not setAppPath.GetSetting("bLinieDesp") = "" Then
-                        If setAppPath.GetSetting("bLinieDesp") = True Then
+                    If Not oSettings.GetSetting("bLinieDesp") = "" Then
+                        If oSettings.GetSetting("bLinieDesp") = True Then
                             ' The separator is drawn at the top of each row. The first one lies on
                             ' the body's top edge, and no line closes the last row.
                             e.Graphics.DrawLine(CuloareLinii, leftMargin, topMargin + 220 + 56 + ((s - 1) * nTextSpaceAdd), leftMargin + 750, topMargin + 220 + 56 + ((s - 1) * nTextSpaceAdd))
@@ -813,8 +813,8 @@ Public Class frmTip
                 ' These are the same amounts subtracted from the body height above.
                 If Not sTextReplacement = "" Then
                     Dim poz As Integer = 45
-                    If Not setAppPath.GetSetting("bSpatiuDblMent") = "" Then
-                        If setAppPath.GetSetting("bSpatiuDblMent") = True Then
+                    If Not oSettings.GetSetting("bSpatiuDblMent") = "" Then
+                        If oSettings.GetSetting("bSpatiuDblMent") = True Then
                             poz = 90
                         End If
                     End If
@@ -1010,8 +1010,8 @@ Public Class frmTip
                 If Not sTextReplacement = "" Then
                     ' Same fit rule for a footer top of 849: 276 + 573 = 849, 276 + 528 = 804 =
                     ' 849 - 45, 276 + 483 = 759 = 849 - 90.
-                    If Not setAppPath.GetSetting("bSpatiuDblMent") = "" Then
-                        If setAppPath.GetSetting("bSpatiuDblMent") = True Then
+                    If Not oSettings.GetSetting("bSpatiuDblMent") = "" Then
+                        If oSettings.GetSetting("bSpatiuDblMent") = True Then
                             nLinieV = 1109 - 626
                         Else
                             nLinieV = 1109 - 581
@@ -1197,8 +1197,8 @@ Public Class frmTip
                     cntA = cntA + 1
 
                     'tiparesc linie despartitoare daca e cazul
-                    If Not setAppPath.GetSetting("bLinieDesp") = "" Then
-                        If setAppPath.GetSetting("bLinieDesp") = True Then
+                    If Not oSettings.GetSetting("bLinieDesp") = "" Then
+                        If oSettings.GetSetting("bLinieDesp") = True Then
                             e.Graphics.DrawLine(CuloareLinii, leftMargin, topMargin + 220 + 56 + ((s - 1) * nTextSpaceAdd), leftMargin + 750, topMargin + 220 + 56 + ((s - 1) * nTextSpaceAdd))
                         End If
                     End If
@@ -1213,8 +1213,8 @@ Public Class frmTip
                 StrFrmt.Alignment = StringAlignment.Near
                 If Not sTextReplacement = "" Then
                     Dim poz As Integer = 45
-                    If Not setAppPath.GetSetting("bSpatiuDblMent") = "" Then
-                        If setAppPath.GetSetting("bSpatiuDblMent") = True Then
+                    If Not oSettings.GetSetting("bSpatiuDblMent") = "" Then
+                        If oSettings.GetSetting("bSpatiuDblMent") = True Then
                             poz = 90
                         End If
                     End If
@@ -1375,8 +1375,8 @@ Public Class frmTip
                 If Not sTextReplacement = "" Then
                     ' Same fit rule as the VAT layout with the receipt: 276 plus 352, 307 or 262
                     ' ends the body at 628, 583 or 538.
-                    If Not setAppPath.GetSetting("bSpatiuDblMent") = "" Then
-                        If setAppPath.GetSetting("bSpatiuDblMent") = True Then
+                    If Not oSettings.GetSetting("bSpatiuDblMent") = "" Then
+                        If oSettings.GetSetting("bSpatiuDblMent") = True Then
                             nLinieV = 262
                         Else
                             nLinieV = 307
@@ -1499,8 +1499,8 @@ Public Class frmTip
                     cntA = cntA + 2
 
                     'tiparesc linie despartitoare daca e cazul
-                    If Not setAppPath.GetSetting("bLinieDesp") = "" Then
-                        If setAppPath.GetSetting("bLinieDesp") = True Then
+                    If Not oSettings.GetSetting("bLinieDesp") = "" Then
+                        If oSettings.GetSetting("bLinieDesp") = True Then
                             e.Graphics.DrawLine(CuloareLinii, leftMargin, topMargin + 220 + 56 + ((s - 1) * nTextSpaceAdd), leftMargin + 750, topMargin + 220 + 56 + ((s - 1) * nTextSpaceAdd))
                         End If
                     End If
@@ -1515,8 +1515,8 @@ Public Class frmTip
                 StrFrmt.Alignment = StringAlignment.Near
                 If Not sTextReplacement = "" Then
                     Dim poz As Integer = 45
-                    If Not setAppPath.GetSetting("bSpatiuDblMent") = "" Then
-                        If setAppPath.GetSetting("bSpatiuDblMent") = True Then
+                    If Not oSettings.GetSetting("bSpatiuDblMent") = "" Then
+                        If oSettings.GetSetting("bSpatiuDblMent") = True Then
                             poz = 90
                         End If
                     End If
@@ -1639,8 +1639,8 @@ Public Class frmTip
                 If Not sTextReplacement = "" Then
                     ' Same fit rule for a footer top of 849: 573, 528 and 483 end the body at 849,
                     ' 804 and 759.
-                    If Not setAppPath.GetSetting("bSpatiuDblMent") = "" Then
-                        If setAppPath.GetSetting("bSpatiuDblMent") = True Then
+                    If Not oSettings.GetSetting("bSpatiuDblMent") = "" Then
+                        If oSettings.GetSetting("bSpatiuDblMent") = True Then
                             nLinieV = 483
                         Else
                             nLinieV = 528
@@ -1758,8 +1758,8 @@ Public Class frmTip
                     cntA = cntA + 2
 
                     'tiparesc linie despartitoare daca e cazul
-                    If Not setAppPath.GetSetting("bLinieDesp") = "" Then
-                        If setAppPath.GetSetting("bLinieDesp") = True Then
+                    If Not oSettings.GetSetting("bLinieDesp") = "" Then
+                        If oSettings.GetSetting("bLinieDesp") = True Then
                             e.Graphics.DrawLine(CuloareLinii, leftMargin, topMargin + 220 + 56 + ((s - 1) * nTextSpaceAdd), leftMargin + 750, topMargin + 220 + 56 + ((s - 1) * nTextSpaceAdd))
                         End If
                     End If
@@ -1772,8 +1772,8 @@ Public Class frmTip
                 StrFrmt.Alignment = StringAlignment.Near
                 If Not sTextReplacement = "" Then
                     Dim poz As Integer = 45
-                    If Not setAppPath.GetSetting("bSpatiuDblMent") = "" Then
-                        If setAppPath.GetSetting("bSpatiuDblMent") = True Then
+                    If Not oSettings.GetSetting("bSpatiuDblMent") = "" Then
+                        If oSettings.GetSetting("bSpatiuDblMent") = True Then
                             poz = 90
                         End If
                     End If
@@ -1850,30 +1850,30 @@ Public Class frmTip
             ' Unlike the invoice header, each supplier line here appears only when its setting is
             ' not empty, and no bank accounts are listed.
             strFac = ""
-            If Not setAppPath.GetSetting("Denumire") = "" Then
+            If Not oSettings.GetSetting("Denumire") = "" Then
                 If bDemoVersion Then
-                    strFac = "Furnizor: " + setAppPath.GetSetting("Denumire") + " DEMO"
+                    strFac = "Furnizor: " + oSettings.GetSetting("Denumire") + " DEMO"
                 Else
                     strFac = "Furnizor: " + sDenumireFirma
                 End If
             End If
-            If Not setAppPath.GetSetting("NrRegCom") = "" Then
-                strFac = strFac + vbCrLf + "Nr. Reg. Com.: " + setAppPath.GetSetting("NrRegCom")
+            If Not oSettings.GetSetting("NrRegCom") = "" Then
+                strFac = strFac + vbCrLf + "Nr. Reg. Com.: " + oSettings.GetSetting("NrRegCom")
             End If
-            If Not setAppPath.GetSetting("CIF") = "" Then
-                strFac = strFac + vbCrLf + "C.I.F.: " + setAppPath.GetSetting("CIF")
+            If Not oSettings.GetSetting("CIF") = "" Then
+                strFac = strFac + vbCrLf + "C.I.F.: " + oSettings.GetSetting("CIF")
             End If
-            If Not setAppPath.GetSetting("Sediul") = "" Then
-                strFac = strFac + vbCrLf + "Sediul: " + setAppPath.GetSetting("Sediul")
+            If Not oSettings.GetSetting("Sediul") = "" Then
+                strFac = strFac + vbCrLf + "Sediul: " + oSettings.GetSetting("Sediul")
             End If
-            If Not setAppPath.GetSetting("Judetul") = "" Then
-                strFac = strFac + vbCrLf + "Judeţul: " + setAppPath.GetSetting("Judetul")
+            If Not oSettings.GetSetting("Judetul") = "" Then
+                strFac = strFac + vbCrLf + "Judeţul: " + oSettings.GetSetting("Judetul")
             End If
-            If Not setAppPath.GetSetting("CapitalSocial") = "" Then
-                strFac = strFac + vbCrLf + "Capital social: " + setAppPath.GetSetting("CapitalSocial")
+            If Not oSettings.GetSetting("CapitalSocial") = "" Then
+                strFac = strFac + vbCrLf + "Capital social: " + oSettings.GetSetting("CapitalSocial")
             End If
-            If Not setAppPath.GetSetting("AlteInformatii") = "" Then
-                strFac = strFac + vbCrLf + setAppPath.GetSetting("AlteInformatii")
+            If Not oSettings.GetSetting("AlteInformatii") = "" Then
+                strFac = strFac + vbCrLf + oSettings.GetSetting("AlteInformatii")
             End If
             rctF = New RectangleF(leftMargin, topMargin + (nEch4), 270, 120)
             e.Graphics.DrawString(strFac, Font3, CuloareText0, rctF, StrFrmt)
@@ -1987,7 +1987,7 @@ Public Class frmTip
             e.Graphics.DrawString("Casier,", Font3, CuloareText0, rctF, StrFrmt)
 
             'tiparesc inca o data logo-ul, daca e cazul
-            If setAppPath.GetSetting("Logo") = "DA" Then
+            If oSettings.GetSetting("Logo") = "DA" Then
                 ' The logo is loaded again from the file and drawn at the receipt's top right, x
                 ' 565 to 775.
                 Dim sLogoPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "/logo.tmp"

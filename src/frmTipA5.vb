@@ -161,7 +161,7 @@ Public Class frmTipA5
             lv = frmMain.ListView1
         End If
         ' A setting read as "" is treated as unset throughout, and the hard-coded defaults apply.
-        Dim objLogo As New AppSettings(AppSettings.Config.PrivateFile)
+        Dim oSettings As New AppSettings(AppSettings.Config.PrivateFile)
         Dim pfont As New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Point)
         Dim pfontT As New System.Drawing.Font("Arial", 8, FontStyle.Bold, GraphicsUnit.Point)
         Dim pfontD As New System.Drawing.Font("Arial", 7, FontStyle.Regular, GraphicsUnit.Point)
@@ -170,10 +170,10 @@ Public Class frmTipA5
         ' Row height is the configured line count × 12 units, with 24 (two lines) as the default.
         ' nNrTotalRowPrint is a Byte, so a setting above 21 overflows it (22 × 12 = 264). Val of
         ' non-numeric text gives 0, which makes all rows overlap.
-        If objLogo.GetSetting("nNrLiniiText") = "" Then
+        If oSettings.GetSetting("nNrLiniiText") = "" Then
             nNrTotalRowPrint = 24
         Else
-            nNrTotalRowPrint = Val(objLogo.GetSetting("nNrLiniiText")) * 12
+            nNrTotalRowPrint = Val(oSettings.GetSetting("nNrLiniiText")) * 12
         End If
 
         ' pageTotal is 0 at the start of every rendering because the end of this handler resets
@@ -189,18 +189,18 @@ Public Class frmTipA5
         ' Colours are stored as an ARGB integer in text form. CInt throws on text that is not
         ' numeric, and the top byte is alpha, so an alpha of 0 draws invisibly. For example,
         ' -16777216 is opaque black.
-        If objLogo.GetSetting("CuloareTextFac") = "" Then
+        If oSettings.GetSetting("CuloareTextFac") = "" Then
             sbColor = New SolidBrush(Color.Black)
         Else
-            sbColor = New SolidBrush(Color.FromArgb(CInt(objLogo.GetSetting("CuloareTextFac"))))
+            sbColor = New SolidBrush(Color.FromArgb(CInt(oSettings.GetSetting("CuloareTextFac"))))
         End If
 
         'Drawing line code
         Dim pLine As Pen
-        If objLogo.GetSetting("CuloareLiniiFac") = "" Then
+        If oSettings.GetSetting("CuloareLiniiFac") = "" Then
             pLine = New Pen(Color.Black)
         Else
-            pLine = New Pen(Color.FromArgb(CInt(objLogo.GetSetting("CuloareLiniiFac"))))
+            pLine = New Pen(Color.FromArgb(CInt(oSettings.GetSetting("CuloareLiniiFac"))))
         End If
 
         ' NoClip lets text spill past its rectangle instead of being cut. HotkeyPrefix.None prints
@@ -214,16 +214,16 @@ Public Class frmTipA5
         Dim bTipDoarLEI As Boolean
         ' CBool accepts "True", "False" or numeric text, and throws on anything else. When both
         ' flags are set, lei-only wins because it is tested first everywhere.
-        If objLogo.GetSetting("bTipDoarLEI") = "" Then
+        If oSettings.GetSetting("bTipDoarLEI") = "" Then
             bTipDoarLEI = False
         Else
-            bTipDoarLEI = CBool(objLogo.GetSetting("bTipDoarLEI"))
+            bTipDoarLEI = CBool(oSettings.GetSetting("bTipDoarLEI"))
         End If
         Dim bTipEchivLEI As Boolean
-        If objLogo.GetSetting("bTipEchivLEI") = "" Then
+        If oSettings.GetSetting("bTipEchivLEI") = "" Then
             bTipEchivLEI = False
         Else
-            bTipEchivLEI = CBool(objLogo.GetSetting("bTipEchivLEI"))
+            bTipEchivLEI = CBool(oSettings.GetSetting("bTipEchivLEI"))
         End If
 
 
@@ -250,51 +250,51 @@ Public Class frmTipA5
             ' The demo build prints the Denumire setting with " DEMO"; otherwise the name comes
             ' from GeneralProc.sDenumireFirma.
             If GeneralProc.bDemoVersion Then
-                ddbT = "Furnizor: " & objLogo.GetSetting("Denumire") & " DEMO"
+                ddbT = "Furnizor: " & oSettings.GetSetting("Denumire") & " DEMO"
             Else
                 ddbT = "Furnizor: " & GeneralProc.sDenumireFirma
             End If
-            ddbT = ddbT & vbCrLf & "Nr. Reg. Com.: " & objLogo.GetSetting("NrRegCom")
-            ddbT = ddbT & vbCrLf & "C.I.F.: " & objLogo.GetSetting("CIF")
-            ddbT = ddbT & vbCrLf & "Sediul: " & objLogo.GetSetting("Sediul")
-            ddbT = ddbT & vbCrLf & "Judeţul: " & objLogo.GetSetting("Judetul")
+            ddbT = ddbT & vbCrLf & "Nr. Reg. Com.: " & oSettings.GetSetting("NrRegCom")
+            ddbT = ddbT & vbCrLf & "C.I.F.: " & oSettings.GetSetting("CIF")
+            ddbT = ddbT & vbCrLf & "Sediul: " & oSettings.GetSetting("Sediul")
+            ddbT = ddbT & vbCrLf & "Judeţul: " & oSettings.GetSetting("Judetul")
             ' IBAN1 and Banca1 are always printed, even when empty. IBAN2 and IBAN3, with their
             ' banks, appear only when set.
-            If objLogo.GetSetting("Valuta1") <> "" Then
-                ddbT = ddbT & vbCrLf & "IBAN (" & objLogo.GetSetting("Valuta1") & "): " & objLogo.GetSetting("IBAN1")
+            If oSettings.GetSetting("Valuta1") <> "" Then
+                ddbT = ddbT & vbCrLf & "IBAN (" & oSettings.GetSetting("Valuta1") & "): " & oSettings.GetSetting("IBAN1")
             Else
-                ddbT = ddbT & vbCrLf & "IBAN: " & objLogo.GetSetting("IBAN1")
+                ddbT = ddbT & vbCrLf & "IBAN: " & oSettings.GetSetting("IBAN1")
             End If
-            ddbT = ddbT & vbCrLf & "Banca: " & objLogo.GetSetting("Banca1")
-            If objLogo.GetSetting("IBAN2") <> "" Then
-                If objLogo.GetSetting("Valuta2") <> "" Then
-                    ddbT = ddbT & vbCrLf & "IBAN (" & objLogo.GetSetting("Valuta2") & "): " & objLogo.GetSetting("IBAN2")
+            ddbT = ddbT & vbCrLf & "Banca: " & oSettings.GetSetting("Banca1")
+            If oSettings.GetSetting("IBAN2") <> "" Then
+                If oSettings.GetSetting("Valuta2") <> "" Then
+                    ddbT = ddbT & vbCrLf & "IBAN (" & oSettings.GetSetting("Valuta2") & "): " & oSettings.GetSetting("IBAN2")
                 Else
-                    ddbT = ddbT & vbCrLf & "IBAN: " & objLogo.GetSetting("IBAN2")
+                    ddbT = ddbT & vbCrLf & "IBAN: " & oSettings.GetSetting("IBAN2")
                 End If
-                ddbT = ddbT & vbCrLf & "Banca: " & objLogo.GetSetting("Banca2")
+                ddbT = ddbT & vbCrLf & "Banca: " & oSettings.GetSetting("Banca2")
             End If
-            If objLogo.GetSetting("IBAN3") <> "" Then
-                If objLogo.GetSetting("Valuta3") <> "" Then
-                    ddbT = ddbT & vbCrLf & "IBAN (" & objLogo.GetSetting("Valuta3") & "): " & objLogo.GetSetting("IBAN3")
+            If oSettings.GetSetting("IBAN3") <> "" Then
+                If oSettings.GetSetting("Valuta3") <> "" Then
+                    ddbT = ddbT & vbCrLf & "IBAN (" & oSettings.GetSetting("Valuta3") & "): " & oSettings.GetSetting("IBAN3")
                 Else
-                    ddbT = ddbT & vbCrLf & "IBAN: " & objLogo.GetSetting("IBAN3")
+                    ddbT = ddbT & vbCrLf & "IBAN: " & oSettings.GetSetting("IBAN3")
                 End If
-                ddbT = ddbT & vbCrLf & "Banca: " & objLogo.GetSetting("Banca3")
+                ddbT = ddbT & vbCrLf & "Banca: " & oSettings.GetSetting("Banca3")
             End If
-            ddbT = ddbT & vbCrLf & "Capital social: " & objLogo.GetSetting("CapitalSocial")
-            If objLogo.GetSetting("PunctDeLucru") <> "" Then
-                ddbT = ddbT & vbCrLf & "Punct de lucru: " & objLogo.GetSetting("PunctDeLucru")
+            ddbT = ddbT & vbCrLf & "Capital social: " & oSettings.GetSetting("CapitalSocial")
+            If oSettings.GetSetting("PunctDeLucru") <> "" Then
+                ddbT = ddbT & vbCrLf & "Punct de lucru: " & oSettings.GetSetting("PunctDeLucru")
             End If
             ' AlteInformatii always takes the last line, which is left blank when the setting is
             ' empty.
-            ddbT = ddbT & vbCrLf & objLogo.GetSetting("AlteInformatii")
+            ddbT = ddbT & vbCrLf & oSettings.GetSetting("AlteInformatii")
             ' With a receipt, the supplier text is limited to 180 wide so the logo block can start
             ' at x + 185.
             myRectangelTva = New RectangleF(x, y, 180, 170)
             e.Graphics.DrawString(ddbT, pfontD, sbColor, myRectangelTva, format)
 
-            If objLogo.GetSetting("Logo") = "DA" Then
+            If oSettings.GetSetting("Logo") = "DA" Then
                 'need to check the image path
                 Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 ' A missing logo.tmp beside the executable silently omits the logo.
@@ -377,47 +377,47 @@ Public Class frmTipA5
 
             format.Alignment = Drawing.StringAlignment.Near
             If GeneralProc.bDemoVersion Then
-                ddbT = "Furnizor: " & objLogo.GetSetting("Denumire") & " DEMO"
+                ddbT = "Furnizor: " & oSettings.GetSetting("Denumire") & " DEMO"
             Else
                 ddbT = "Furnizor: " & GeneralProc.sDenumireFirma
             End If
-            ddbT = ddbT & vbCrLf & "Nr. Reg. Com.: " & objLogo.GetSetting("NrRegCom")
-            ddbT = ddbT & vbCrLf & "C.I.F.: " & objLogo.GetSetting("CIF")
-            ddbT = ddbT & vbCrLf & "Sediul: " & objLogo.GetSetting("Sediul")
-            ddbT = ddbT & vbCrLf & "Judeţul: " & objLogo.GetSetting("Judetul")
-            If objLogo.GetSetting("Valuta1") <> "" Then
-                ddbT = ddbT & vbCrLf & "IBAN (" & objLogo.GetSetting("Valuta1") & "): " & objLogo.GetSetting("IBAN1")
+            ddbT = ddbT & vbCrLf & "Nr. Reg. Com.: " & oSettings.GetSetting("NrRegCom")
+            ddbT = ddbT & vbCrLf & "C.I.F.: " & oSettings.GetSetting("CIF")
+            ddbT = ddbT & vbCrLf & "Sediul: " & oSettings.GetSetting("Sediul")
+            ddbT = ddbT & vbCrLf & "Judeţul: " & oSettings.GetSetting("Judetul")
+            If oSettings.GetSetting("Valuta1") <> "" Then
+                ddbT = ddbT & vbCrLf & "IBAN (" & oSettings.GetSetting("Valuta1") & "): " & oSettings.GetSetting("IBAN1")
             Else
-                ddbT = ddbT & vbCrLf & "IBAN: " & objLogo.GetSetting("IBAN1")
+                ddbT = ddbT & vbCrLf & "IBAN: " & oSettings.GetSetting("IBAN1")
             End If
-            ddbT = ddbT & vbCrLf & "Banca: " & objLogo.GetSetting("Banca1")
-            If objLogo.GetSetting("IBAN2") <> "" Then
-                If objLogo.GetSetting("Valuta2") <> "" Then
-                    ddbT = ddbT & vbCrLf & "IBAN (" & objLogo.GetSetting("Valuta2") & "): " & objLogo.GetSetting("IBAN2")
+            ddbT = ddbT & vbCrLf & "Banca: " & oSettings.GetSetting("Banca1")
+            If oSettings.GetSetting("IBAN2") <> "" Then
+                If oSettings.GetSetting("Valuta2") <> "" Then
+                    ddbT = ddbT & vbCrLf & "IBAN (" & oSettings.GetSetting("Valuta2") & "): " & oSettings.GetSetting("IBAN2")
                 Else
-                    ddbT = ddbT & vbCrLf & "IBAN: " & objLogo.GetSetting("IBAN2")
+                    ddbT = ddbT & vbCrLf & "IBAN: " & oSettings.GetSetting("IBAN2")
                 End If
-                ddbT = ddbT & vbCrLf & "Banca: " & objLogo.GetSetting("Banca2")
+                ddbT = ddbT & vbCrLf & "Banca: " & oSettings.GetSetting("Banca2")
             End If
-            If objLogo.GetSetting("IBAN3") <> "" Then
-                If objLogo.GetSetting("Valuta3") <> "" Then
-                    ddbT = ddbT & vbCrLf & "IBAN (" & objLogo.GetSetting("Valuta3") & "): " & objLogo.GetSetting("IBAN3")
+            If oSettings.GetSetting("IBAN3") <> "" Then
+                If oSettings.GetSetting("Valuta3") <> "" Then
+                    ddbT = ddbT & vbCrLf & "IBAN (" & oSettings.GetSetting("Valuta3") & "): " & oSettings.GetSetting("IBAN3")
                 Else
-                    ddbT = ddbT & vbCrLf & "IBAN: " & objLogo.GetSetting("IBAN3")
+                    ddbT = ddbT & vbCrLf & "IBAN: " & oSettings.GetSetting("IBAN3")
                 End If
-                ddbT = ddbT & vbCrLf & "Banca: " & objLogo.GetSetting("Banca3")
+                ddbT = ddbT & vbCrLf & "Banca: " & oSettings.GetSetting("Banca3")
             End If
-            ddbT = ddbT & vbCrLf & "Capital social: " & objLogo.GetSetting("CapitalSocial")
-            If objLogo.GetSetting("PunctDeLucru") <> "" Then
-                ddbT = ddbT & vbCrLf & "Punct de lucru: " & objLogo.GetSetting("PunctDeLucru")
+            ddbT = ddbT & vbCrLf & "Capital social: " & oSettings.GetSetting("CapitalSocial")
+            If oSettings.GetSetting("PunctDeLucru") <> "" Then
+                ddbT = ddbT & vbCrLf & "Punct de lucru: " & oSettings.GetSetting("PunctDeLucru")
             End If
-            ddbT = ddbT & vbCrLf & objLogo.GetSetting("AlteInformatii")
+            ddbT = ddbT & vbCrLf & oSettings.GetSetting("AlteInformatii")
             ' Without a receipt, the supplier block widens to 260 and the logo, title and number
             ' box move to x + 270.
             myRectangelTva = New RectangleF(x, y, 260, 170)
             e.Graphics.DrawString(ddbT, pfontD, sbColor, myRectangelTva, format)
 
-            If objLogo.GetSetting("Logo") = "DA" Then
+            If oSettings.GetSetting("Logo") = "DA" Then
                 'need to check the image path
                 Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/logo.tmp"
                 If System.IO.File.Exists(stmp) Then
@@ -490,7 +490,7 @@ Public Class frmTipA5
 
 
         'background picture
-        If objLogo.GetSetting("Fundal") = "DA" Then
+        If oSettings.GetSetting("Fundal") = "DA" Then
             'need to check the image path
             Dim stmp As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "/fundal.tmp"
             If System.IO.File.Exists(stmp) Then
@@ -833,8 +833,8 @@ Public Class frmTipA5
                     ' The divider is drawn at the top edge of each row, so the first one overlaps
                     ' the top of the column boxes. The setting is parsed with CBool, and text that
                     ' is neither boolean nor numeric throws.
-                    If objLogo.GetSetting("bLinieDesp") <> "" Then
-                        If CBool(objLogo.GetSetting("bLinieDesp")) = True Then
+                    If oSettings.GetSetting("bLinieDesp") <> "" Then
+                        If CBool(oSettings.GetSetting("bLinieDesp")) = True Then
                             e.Graphics.DrawLine(pLine, x, y + 205 + ((nLin - 1) * nNrTotalRowPrint), x + 580, y + 205 + ((nLin - 1) * nNrTotalRowPrint))
                         End If
                     End If
@@ -1202,8 +1202,8 @@ Public Class frmTipA5
 
                     a = a + 1
 
-                    If objLogo.GetSetting("bLinieDesp") <> "" Then
-                        If CBool(objLogo.GetSetting("bLinieDesp")) = True Then
+                    If oSettings.GetSetting("bLinieDesp") <> "" Then
+                        If CBool(oSettings.GetSetting("bLinieDesp")) = True Then
                             e.Graphics.DrawLine(pLine, x, y + 205 + ((nLin - 1) * nNrTotalRowPrint), x + 750, y + 205 + ((nLin - 1) * nNrTotalRowPrint))
                         End If
                     End If
@@ -1480,8 +1480,8 @@ Public Class frmTipA5
                     'total tva
                     a = a + 2
 
-                    If objLogo.GetSetting("bLinieDesp") <> "" Then
-                        If CBool(objLogo.GetSetting("bLinieDesp")) = True Then
+                    If oSettings.GetSetting("bLinieDesp") <> "" Then
+                        If CBool(oSettings.GetSetting("bLinieDesp")) = True Then
                             e.Graphics.DrawLine(pLine, x, y + 205 + ((nLin - 1) * nNrTotalRowPrint), x + 580, y + 205 + ((nLin - 1) * nNrTotalRowPrint))
                         End If
                     End If
@@ -1708,8 +1708,8 @@ Public Class frmTipA5
                     'total tva
                     a = a + 2
 
-                    If objLogo.GetSetting("bLinieDesp") <> "" Then
-                        If CBool(objLogo.GetSetting("bLinieDesp")) = True Then
+                    If oSettings.GetSetting("bLinieDesp") <> "" Then
+                        If CBool(oSettings.GetSetting("bLinieDesp")) = True Then
                             e.Graphics.DrawLine(pLine, x, y + 205 + ((nLin - 1) * nNrTotalRowPrint), x + 750, y + 205 + ((nLin - 1) * nNrTotalRowPrint))
                         End If
                     End If
@@ -1795,19 +1795,19 @@ Public Class frmTipA5
             ' Unlike the header, the receipt's supplier block adds only the settings that are not
             ' empty.
             ddbT = ""
-            If objLogo.GetSetting("Denumire") <> "" Then
+            If oSettings.GetSetting("Denumire") <> "" Then
                 If GeneralProc.bDemoVersion Then
-                    ddbT = "Furnizor: " & objLogo.GetSetting("Denumire") & " DEMO"
+                    ddbT = "Furnizor: " & oSettings.GetSetting("Denumire") & " DEMO"
                 Else
                     ddbT = "Furnizor: " & GeneralProc.sDenumireFirma
                 End If
             End If
-            If objLogo.GetSetting("NrRegCom") <> "" Then ddbT = ddbT & vbCrLf & "Nr. Reg. Com.: " & objLogo.GetSetting("NrRegCom")
-            If objLogo.GetSetting("CIF") <> "" Then ddbT = ddbT & vbCrLf & "C.I.F.: " & objLogo.GetSetting("CIF")
-            If objLogo.GetSetting("Sediul") <> "" Then ddbT = ddbT & vbCrLf & "Sediul: " & objLogo.GetSetting("Sediul")
-            If objLogo.GetSetting("Judetul") <> "" Then ddbT = ddbT & vbCrLf & "Judeţul: " & objLogo.GetSetting("Judetul")
-            If objLogo.GetSetting("CapitalSocial") <> "" Then ddbT = ddbT & vbCrLf & "Capital social: " & objLogo.GetSetting("CapitalSocial")
-            If objLogo.GetSetting("AlteInformatii") <> "" Then ddbT = ddbT & vbCrLf & objLogo.GetSetting("AlteInformatii")
+            If oSettings.GetSetting("NrRegCom") <> "" Then ddbT = ddbT & vbCrLf & "Nr. Reg. Com.: " & oSettings.GetSetting("NrRegCom")
+            If oSettings.GetSetting("CIF") <> "" Then ddbT = ddbT & vbCrLf & "C.I.F.: " & oSettings.GetSetting("CIF")
+            If oSettings.GetSetting("Sediul") <> "" Then ddbT = ddbT & vbCrLf & "Sediul: " & oSettings.GetSetting("Sediul")
+            If oSettings.GetSetting("Judetul") <> "" Then ddbT = ddbT & vbCrLf & "Judeţul: " & oSettings.GetSetting("Judetul")
+            If oSettings.GetSetting("CapitalSocial") <> "" Then ddbT = ddbT & vbCrLf & "Capital social: " & oSettings.GetSetting("CapitalSocial")
+            If oSettings.GetSetting("AlteInformatii") <> "" Then ddbT = ddbT & vbCrLf & oSettings.GetSetting("AlteInformatii")
             ' The supplier text fills y + 5 to y + 140, above the title at y + 145.
             myRectangelTva = New RectangleF(x + 585, y + 5, 160, 135)
             e.Graphics.DrawString(ddbT, pfontD, sbColor, myRectangelTva, format)
