@@ -140,7 +140,7 @@ Public Class frmPrfTipA4
         i = 1
         Dim sTextTMP As String = ""
 
-        Dim fCotaTVA As Byte
+        Dim nNrLiniiText As Byte
         Dim sDelegatInfo As String = ""
         Dim lstv1 As ListView
         ' The invoice comes from the search form's list when bCautaTip is set, otherwise from the
@@ -160,13 +160,13 @@ Public Class frmPrfTipA4
         ' Settings are read again on every page, so a changed setting shows on the next preview
         ' refresh.
         If appset.GetSetting("nNrLiniiText") = "" Then
-            fCotaTVA = 30
+            nNrLiniiText = 30
         Else
-            ' fCotaTVA is used as the row height of the item table: nNrLiniiText × 15, so 2 lines
-            ' give 30, the same as the default. It is a Byte, so only settings up to 17 fit (17 ×
+            ' The row height of the item table is the setting × 15, so 2 lines give 30, the same
+            ' as the default. It is a Byte, so only settings up to 17 fit (17 ×
             ' 15 = 255) and a larger one overflows the conversion. Non-numeric text makes Val
             ' return 0, which draws every row at the same y.
-            fCotaTVA = Val(appset.GetSetting("nNrLiniiText")) * 15
+            nNrLiniiText = Val(appset.GetSetting("nNrLiniiText")) * 15
         End If
 
         ' Only one page is ever laid out. pageTotal is set on the first page of each render and
@@ -487,28 +487,28 @@ Public Class frmPrfTipA4
                 ' starts 336 below y. The body box is 573 high (528 with notes), so 19 rows of 30
                 ' fit, or 17 with notes. Only one page is printed, so rows beyond that are drawn
                 ' over the footer area.
-                rectF2 = New RectangleF(x, y + 276 + ((i - 1) * fCotaTVA), 40, fCotaTVA)
+                rectF2 = New RectangleF(x, y + 276 + ((i - 1) * nNrLiniiText), 40, nNrLiniiText)
                 e.Graphics.DrawString(i, f3, sBrush, rectF2, drawFormat)
 
                 drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Near
-                rectF2 = New RectangleF(x + 40, y + 276 + ((i - 1) * fCotaTVA), 142, fCotaTVA)
+                rectF2 = New RectangleF(x + 40, y + 276 + ((i - 1) * nNrLiniiText), 142, nNrLiniiText)
                 e.Graphics.DrawString(sCtx1(nCounterCTX), f3, sBrush, rectF2, drawFormat)
 
                 nCounterCTX = nCounterCTX + 1
                 drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Center
-                rectF2 = New RectangleF(x + 182, y + 276 + ((i - 1) * fCotaTVA), 40, fCotaTVA)
+                rectF2 = New RectangleF(x + 182, y + 276 + ((i - 1) * nNrLiniiText), 40, nNrLiniiText)
                 e.Graphics.DrawString(sCtx1(nCounterCTX), f3, sBrush, rectF2, drawFormat)
 
                 nCounterCTX = nCounterCTX + 1
-                rectF2 = New RectangleF(x + 222, y + 276 + ((i - 1) * fCotaTVA), 80, fCotaTVA)
+                rectF2 = New RectangleF(x + 222, y + 276 + ((i - 1) * nNrLiniiText), 80, nNrLiniiText)
                 e.Graphics.DrawString(sCtx1(nCounterCTX), f3, sBrush, rectF2, drawFormat)
 
                 nCounterCTX = nCounterCTX + 1
-                rectF2 = New RectangleF(x + 302, y + 276 + ((i - 1) * fCotaTVA), 112, fCotaTVA)
+                rectF2 = New RectangleF(x + 302, y + 276 + ((i - 1) * nNrLiniiText), 112, nNrLiniiText)
                 If lstv1.SelectedItems(0).SubItems(15).Text = 1 Then
                     e.Graphics.DrawString(CDbl(sCtx1(nCounterCTX)).ToString(sZecimale), f3, sBrush, rectF2, drawFormat)
                 Else
@@ -524,11 +524,11 @@ Public Class frmPrfTipA4
                 End If
 
                 nCounterCTX = nCounterCTX + 2
-                rectF2 = New RectangleF(x + 414, y + 276 + ((i - 1) * fCotaTVA), 112, fCotaTVA)
+                rectF2 = New RectangleF(x + 414, y + 276 + ((i - 1) * nNrLiniiText), 112, nNrLiniiText)
                 e.Graphics.DrawString(sCtx1(nCounterCTX), f3, sBrush, rectF2, drawFormat)
                 nCounterCTX = nCounterCTX - 1
 
-                rectF2 = New RectangleF(x + 526, y + 276 + ((i - 1) * fCotaTVA), 112, fCotaTVA)
+                rectF2 = New RectangleF(x + 526, y + 276 + ((i - 1) * nNrLiniiText), 112, nNrLiniiText)
                 If lstv1.SelectedItems(0).SubItems(15).Text = 1 Then
                     e.Graphics.DrawString(CDbl(sCtx1(nCounterCTX)).ToString(sZecimale), f3, sBrush, rectF2, drawFormat)
                 Else
@@ -557,7 +557,7 @@ Public Class frmPrfTipA4
                 dTVAunitR = dTVAunitR + sCtx1(nCounterCTX)
 
                 nCounterCTX = nCounterCTX + 2
-                rectF2 = New RectangleF(x + 638, y + 276 + ((i - 1) * fCotaTVA), 112, fCotaTVA)
+                rectF2 = New RectangleF(x + 638, y + 276 + ((i - 1) * nNrLiniiText), 112, nNrLiniiText)
                 If lstv1.SelectedItems(0).SubItems(15).Text <> 1 Then
                     If bPrintRON Then
                         e.Graphics.DrawString((sCtx1(nCounterCTX) * lstv1.SelectedItems(0).SubItems(15).Text).ToString(sZecimale), f3, sBrush, rectF2, drawFormat)
@@ -579,7 +579,7 @@ Public Class frmPrfTipA4
                 ' header's bottom edge.
                 If appset.GetSetting("bLinieDesp") <> "" Then
                     If CBool(appset.GetSetting("bLinieDesp")) Then
-                        e.Graphics.DrawLine(sPen, x, y + 276 + ((i - 1) * fCotaTVA), x + 750, y + 276 + ((i - 1) * fCotaTVA))
+                        e.Graphics.DrawLine(sPen, x, y + 276 + ((i - 1) * nNrLiniiText), x + 750, y + 276 + ((i - 1) * nNrLiniiText))
                     End If
                 End If
             Next i
@@ -771,28 +771,28 @@ Public Class frmPrfTipA4
                 drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Center
-                rectF2 = New RectangleF(x, y + 276 + ((i - 1) * fCotaTVA), 40, fCotaTVA)
+                rectF2 = New RectangleF(x, y + 276 + ((i - 1) * nNrLiniiText), 40, nNrLiniiText)
                 e.Graphics.DrawString(i, f3, sBrush, rectF2, drawFormat)
 
                 drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Near
-                rectF2 = New RectangleF(x + 40, y + 276 + ((i - 1) * fCotaTVA), 362, fCotaTVA)
+                rectF2 = New RectangleF(x + 40, y + 276 + ((i - 1) * nNrLiniiText), 362, nNrLiniiText)
                 e.Graphics.DrawString(sCtx1(nCounterCTX), f3, sBrush, rectF2, drawFormat)
 
                 nCounterCTX = nCounterCTX + 1
                 drawFormat.Dispose()
                 drawFormat = New StringFormat(StringFormatFlags.NoClip)
                 drawFormat.Alignment = StringAlignment.Center
-                rectF2 = New RectangleF(x + 402, y + 276 + ((i - 1) * fCotaTVA), 40, fCotaTVA)
+                rectF2 = New RectangleF(x + 402, y + 276 + ((i - 1) * nNrLiniiText), 40, nNrLiniiText)
                 e.Graphics.DrawString(sCtx1(nCounterCTX), f3, sBrush, rectF2, drawFormat)
 
                 nCounterCTX = nCounterCTX + 1
-                rectF2 = New RectangleF(x + 442, y + 276 + ((i - 1) * fCotaTVA), 84, fCotaTVA)
+                rectF2 = New RectangleF(x + 442, y + 276 + ((i - 1) * nNrLiniiText), 84, nNrLiniiText)
                 e.Graphics.DrawString(sCtx1(nCounterCTX), f3, sBrush, rectF2, drawFormat)
 
                 nCounterCTX = nCounterCTX + 1
-                rectF2 = New RectangleF(x + 526, y + 276 + ((i - 1) * fCotaTVA), 112, fCotaTVA)
+                rectF2 = New RectangleF(x + 526, y + 276 + ((i - 1) * nNrLiniiText), 112, nNrLiniiText)
                 If lstv1.SelectedItems(0).SubItems(15).Text <> 1 Then
                     If bPrintRON Then
                         e.Graphics.DrawString((sCtx1(nCounterCTX) * lstv1.SelectedItems(0).SubItems(15).Text).ToString(sZecimale), f3, sBrush, rectF2, drawFormat)
@@ -808,7 +808,7 @@ Public Class frmPrfTipA4
                 End If
 
                 nCounterCTX = nCounterCTX + 1
-                rectF2 = New RectangleF(x + 638, y + 276 + ((i - 1) * fCotaTVA), 112, fCotaTVA)
+                rectF2 = New RectangleF(x + 638, y + 276 + ((i - 1) * nNrLiniiText), 112, nNrLiniiText)
                 If lstv1.SelectedItems(0).SubItems(15).Text <> 1 Then
                     If bPrintRON Then
                         e.Graphics.DrawString((sCtx1(nCounterCTX - 1) * lstv1.SelectedItems(0).SubItems(15).Text).ToString(sZecimale) * sCtx1(nCounterCTX - 2), f3, sBrush, rectF2, drawFormat)
@@ -837,7 +837,7 @@ Public Class frmPrfTipA4
 
                 If appset.GetSetting("bLinieDesp") <> "" Then
                     If CBool(appset.GetSetting("bLinieDesp")) Then
-                        e.Graphics.DrawLine(sPen, x, y + 276 + ((i - 1) * fCotaTVA), x + 750, y + 276 + ((i - 1) * fCotaTVA))
+                        e.Graphics.DrawLine(sPen, x, y + 276 + ((i - 1) * nNrLiniiText), x + 750, y + 276 + ((i - 1) * nNrLiniiText))
                     End If
                 End If
             Next i
