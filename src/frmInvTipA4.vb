@@ -131,15 +131,15 @@ Public Class frmInvTipA4
         Dim leftMargin As Single = 35
         Dim rightMargin As Single = 35
 
-        Dim nNrFilesPerPage As Integer
+        Dim nRows As Integer
         Dim i As Integer, k As Integer = 1
         Dim tab As String = ""
 
         ' Settings are read on every page, so changes in the private file take effect on the next
         ' render.
         Dim oAS As New AppSettings(AppSettings.Config.PrivateFile)
-        Dim cugitor() As String
-        Dim felCititCugit As Integer
+        Dim sItemFields() As String
+        Dim nField As Integer
 
         Dim nManualRowHeight As Byte
 
@@ -409,19 +409,19 @@ Public Class frmInvTipA4
         e.Graphics.DrawRectangle(c, Rectangle.Truncate(pRect))
 
 
-        ' The item fields are read in order through felCititCugit. Row i uses the elements from (i
+        ' The item fields are read in order through nField. Row i uses the elements from (i
         ' - 1) * 4 up to (i - 1) * 4 + 3.
-        cugitor = Split(frmMain.ListView5.SelectedItems(0).SubItems(21).Text, "|")
+        sItemFields = Split(frmMain.ListView5.SelectedItems(0).SubItems(21).Text, "|")
 
-        nNrFilesPerPage = 0
-        felCititCugit = 0
+        nRows = 0
+        nField = 0
 
 
         ' Counts "|" characters one by one. An empty string leaves the count at zero, and no item
         ' rows are drawn.
         For i = 1 To Len(frmMain.ListView5.SelectedItems(0).SubItems(21).Text)
             If Mid(frmMain.ListView5.SelectedItems(0).SubItems(21).Text, i, 1) = "|" Then
-                nNrFilesPerPage = nNrFilesPerPage + 1
+                nRows = nRows + 1
 
             End If
         Next i
@@ -429,8 +429,8 @@ Public Class frmInvTipA4
         ' separator count divided by four gives the row count. For example,
         ' "2|Widget|5.00|10.00|1|Cable|3.00|3.00|" has 8 separators and gives 2 rows. The result
         ' is assigned back to an Integer, so a count that is not a multiple of four is rounded.
-        nNrFilesPerPage = nNrFilesPerPage / 4
-        For i = 1 To nNrFilesPerPage
+        nRows = nRows / 4
+        For i = 1 To nRows
             drawFormat.Dispose()
             drawFormat = New StringFormat(StringFormatFlags.NoClip)
             drawFormat.Alignment = StringAlignment.Center
@@ -438,15 +438,15 @@ Public Class frmInvTipA4
             ' 460. The row count has no cap: the 15th row starts at 820 and runs past the body's
             ' bottom edge at 835.
             pRect = New RectangleF(leftMargin, rightMargin + 365 + ((i - 1) * nManualRowHeight), 125, nManualRowHeight)
-            e.Graphics.DrawString(cugitor(felCititCugit), p3Font, p, pRect, drawFormat)
-            felCititCugit = felCititCugit + 1
+            e.Graphics.DrawString(sItemFields(nField), p3Font, p, pRect, drawFormat)
+            nField = nField + 1
 
             drawFormat.Dispose()
             drawFormat = New StringFormat(StringFormatFlags.NoClip)
             drawFormat.Alignment = StringAlignment.Near
             pRect = New RectangleF(leftMargin + 125, rightMargin + 365 + ((i - 1) * nManualRowHeight), 375, nManualRowHeight)
-            e.Graphics.DrawString(cugitor(felCititCugit), p3Font, p, pRect, drawFormat)
-            felCititCugit = felCititCugit + 1
+            e.Graphics.DrawString(sItemFields(nField), p3Font, p, pRect, drawFormat)
+            nField = nField + 1
 
             drawFormat.Dispose()
             drawFormat = New StringFormat(StringFormatFlags.NoClip)
@@ -455,12 +455,12 @@ Public Class frmInvTipA4
             pRect = New RectangleF(leftMargin + 500, rightMargin + 365 + ((i - 1) * nManualRowHeight), 125, nManualRowHeight)
             ' SubItems(2) is put in front of every amount, here and in the totals, as the currency
             ' label.
-            e.Graphics.DrawString(frmMain.ListView5.SelectedItems(0).SubItems(2).Text + " " + cugitor(felCititCugit), p3Font, p, pRect, drawFormat)
-            felCititCugit = felCititCugit + 1
+            e.Graphics.DrawString(frmMain.ListView5.SelectedItems(0).SubItems(2).Text + " " + sItemFields(nField), p3Font, p, pRect, drawFormat)
+            nField = nField + 1
             '**************************************************************************************************************************************************************************
             pRect = New RectangleF(leftMargin + 625, rightMargin + 365 + ((i - 1) * nManualRowHeight), 125, nManualRowHeight)
-            e.Graphics.DrawString(frmMain.ListView5.SelectedItems(0).SubItems(2).Text + " " + cugitor(felCititCugit), p3Font, p, pRect, drawFormat)
-            felCititCugit = felCititCugit + 1
+            e.Graphics.DrawString(frmMain.ListView5.SelectedItems(0).SubItems(2).Text + " " + sItemFields(nField), p3Font, p, pRect, drawFormat)
+            nField = nField + 1
 
             ' An empty setting means no separator lines. Any other value must convert to Boolean,
             ' such as "True" or "False", or CType throws.
