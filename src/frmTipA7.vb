@@ -452,7 +452,7 @@ Public Class frmTipA7
             'Dreptunghi 2
         End If
 
-        Dim j27B, j27C As Integer
+        Dim nRows, nField As Integer
         Dim IData1, RData1, SData1, TVAData1, CData1, j27A As Double
         If Config1.GetSetting("Fundal") = "DA" Then
             ' fundal.tmp is read from the executable's folder on every page render. When the file
@@ -613,22 +613,22 @@ Public Class frmTipA7
 
                 ' Field order per item, as the indexes below read it: 0 name, 1 unit, 2 quantity,
                 ' 3 unit price, 4 value, 5 VAT rate, 6 VAT amount. The next item starts at index
-                ' 7. The last "|" leaves one empty element at the end of st1, which the loop never
+                ' 7. The last "|" leaves one empty element at the end of sItemFields, which the loop never
                 ' reads.
-                Dim st1 As String() = Split(LVFact.SelectedItems(0).SubItems(12).Text, "|", -1, CompareMethod.Binary)    'Împarte stringul cu datele în fiecare element al array-ului
-                j27B = 0
-                j27C = 0
+                Dim sItemFields As String() = Split(LVFact.SelectedItems(0).SubItems(12).Text, "|", -1, CompareMethod.Binary)    'Împarte stringul cu datele în fiecare element al array-ului
+                nRows = 0
+                nField = 0
                 For i As Integer = 1 To Len(LVFact.SelectedItems(0).SubItems(12).Text)
                     If Mid(LVFact.SelectedItems(0).SubItems(12).Text, i, 1) = "|" Then
-                        j27B = j27B + 1
+                        nRows = nRows + 1
                     End If
                 Next
                 ' Each item fills 7 fields, each ended by "|", so the item count is the number of
-                ' "|" divided by 7. Two items give 14 separators and j27B = 2. The Double result
+                ' "|" divided by 7. Two items give 14 separators and nRows = 2. The Double result
                 ' is rounded into the Integer, so the field count must be a multiple of 7. A "|"
                 ' typed inside a product name shifts every later field.
-                j27B = j27B / 7
-                For s = 1 To j27B    'Parcurge numărul total de înregistrări
+                nRows = nRows / 7
+                For s = 1 To nRows    'Parcurge numărul total de înregistrări
 
                     ' Alignment changes from column to column, so each cell starts from a new
                     ' StringFormat with NoClip.
@@ -647,61 +647,61 @@ Public Class frmTipA7
                     sf.Alignment = StringAlignment.Near
                     'Inserează în pagină datele 2. Denumirea produsului 
                     rect = New RectangleF(g + 30, t + 125 + (s - 1) * nNrLiniiText, 140, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
 
                     sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 3. U.M.
                     rect = New RectangleF(g + 170, t + 125 + (s - 1) * nNrLiniiText, 40, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 4. Cantitatea 
                     rect = New RectangleF(g + 210, t + 125 + (s - 1) * nNrLiniiText, 50, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 5. Preţul unitar
                     rect = New RectangleF(g + 260, t + 125 + (s - 1) * nNrLiniiText, 80, nNrLiniiText)
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                            e.Graphics.DrawString((sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
                     ' Jumps from the price (index 3) to the rate (index 5), which is printed
                     ' first. The step after the rate goes back to the value (index 4). The later
                     ' +2 and +1 land on the VAT amount (6) and then on the next item's name (7).
-                    j27C += 2
+                    nField += 2
                     'Inserează în pagină datele 6. Cota T.V.A.
                     rect = New RectangleF(g + 340, t + 125 + (s - 1) * nNrLiniiText, 80, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C - 1
+                    nField = nField - 1
                     'Inserează în pagină datele 7. Valoarea
                     rect = New RectangleF(g + 420, t + 125 + (s - 1) * nNrLiniiText, 80, nNrLiniiText)
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString(((st1(j27C - 1) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) * st1(j27C - 2)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                            e.Graphics.DrawString(((sItemFields(nField - 1) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) * sItemFields(nField - 2)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         ' SData1 sums each line's lei value after rounding it through the
@@ -709,12 +709,12 @@ Public Class frmTipA7
                         ' total is therefore a sum of rounded lines, not a rounded sum. With a
                         ' two-decimal format, 12.345 × 4.9 = 60.4905 adds 60.49. Only runs when
                         ' the rate differs from 1, so SData1 stays 0 for lei invoices.
-                        SData1 = SData1 + (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale)
+                        SData1 = SData1 + (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale)
                     End If
                     ' IData1 is the sum of the stored line values in the invoice currency. Adding
                     ' the string converts it with the current culture.
-                    IData1 = IData1 + st1(j27C)
-                    j27C = j27C + 2
+                    IData1 = IData1 + sItemFields(nField)
+                    nField = nField + 2
                     'Inserează în pagină datele 8. Valoarea T.V.A.
                     rect = New RectangleF(g + 500, t + 125 + (s - 1) * nNrLiniiText, 80, nNrLiniiText)
 
@@ -723,85 +723,85 @@ Public Class frmTipA7
                             ' Only the exact texts "20%", "24%", "19%", "9%" and "5%" pick a
                             ' percentage. Any other rate text goes to Case Else, which converts
                             ' the stored VAT amount at index 6 with the exchange rate.
-                            Select Case st1(j27C - 1)
+                            Select Case sItemFields(nField - 1)
                                 Case "20%"
                                     'Continuă procesul pentru TVA 20%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                                     ' VAT in lei is recomputed from value, exchange rate and
                                     ' percentage, not taken from the stored VAT amount. It is
                                     ' added unrounded. Example: value 100, rate 4.9 and "19%" give
                                     ' 100 × 4.9 × 0.19 = 93.1 lei.
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2)
 
                                 Case "24%"
                                     'Continuă procesul pentru TVA 24%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24)
 
                                 Case "19%"
                                     'Continuă procesul pentru TVA 19%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19)
 
                                 Case "9%"
                                     'Continuă procesul pentru TVA 9%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09)
 
                                 Case "5%"
                                     'Continuă procesul pentru TVA 5%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05)
 
                                 Case Else
                                     'Vezi ce se întâmplă dacă nu e bifată cota T.V.A
-                                    e.Graphics.DrawString((st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text)
+                                    e.Graphics.DrawString((sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text)
 
                             End Select
                         Else
                             If bTipEchivLEI = True Then
-                                Select Case st1(j27C - 1)
+                                Select Case sItemFields(nField - 1)
                                     Case "20%"
                                         'Continuă procesul pentru TVA 20%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2)
                                     Case "24%"
                                         'Continuă procesul pentru TVA 24%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24)
                                     Case "19%"
                                         'Continuă procesul pentru TVA 19%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19)
                                     Case "9%"
                                         'Continuă procesul pentru TVA 9%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09)
                                     Case "5%"
                                         'Continuă procesul pentru TVA 5%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05)
                                     Case Else
                                         'Vezi ce se întâmplă dacă nu e bifată cota T.V.A
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text)
 
                                 End Select
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
 
 
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
 
                     ' CData1 sums the stored VAT amounts in the invoice currency, in every display
                     ' mode.
-                    CData1 = CData1 + st1(j27C)
-                    j27C = j27C + 1
+                    CData1 = CData1 + sItemFields(nField)
+                    nField = nField + 1
 
                     If Config1.GetSetting("bLinieDesp") <> "" Then
                         If Config1.GetSetting("bLinieDesp") = True Then
@@ -1045,16 +1045,16 @@ Public Class frmTipA7
                     'Dreptunghi C
                 End If
 
-                Dim st1 As String() = Split(LVFact.SelectedItems(0).SubItems(12).Text, "|", -1, CompareMethod.Binary)    'Împarte stringul cu datele în fiecare element al array-ului
-                j27B = 0
-                j27C = 0
+                Dim sItemFields As String() = Split(LVFact.SelectedItems(0).SubItems(12).Text, "|", -1, CompareMethod.Binary)    'Împarte stringul cu datele în fiecare element al array-ului
+                nRows = 0
+                nField = 0
                 For i As Integer = 1 To Len(LVFact.SelectedItems(0).SubItems(12).Text)
                     If Mid(LVFact.SelectedItems(0).SubItems(12).Text, i, 1) = "|" Then
-                        j27B = j27B + 1
+                        nRows = nRows + 1
                     End If
                 Next
-                j27B = j27B / 7
-                For s = 1 To j27B    'Parcurge numărul total de înregistrări
+                nRows = nRows / 7
+                For s = 1 To nRows    'Parcurge numărul total de înregistrări
 
                     sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
@@ -1070,144 +1070,144 @@ Public Class frmTipA7
                     sf.Alignment = StringAlignment.Near
                     'Inserează în pagină datele 2. Denumirea produsului 
                     rect = New RectangleF(g + 40, t + 125 + (s - 1) * nNrLiniiText, 142, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
 
                     sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 3. U.M.
                     rect = New RectangleF(g + 182, t + 125 + (s - 1) * nNrLiniiText, 40, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 4. Cantitatea 
                     rect = New RectangleF(g + 222, t + 125 + (s - 1) * nNrLiniiText, 80, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 5. Preţul unitar
                     rect = New RectangleF(g + 302, t + 125 + (s - 1) * nNrLiniiText, 112, nNrLiniiText)
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                            e.Graphics.DrawString((sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
                     ' Same index walk as the layout with a receipt: price 3, rate 5, value 4, VAT
                     ' amount 6, next item 7.
-                    j27C += 2
+                    nField += 2
                     'Inserează în pagină datele 6. Cota T.V.A.
                     rect = New RectangleF(g + 414, t + 125 + (s - 1) * nNrLiniiText, 112, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C - 1
+                    nField = nField - 1
                     'Inserează în pagină datele 7. Valoarea
                     rect = New RectangleF(g + 526, t + 125 + (s - 1) * nNrLiniiText, 112, nNrLiniiText)
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString(((st1(j27C - 1) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) * st1(j27C - 2)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                            e.Graphics.DrawString(((sItemFields(nField - 1) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) * sItemFields(nField - 2)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
-                        SData1 = SData1 + (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale)
+                        SData1 = SData1 + (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale)
                     End If
-                    IData1 = IData1 + st1(j27C)
-                    j27C = j27C + 2
+                    IData1 = IData1 + sItemFields(nField)
+                    nField = nField + 2
                     'Inserează în pagină datele 8. Valoarea T.V.A.
                     rect = New RectangleF(g + 638, t + 125 + (s - 1) * nNrLiniiText, 112, nNrLiniiText)
 
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         If bTipDoarLEI = True Then
-                            Select Case st1(j27C - 1)
+                            Select Case sItemFields(nField - 1)
                                 Case "20%"
                                     'Continuă procesul pentru TVA 20%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2)
 
                                 Case "24%"
                                     'Continuă procesul pentru TVA 24%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24)
 
                                 Case "19%"
                                     'Continuă procesul pentru TVA 19%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19)
 
                                 Case "9%"
                                     'Continuă procesul pentru TVA 9%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09)
 
                                 Case "5%"
                                     'Continuă procesul pentru TVA 5%
-                                    e.Graphics.DrawString((st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05)
+                                    e.Graphics.DrawString((sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05)
 
                                 Case Else
                                     'Vezi ce se întâmplă dacă nu e bifată cota T.V.A
-                                    e.Graphics.DrawString((st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
-                                    TVAData1 = TVAData1 + (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text)
+                                    e.Graphics.DrawString((sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                    TVAData1 = TVAData1 + (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text)
 
                             End Select
                         Else
                             If bTipEchivLEI = True Then
-                                Select Case st1(j27C - 1)
+                                Select Case sItemFields(nField - 1)
                                     Case "20%"
                                         'Continuă procesul pentru TVA 20%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.2)
                                     Case "24%"
                                         'Continuă procesul pentru TVA 24%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.24)
                                     Case "19%"
                                         'Continuă procesul pentru TVA 19%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.19)
                                     Case "9%"
                                         'Continuă procesul pentru TVA 9%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.09)
                                     Case "5%"
                                         'Continuă procesul pentru TVA 5%
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField - 2) * LVFact.SelectedItems(0).SubItems(16).Text * 0.05)
                                     Case Else
                                         'Vezi ce se întâmplă dacă nu e bifată cota T.V.A
-                                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
-                                        TVAData1 = TVAData1 + (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                        TVAData1 = TVAData1 + (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text)
 
                                 End Select
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
 
 
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
 
-                    CData1 = CData1 + st1(j27C)
-                    j27C = j27C + 1
+                    CData1 = CData1 + sItemFields(nField)
+                    nField = nField + 1
 
                     If Config1.GetSetting("bLinieDesp") <> "" Then
                         If Config1.GetSetting("bLinieDesp") = True Then
@@ -1405,16 +1405,16 @@ Public Class frmTipA7
                     'Dreptunghi H
                 End If
 
-                Dim st1 As String() = Split(LVFact.SelectedItems(0).SubItems(12).Text, "|", -1, CompareMethod.Binary)    'Împarte stringul cu datele în fiecare element al array-ului
-                j27B = 0
-                j27C = 0
+                Dim sItemFields As String() = Split(LVFact.SelectedItems(0).SubItems(12).Text, "|", -1, CompareMethod.Binary)    'Împarte stringul cu datele în fiecare element al array-ului
+                nRows = 0
+                nField = 0
                 For i As Integer = 1 To Len(LVFact.SelectedItems(0).SubItems(12).Text)
                     If Mid(LVFact.SelectedItems(0).SubItems(12).Text, i, 1) = "|" Then
-                        j27B = j27B + 1
+                        nRows = nRows + 1
                     End If
                 Next
-                j27B = j27B / 7
-                For s = 1 To j27B    'Parcurge numărul total de înregistrări
+                nRows = nRows / 7
+                For s = 1 To nRows    'Parcurge numărul total de înregistrări
 
                     sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
@@ -1430,68 +1430,68 @@ Public Class frmTipA7
                     sf.Alignment = StringAlignment.Near
                     'Inserează în pagină datele 2. Denumirea produsului 
                     rect = New RectangleF(g + 30, t + 125 + (s - 1) * nNrLiniiText, 300, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
 
                     sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 3. U.M.
                     rect = New RectangleF(g + 330, t + 125 + (s - 1) * nNrLiniiText, 40, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 4. Cantitatea 
                     rect = New RectangleF(g + 370, t + 125 + (s - 1) * nNrLiniiText, 50, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 5. Preţul unitar
                     rect = New RectangleF(g + 420, t + 125 + (s - 1) * nNrLiniiText, 80, nNrLiniiText)
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                            e.Graphics.DrawString((sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 6. Valoarea
                     rect = New RectangleF(g + 500, t + 125 + (s - 1) * nNrLiniiText, 80, nNrLiniiText)
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                            e.Graphics.DrawString((sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
 
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         ' Without VAT the lei total is just the sum of lei values. It is built
                         ' only when the rate differs from 1. That is why every place that prints
                         ' RData1 first checks the rate, and falls back to j27A otherwise.
-                        RData1 = RData1 + (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale)
+                        RData1 = RData1 + (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale)
                     End If
-                    IData1 = IData1 + st1(j27C)
+                    IData1 = IData1 + sItemFields(nField)
                     ' Steps over indexes 5 and 6, which this layout does not print, so the next
                     ' item still starts at index 7. The item string keeps the 7-field shape for
                     ' non-payers too.
-                    j27C = j27C + 1
+                    nField = nField + 1
                     CData1 = CData1 + 0
-                    j27C = j27C + 2
+                    nField = nField + 2
 
                     If Config1.GetSetting("bLinieDesp") <> "" Then
                         If Config1.GetSetting("bLinieDesp") = True Then
@@ -1649,16 +1649,16 @@ Public Class frmTipA7
                     'Dreptunghi M
                 End If
 
-                Dim st1 As String() = Split(LVFact.SelectedItems(0).SubItems(12).Text, "|", -1, CompareMethod.Binary)    'Împarte stringul cu datele în fiecare element al array-ului
-                j27B = 0
-                j27C = 0
+                Dim sItemFields As String() = Split(LVFact.SelectedItems(0).SubItems(12).Text, "|", -1, CompareMethod.Binary)    'Împarte stringul cu datele în fiecare element al array-ului
+                nRows = 0
+                nField = 0
                 For i As Integer = 1 To Len(LVFact.SelectedItems(0).SubItems(12).Text)
                     If Mid(LVFact.SelectedItems(0).SubItems(12).Text, i, 1) = "|" Then
-                        j27B = j27B + 1
+                        nRows = nRows + 1
                     End If
                 Next
-                j27B = j27B / 7
-                For s = 1 To j27B    'Parcurge numărul total de înregistrări
+                nRows = nRows / 7
+                For s = 1 To nRows    'Parcurge numărul total de înregistrări
 
                     sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
@@ -1674,65 +1674,65 @@ Public Class frmTipA7
                     sf.Alignment = StringAlignment.Near
                     'Inserează în pagină datele 2. Denumirea produsului 
                     rect = New RectangleF(g + 40, t + 125 + (s - 1) * nNrLiniiText, 362, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
 
                     sf.Dispose()
                     sf = New StringFormat(StringFormatFlags.NoClip)
                     sf.Alignment = StringAlignment.Center
                     'Inserează în pagină datele 3. U.M.
                     rect = New RectangleF(g + 402, t + 125 + (s - 1) * nNrLiniiText, 40, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 4. Cantitatea 
                     rect = New RectangleF(g + 442, t + 125 + (s - 1) * nNrLiniiText, 84, nNrLiniiText)
-                    e.Graphics.DrawString(st1(j27C), f3, myBrush, rect, sf)
+                    e.Graphics.DrawString(sItemFields(nField), f3, myBrush, rect, sf)
 
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 5. Preţul unitar
                     rect = New RectangleF(g + 526, t + 125 + (s - 1) * nNrLiniiText, 112, nNrLiniiText)
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                            e.Graphics.DrawString((sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
 
-                    j27C = j27C + 1
+                    nField = nField + 1
                     'Inserează în pagină datele 6. Valoarea
                     rect = New RectangleF(g + 638, t + 125 + (s - 1) * nNrLiniiText, 112, nNrLiniiText)
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                            e.Graphics.DrawString((sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale) & " " & LVFact.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale) & " LEI]", f3, myBrush, rect, sf)
                             Else
-                                e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                             End If
                         End If
                     Else
-                        e.Graphics.DrawString(CDbl(st1(j27C)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
+                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString(GeneralProc.sZecimale), f3, myBrush, rect, sf)
                     End If
 
                     If LVFact.SelectedItems(0).SubItems(16).Text <> 1.0# Then
-                        RData1 = RData1 + (st1(j27C) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale)
+                        RData1 = RData1 + (sItemFields(nField) * LVFact.SelectedItems(0).SubItems(16).Text).ToString(GeneralProc.sZecimale)
                     End If
-                    IData1 = IData1 + st1(j27C)
+                    IData1 = IData1 + sItemFields(nField)
                     ' Same walk as in the narrow layout: value at 4, then past 5 and 6 to the next
                     ' item at 7.
-                    j27C = j27C + 1
+                    nField = nField + 1
                     CData1 = CData1 + 0
-                    j27C = j27C + 2
+                    nField = nField + 2
 
                     If Config1.GetSetting("bLinieDesp") <> "" Then
                         If Config1.GetSetting("bLinieDesp") = True Then

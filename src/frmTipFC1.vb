@@ -216,7 +216,7 @@ Public Class frmTipFC1
         Dim ctr As Integer
         Dim ctrXX As Integer = 1
 
-        Dim dYang As Integer
+        Dim nFooterTop As Integer
 
         Dim nNrLiniiText As Byte
         Dim sDataScad As String = ""
@@ -492,7 +492,7 @@ Public Class frmTipFC1
 
                 'format cu TVA
 
-                dYang = 849
+                nFooterTop = 849
 
                 rect = New RectangleF(xLoc, yLoc + 220, 40, 40)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
@@ -560,7 +560,7 @@ Public Class frmTipFC1
                 Dim nHFrame As Integer
 
                 ' The column frames run from yLoc + 276 down to the box for the due date and
-                ' mentions. 573 reaches dYang (276 + 573 = 849). 528 and 483 leave room for a 45
+                ' mentions. 573 reaches nFooterTop (276 + 573 = 849). 528 and 483 leave room for a 45
                 ' or 90 high box. These values must stay in step with nHMinus below.
                 If sDataScad <> "" Then
                     If AppS.GetSetting("bSpatiuDblMent") <> "" Then
@@ -597,9 +597,9 @@ Public Class frmTipFC1
                 rect = New RectangleF(xLoc + 638, yLoc + 276, 112, nHFrame)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
 
-                Dim sKZTva() As String = Split(GPListView.SelectedItems(0).SubItems(12).Text, "|")
-                Dim nKTva As Integer = 0
-                Dim nKTva2 As Integer = 0
+                Dim sItemFields() As String = Split(GPListView.SelectedItems(0).SubItems(12).Text, "|")
+                Dim nRows As Integer = 0
+                Dim nField As Integer = 0
 
                 Dim i1 As Integer
 
@@ -607,21 +607,21 @@ Public Class frmTipFC1
                 ' quantity, unit price, value, VAT rate and VAT amount. The loop counts the pipes.
                 For i1 = 1 To Len(GPListView.SelectedItems(0).SubItems(12).Text)
                     If Mid(GPListView.SelectedItems(0).SubItems(12).Text, i1, 1) = "|" Then
-                        nKTva = nKTva + 1
+                        nRows = nRows + 1
                     End If
                 Next
 
                 ' The "/" quotient is a Double and is rounded when stored in the Integer. Both 14
                 ' pipes and 13 pipes give 2 lines.
-                nKTva = nKTva / 7
+                nRows = nRows / 7
 
                 '************
                 rect = New RectangleF(xLoc + 240, yLoc + 202, 270, 20)
                 ' Only the rate of the first invoice line (field 5) is printed in the header.
-                e.Graphics.DrawString("Cotă T.V.A.: " & sKZTva(5), stringFont2, FDarkBrush, rect, format1)
+                e.Graphics.DrawString("Cotă T.V.A.: " & sItemFields(5), stringFont2, FDarkBrush, rect, format1)
                 '************
 
-                For ctr = 1 To nKTva
+                For ctr = 1 To nRows
                     format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Center
@@ -636,68 +636,68 @@ Public Class frmTipFC1
                     format1.Alignment = StringAlignment.Near
 
                     rect = New RectangleF(xLoc + 40, yLoc + 276 + (ctr - 1) * nNrLiniiText, 254, nNrLiniiText)
-                    e.Graphics.DrawString(sKZTva(nKTva2), stringFont2, FDarkBrush, rect, format1)
-                    nKTva2 = nKTva2 + 1
+                    e.Graphics.DrawString(sItemFields(nField), stringFont2, FDarkBrush, rect, format1)
+                    nField = nField + 1
 
                     format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Center
 
                     rect = New RectangleF(xLoc + 294, yLoc + 276 + (ctr - 1) * nNrLiniiText, 40, nNrLiniiText)
-                    e.Graphics.DrawString(sKZTva(nKTva2), stringFont2, FDarkBrush, rect, format1)
-                    nKTva2 = nKTva2 + 1
+                    e.Graphics.DrawString(sItemFields(nField), stringFont2, FDarkBrush, rect, format1)
+                    nField = nField + 1
 
                     rect = New RectangleF(xLoc + 334, yLoc + 276 + (ctr - 1) * nNrLiniiText, 80, nNrLiniiText)
-                    e.Graphics.DrawString(sKZTva(nKTva2), stringFont2, FDarkBrush, rect, format1)
-                    nKTva2 = nKTva2 + 1
+                    e.Graphics.DrawString(sItemFields(nField), stringFont2, FDarkBrush, rect, format1)
+                    nField = nField + 1
 
                     rect = New RectangleF(xLoc + 414, yLoc + 276 + (ctr - 1) * nNrLiniiText, 112, nNrLiniiText)
 
                     If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString((CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString((CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                e.Graphics.DrawString((CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
                             Else
                                 If bAfiseazaMonedaPeFactura = True Then
-                                    e.Graphics.DrawString((CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString((CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                                 Else
-                                    e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                                 End If
                             End If
                         End If
                     Else
                         If bAfiseazaMonedaPeFactura = True Then
-                            e.Graphics.DrawString((CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString((CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                         Else
-                            e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                         End If
                     End If
 
-                    nKTva2 = nKTva2 + 1
+                    nField = nField + 1
 
                     rect = New RectangleF(xLoc + 526, yLoc + 276 + (ctr - 1) * nNrLiniiText, 112, nNrLiniiText)
 
                     If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString((CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString((CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                e.Graphics.DrawString((CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
                             Else
                                 If bAfiseazaMonedaPeFactura = True Then
-                                    e.Graphics.DrawString((CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString((CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                                 Else
-                                    e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                                 End If
                             End If
                         End If
                     Else
                         If bAfiseazaMonedaPeFactura = True Then
-                            e.Graphics.DrawString((CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString((CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale))) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                         Else
-                            e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                         End If
                     End If
 
@@ -705,83 +705,83 @@ Public Class frmTipFC1
                         ' Each converted value is formatted with sZecimale and parsed back before
                         ' it is added. The lei total then equals the sum of the printed row
                         ' figures, not the sum of unrounded products.
-                        nPretFaraTVARON = nPretFaraTVARON + CDbl((CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)))
+                        nPretFaraTVARON = nPretFaraTVARON + CDbl((CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)))
                     End If
 
-                    nPretFaraTVA = nPretFaraTVA + CDbl(sKZTva(nKTva2))
-                    nKTva2 = nKTva2 + 2
+                    nPretFaraTVA = nPretFaraTVA + CDbl(sItemFields(nField))
+                    nField = nField + 2
 
                     rect = New RectangleF(xLoc + 638, yLoc + 276 + (ctr - 1) * nNrLiniiText, 112, nNrLiniiText)
 
                     If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
                         If bTipDoarLEI = True Then
-                            ' Field 5 (nKTva2 - 1) holds the rate text and field 4 (nKTva2 - 2)
+                            ' Field 5 (nField - 1) holds the rate text and field 4 (nField - 2)
                             ' the value. The lei VAT is value × exchange rate × rate. For example,
                             ' 100 at 4.9 lei with "19%" gives 93.10. Any other rate text falls to
                             ' Case Else, which converts the stored VAT field instead.
-                            Select Case sKZTva(nKTva2 - 1)
+                            Select Case sItemFields(nField - 1)
                                 Case "20%"
-                                    e.Graphics.DrawString((CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.2).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
-                                    nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.2
+                                    e.Graphics.DrawString((CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.2).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.2
                                 Case "24%"
-                                    e.Graphics.DrawString((CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.24).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
-                                    nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.24
+                                    e.Graphics.DrawString((CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.24).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.24
                                 Case "19%"
-                                    e.Graphics.DrawString((CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.19).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
-                                    nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.19
+                                    e.Graphics.DrawString((CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.19).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.19
                                 Case "9%"
-                                    e.Graphics.DrawString((CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.09).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
-                                    nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.09
+                                    e.Graphics.DrawString((CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.09).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.09
                                 Case "5%"
-                                    e.Graphics.DrawString((CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.05).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
-                                    nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.05
+                                    e.Graphics.DrawString((CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.05).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.05
                                 Case Else
-                                    e.Graphics.DrawString((CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
-                                    nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)
+                                    e.Graphics.DrawString((CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    nValTVARON = nValTVARON + CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)
                             End Select
                         Else
                             If bTipEchivLEI = True Then
                                 ' Same rate handling as the lei-only branch. The line shows the
                                 ' stored VAT in the invoice currency and, in brackets, the lei
                                 ' figure worked out from the value.
-                                Select Case sKZTva(nKTva2 - 1)
+                                Select Case sItemFields(nField - 1)
                                     Case "20%"
-                                        e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.2).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
-                                        nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.2
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.2).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                        nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.2
                                     Case "24%"
-                                        e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.24).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
-                                        nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.24
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.24).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                        nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.24
                                     Case "19%"
-                                        e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.19).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
-                                        nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.19
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.19).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                        nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.19
                                     Case "9%"
-                                        e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.09).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
-                                        nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.09
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.09).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                        nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.09
                                     Case "5%"
-                                        e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.05).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
-                                        nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2 - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.05
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.05).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                        nValTVARON = nValTVARON + CDbl(sItemFields(nField - 2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text) * 0.05
                                     Case Else
-                                        e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
-                                        nValTVARON = nValTVARON + CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)
+                                        e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                        nValTVARON = nValTVARON + CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)
                                 End Select
                             Else
                                 If bAfiseazaMonedaPeFactura = True Then
-                                    e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                                 Else
-                                    e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                                 End If
                             End If
                         End If
                     Else
                         If bAfiseazaMonedaPeFactura = True Then
-                            e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                         Else
-                            e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                         End If
                     End If
 
-                    nValTVA = nValTVA + CDbl(sKZTva(nKTva2))
-                    nKTva2 = nKTva2 + 1
+                    nValTVA = nValTVA + CDbl(sItemFields(nField))
+                    nField = nField + 1
 
                     If AppS.GetSetting("bLinieDesp") <> "" Then
                         If AppS.GetSetting("bLinieDesp") = True Then
@@ -808,15 +808,15 @@ Public Class frmTipFC1
                         End If
                     End If
 
-                    ' The mentions box ends exactly at dYang, where the footer starts. Its height
+                    ' The mentions box ends exactly at nFooterTop, where the footer starts. Its height
                     ' of 45 or 90 matches the space taken off nHFrame above, so the two always
                     ' meet.
-                    rect = New RectangleF(xLoc, yLoc + dYang - nHMinus, 750, nHMinus)
+                    rect = New RectangleF(xLoc, yLoc + nFooterTop - nHMinus, 750, nHMinus)
                     e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
                     e.Graphics.DrawString(sDataScad, stringFont2, FDarkBrush, rect, format1)
                 End If
 
-                rect = New RectangleF(xLoc, yLoc + dYang, 140, 136)
+                rect = New RectangleF(xLoc, yLoc + nFooterTop, 140, 136)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
                 e.Graphics.DrawString("Semnătura şi ştampila furnizorului", stringFont2, FDarkBrush, rect, format1)
 
@@ -825,12 +825,12 @@ Public Class frmTipFC1
                     ' "||||" means all five fields for the person who drew up the invoice are
                     ' empty, and then the block is skipped. Any other value needs at least five
                     ' fields.
-                    rect = New RectangleF(xLoc, yLoc + dYang + 83, 140, 53)
+                    rect = New RectangleF(xLoc, yLoc + nFooterTop + 83, 140, 53)
                     Dim sInt() As String = Split(GPListView.SelectedItems(0).SubItems(20).Text, "|")
                     e.Graphics.DrawString("Întocmit de:" & vbNewLine & sInt(0) & vbNewLine & sInt(1) & " seria " & sInt(2) & " nr. " & sInt(3) & " CNP: " & sInt(4), stringFont3, FDarkBrush, rect, format1)
                 End If
 
-                rect = New RectangleF(xLoc + 140, yLoc + dYang, 274, 136)
+                rect = New RectangleF(xLoc + 140, yLoc + nFooterTop, 274, 136)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
 
                 Dim sExped() As String
@@ -840,17 +840,17 @@ Public Class frmTipFC1
 
                 e.Graphics.DrawString("Date privind expediţia" & vbNewLine & "Numele delegatului " & sExped(0) & vbNewLine & "B.I./C.I. seria " & sExped(1) & " nr. " & sExped(2) & vbNewLine & "eliberat(ă) de " & sExped(3) & vbNewLine & "Mijlocul de transport " & sExped(4) & " nr. " & sExped(5) & vbNewLine & "Expedierea s-a făcut în prezenţa noastră la" & vbNewLine & "data de " & sExped(6) & " ora " & sExped(7), stringFont2, FDarkBrush, rect, format1)
 
-                rect = New RectangleF(xLoc + 414, yLoc + dYang, 112, 68)
+                rect = New RectangleF(xLoc + 414, yLoc + nFooterTop, 112, 68)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
                 e.Graphics.DrawString("Total", stringFont2, FDarkBrush, rect, format1)
 
-                rect = New RectangleF(xLoc + 414, yLoc + dYang + 68, 112, 68)
+                rect = New RectangleF(xLoc + 414, yLoc + nFooterTop + 68, 112, 68)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
                 e.Graphics.DrawString("Semnătura de primire", stringFont2, FDarkBrush, rect, format1)
 
                 format1.Alignment = StringAlignment.Center
 
-                rect = New RectangleF(xLoc + 526, yLoc + dYang, 112, 68)
+                rect = New RectangleF(xLoc + 526, yLoc + nFooterTop, 112, 68)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
 
                 If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
@@ -877,7 +877,7 @@ Public Class frmTipFC1
                     End If
                 End If
 
-                rect = New RectangleF(xLoc + 638, yLoc + dYang, 112, 68)
+                rect = New RectangleF(xLoc + 638, yLoc + nFooterTop, 112, 68)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
 
                 If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
@@ -902,13 +902,13 @@ Public Class frmTipFC1
                     End If
                 End If
 
-                rect = New RectangleF(xLoc + 526, yLoc + dYang + 68, 224, 68)
+                rect = New RectangleF(xLoc + 526, yLoc + nFooterTop + 68, 224, 68)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
                 e.Graphics.DrawString("Total de plată (col. 5 + col. 6)", stringFont2, FDarkBrush, rect, format1)
 
                 ' The amount box starts 20 below the label box and fills its lower part, so the
                 ' label and the amount do not overlap.
-                rect = New RectangleF(xLoc + 526, yLoc + dYang + 88, 224, 48)
+                rect = New RectangleF(xLoc + 526, yLoc + nFooterTop + 88, 224, 48)
 
                 If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
                     If bTipDoarLEI = True Then
@@ -938,7 +938,7 @@ Public Class frmTipFC1
 
                 ' Format neplatitori TVA
 
-                dYang = 849
+                nFooterTop = 849
 
                 rect = New RectangleF(xLoc, yLoc + 220, 40, 40)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
@@ -1028,21 +1028,21 @@ Public Class frmTipFC1
                 rect = New RectangleF(xLoc + 638, yLoc + 276, 112, nHFrame)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
 
-                Dim sKZTva() As String = Split(GPListView.SelectedItems(0).SubItems(12).Text, "|")
-                Dim nKTva As Integer = 0
-                Dim nKTva2 As Integer = 0
+                Dim sItemFields() As String = Split(GPListView.SelectedItems(0).SubItems(12).Text, "|")
+                Dim nRows As Integer = 0
+                Dim nField As Integer = 0
 
                 Dim i1 As Integer
 
                 For i1 = 1 To Len(GPListView.SelectedItems(0).SubItems(12).Text)
                     If Mid(GPListView.SelectedItems(0).SubItems(12).Text, i1, 1) = "|" Then
-                        nKTva = nKTva + 1
+                        nRows = nRows + 1
                     End If
                 Next
 
-                nKTva = nKTva / 7
+                nRows = nRows / 7
 
-                For ctr = 1 To nKTva
+                For ctr = 1 To nRows
                     format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Center
@@ -1055,85 +1055,85 @@ Public Class frmTipFC1
                     format1.Alignment = StringAlignment.Near
 
                     rect = New RectangleF(xLoc + 40, yLoc + 276 + (ctr - 1) * nNrLiniiText, 362, nNrLiniiText)
-                    e.Graphics.DrawString(sKZTva(nKTva2), stringFont2, FDarkBrush, rect, format1)
-                    nKTva2 = nKTva2 + 1
+                    e.Graphics.DrawString(sItemFields(nField), stringFont2, FDarkBrush, rect, format1)
+                    nField = nField + 1
 
                     format1.Dispose()
                     format1 = New StringFormat(StringFormatFlags.NoClip)
                     format1.Alignment = StringAlignment.Center
 
                     rect = New RectangleF(xLoc + 402, yLoc + 276 + (ctr - 1) * nNrLiniiText, 40, nNrLiniiText)
-                    e.Graphics.DrawString(sKZTva(nKTva2), stringFont2, FDarkBrush, rect, format1)
-                    nKTva2 = nKTva2 + 1
+                    e.Graphics.DrawString(sItemFields(nField), stringFont2, FDarkBrush, rect, format1)
+                    nField = nField + 1
 
                     rect = New RectangleF(xLoc + 442, yLoc + 276 + (ctr - 1) * nNrLiniiText, 84, nNrLiniiText)
-                    e.Graphics.DrawString(sKZTva(nKTva2), stringFont2, FDarkBrush, rect, format1)
-                    nKTva2 = nKTva2 + 1
+                    e.Graphics.DrawString(sItemFields(nField), stringFont2, FDarkBrush, rect, format1)
+                    nField = nField + 1
 
                     rect = New RectangleF(xLoc + 526, yLoc + 276 + (ctr - 1) * nNrLiniiText, 112, nNrLiniiText)
 
                     If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString((CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
                             Else
                                 If bAfiseazaMonedaPeFactura = True Then
-                                    e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                                 Else
-                                    e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                                 End If
                             End If
                         End If
                     Else
                         If bAfiseazaMonedaPeFactura = True Then
-                            e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                         Else
-                            e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                         End If
                     End If
 
-                    nKTva2 = nKTva2 + 1
+                    nField = nField + 1
 
                     rect = New RectangleF(xLoc + 638, yLoc + 276 + (ctr - 1) * nNrLiniiText, 112, nNrLiniiText)
 
                     If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
                         If bTipDoarLEI = True Then
-                            e.Graphics.DrawString((CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString((CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                         Else
                             If bTipEchivLEI = True Then
-                                e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
+                                e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text & vbNewLine & "[" & (CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)) & " LEI]", stringFont2, FDarkBrush, rect, format1)
                             Else
                                 If bAfiseazaMonedaPeFactura = True Then
-                                    e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                                 Else
-                                    e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                                    e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                                 End If
                             End If
                         End If
                     Else
                         If bAfiseazaMonedaPeFactura = True Then
-                            e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)) & " " & GPListView.SelectedItems(0).SubItems(15).Text, stringFont2, FDarkBrush, rect, format1)
                         Else
-                            e.Graphics.DrawString(CDbl(sKZTva(nKTva2)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
+                            e.Graphics.DrawString(CDbl(sItemFields(nField)).ToString((GeneralProc.sZecimale)), stringFont2, FDarkBrush, rect, format1)
                         End If
                     End If
 
                     If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
                         ' As in the VAT layout, each lei value is rounded to the printed precision
                         ' before it is summed.
-                        nTotalFaraTVARON = nTotalFaraTVARON + CDbl((CDbl(sKZTva(nKTva2)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)))
+                        nTotalFaraTVARON = nTotalFaraTVARON + CDbl((CDbl(sItemFields(nField)) * CDbl(GPListView.SelectedItems(0).SubItems(16).Text)).ToString((GeneralProc.sZecimale)))
                     End If
 
-                    nPretFaraTVA = nPretFaraTVA + CDbl(sKZTva(nKTva2))
-                    nKTva2 = nKTva2 + 1
+                    nPretFaraTVA = nPretFaraTVA + CDbl(sItemFields(nField))
+                    nField = nField + 1
                     ' Adding zero keeps nTotalFaraTVA equal to the sum of values alone for this
                     ' layout.
                     nValTVA = nValTVA + 0
                     ' The non-VAT layout reads the same seven-field records. This skip passes over
                     ' the rate and VAT fields so the next record starts at its name.
-                    nKTva2 = nKTva2 + 2
+                    nField = nField + 2
 
                     If AppS.GetSetting("bLinieDesp") <> "" Then
                         If AppS.GetSetting("bLinieDesp") = True Then
@@ -1156,12 +1156,12 @@ Public Class frmTipFC1
                         End If
                     End If
 
-                    rect = New RectangleF(xLoc, yLoc + dYang - nHMinus, 750, nHMinus)
+                    rect = New RectangleF(xLoc, yLoc + nFooterTop - nHMinus, 750, nHMinus)
                     e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
                     e.Graphics.DrawString(sDataScad, stringFont2, FDarkBrush, rect, format1)
                 End If
 
-                rect = New RectangleF(xLoc, yLoc + dYang, 140, 136)
+                rect = New RectangleF(xLoc, yLoc + nFooterTop, 140, 136)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
                 e.Graphics.DrawString("Semnătura şi ştampila furnizorului", stringFont2, FDarkBrush, rect, format1)
 
@@ -1169,31 +1169,31 @@ Public Class frmTipFC1
                 If GPListView.SelectedItems(0).SubItems(20).Text <> "||||" Then
                     ' Same rule as the VAT layout: "||||" skips the block, otherwise five fields
                     ' are read.
-                    rect = New RectangleF(xLoc, yLoc + dYang + 83, 140, 53)
+                    rect = New RectangleF(xLoc, yLoc + nFooterTop + 83, 140, 53)
                     Dim sInt() As String = Split(GPListView.SelectedItems(0).SubItems(20).Text, "|")
                     e.Graphics.DrawString("Întocmit de:" & vbNewLine & sInt(0) & vbNewLine & sInt(1) & " seria " & sInt(2) & " nr. " & sInt(3) & " CNP: " & sInt(4), stringFont3, FDarkBrush, rect, format1)
                 End If
 
-                rect = New RectangleF(xLoc + 140, yLoc + dYang, 274, 136)
+                rect = New RectangleF(xLoc + 140, yLoc + nFooterTop, 274, 136)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
 
                 Dim sExped() As String
                 sExped = Split(GPListView.SelectedItems(0).SubItems(11).Text, "|")
                 e.Graphics.DrawString("Date privind expediţia" & vbNewLine & "Numele delegatului " & sExped(0) & vbNewLine & "B.I./C.I. seria " & sExped(1) & " nr. " & sExped(2) & vbNewLine & "eliberat(ă) de " & sExped(3) & vbNewLine & "Mijlocul de transport " & sExped(4) & " nr. " & sExped(5) & vbNewLine & "Expedierea s-a făcut în prezenţa noastră la" & vbNewLine & "data de " & sExped(6) & " ora " & sExped(7), stringFont2, FDarkBrush, rect, format1)
 
-                rect = New RectangleF(xLoc + 414, yLoc + dYang, 224, 136)
+                rect = New RectangleF(xLoc + 414, yLoc + nFooterTop, 224, 136)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
                 e.Graphics.DrawString("Semnătura de primire", stringFont2, FDarkBrush, rect, format1)
 
                 format1.Alignment = StringAlignment.Center
 
-                rect = New RectangleF(xLoc + 638, yLoc + dYang, 112, 136)
+                rect = New RectangleF(xLoc + 638, yLoc + nFooterTop, 112, 136)
                 e.Graphics.DrawRectangle(VPen, Rectangle.Truncate(rect))
                 e.Graphics.DrawString("Total de plată", stringFont2, FDarkBrush, rect, format1)
 
                 ' The amount box starts 20 below the top of the label box, so the amount prints
                 ' under "Total de plată".
-                rect = New RectangleF(xLoc + 638, yLoc + dYang + 20, 112, 48)
+                rect = New RectangleF(xLoc + 638, yLoc + nFooterTop + 20, 112, 48)
 
                 If GPListView.SelectedItems(0).SubItems(16).Text <> 1 Then
                     If bTipDoarLEI = True Then
@@ -1221,8 +1221,8 @@ Public Class frmTipFC1
 
             format1.Alignment = StringAlignment.Near
 
-            ' Footer line right below the signature block, which is 136 high and starts at dYang.
-            rect = New RectangleF(xLoc + 526, yLoc + dYang + 136, 224, 20)
+            ' Footer line right below the signature block, which is 136 high and starts at nFooterTop.
+            rect = New RectangleF(xLoc + 526, yLoc + nFooterTop + 136, 224, 20)
             format1.Alignment = StringAlignment.Far
             e.Graphics.DrawString("Tipărit cu invoiceXP", stringFont3, FDarkBrush, rect, format1)
             format1.Dispose()
@@ -1307,38 +1307,38 @@ Public Class frmTipFC1
 
             Dim nTotal As Double = 0
 
-            Dim sKZTva() As String = Split(GPListView.SelectedItems(0).SubItems(12).Text, "|")
+            Dim sItemFields() As String = Split(GPListView.SelectedItems(0).SubItems(12).Text, "|")
 
-            Dim nKTva As Integer = 0
-            Dim nKTva2 As Integer = 0
+            Dim nRows As Integer = 0
+            Dim nField As Integer = 0
             Dim nTotalFaraTVA As Double = 0
             Dim nTotalTVA As Double = 0
 
             For i = 1 To Len(GPListView.SelectedItems(0).SubItems(12).Text)
                 If Mid(GPListView.SelectedItems(0).SubItems(12).Text, i, 1) = "|" Then
-                    nKTva = nKTva + 1
+                    nRows = nRows + 1
                 End If
             Next
 
-            nKTva = nKTva / 7
+            nRows = nRows / 7
 
-            For ctr = 1 To nKTva
+            For ctr = 1 To nRows
                 ' Steps past name, unit, quantity and unit price to the value field (index 4 of
                 ' the record). The two steps after the sum skip to the VAT field (index 6), and
                 ' the last step moves to the next record.
-                nKTva2 = nKTva2 + 1
-                nKTva2 = nKTva2 + 1
-                nKTva2 = nKTva2 + 1
-                nKTva2 = nKTva2 + 1
+                nField = nField + 1
+                nField = nField + 1
+                nField = nField + 1
+                nField = nField + 1
 
-                nTotalFaraTVA = nTotalFaraTVA + CDbl(sKZTva(nKTva2))
+                nTotalFaraTVA = nTotalFaraTVA + CDbl(sItemFields(nField))
 
-                nKTva2 = nKTva2 + 1
-                nKTva2 = nKTva2 + 1
+                nField = nField + 1
+                nField = nField + 1
 
-                nTotalTVA = nTotalTVA + CDbl(sKZTva(nKTva2))
+                nTotalTVA = nTotalTVA + CDbl(sItemFields(nField))
 
-                nKTva2 = nKTva2 + 1
+                nField = nField + 1
             Next
 
             ' The receipt amount is values plus VAT over all lines, the same figure as the
