@@ -483,13 +483,13 @@ Public Class frmTipA5_1
     End If
     '**************************************************************************
     If ASet.GetSetting("Fundal") = "DA" Then
-      Dim logoPath As String
-      logoPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & _
+      Dim fundalPath As String
+      fundalPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & _
       "/" & "fundal.tmp"
       ' The background is drawn before the item table, so table lines and text land on top of it.
-      If File.Exists(logoPath) Then
+      If File.Exists(fundalPath) Then
         If Me.PBFundal.Image IsNot Nothing Then Me.PBFundal.Image.Dispose()
-        Using bmpFile As New Bitmap(logoPath)
+        Using bmpFile As New Bitmap(fundalPath)
           Me.PBFundal.Image = New Bitmap(bmpFile)
         End Using
         ' Centres the 435-wide background in the item area: (580 - 435) / 2 ≈ 72 in the narrow

@@ -444,18 +444,18 @@ Public Class frmTipA7_1
         Dim SubtotalFooter1, SubtotalFooter2 As Double
         Dim TVAFooter1, TVAFooter2 As Double
         Dim totalPage1, totalPage2 As Double
-        Dim sLogoFileName As String
+        Dim sFundalFileName As String
 
         ' The background image is drawn before the item table so that the table text lands on top
         ' of it. It is 435 by 130 and centred over the invoice width: (580 - 435) / 2 ≈ 72, or
         ' (750 - 435) / 2 ≈ 158.
         If mySettings.GetSetting("Fundal") = "DA" Then
-            sLogoFileName = GetDirectoryName(GetExecutingAssembly.Location) & "/fundal.tmp"
+            sFundalFileName = GetDirectoryName(GetExecutingAssembly.Location) & "/fundal.tmp"
             ' If fundal.tmp is missing next to the executable, the background is skipped and the
             ' invoice prints without it.
-            If File.Exists(sLogoFileName) Then
+            If File.Exists(sFundalFileName) Then
                 If PBFundal.Image IsNot Nothing Then PBFundal.Image.Dispose()
-                PBFundal.Image = New Bitmap(sLogoFileName)
+                PBFundal.Image = New Bitmap(sFundalFileName)
                 If lstDate.SelectedItems(0).SubItems(17).Text <> "" Then
                     rectF = New RectangleF(x + 72, y + 90, 435, 130)
                 Else
