@@ -49,7 +49,7 @@ Public Class frmRapSelPS
                     End If
                 Next
                 If s = True Then
-                    Dim ss As String = ListBox1.Items.Add(ser_dscr).ToString()
+                    ListBox1.Items.Add(ser_dscr)
                 End If
             Next temp_count
         Next i
