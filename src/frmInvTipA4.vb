@@ -222,7 +222,7 @@ Public Class frmInvTipA4
             If File.Exists(sLogo) Then
                 Dim oldLogo As Image = PBLogo.Image
                 Using bmpLogo As New Bitmap(sLogo)
-                    PBLogo.Image = CType(New Bitmap(bmpLogo), Image)
+                    PBLogo.Image = New Bitmap(bmpLogo)
                 End Using
                 If oldLogo IsNot Nothing Then oldLogo.Dispose()
                 pRect = New RectangleF(leftMargin, rightMargin, 210, 80)
@@ -239,7 +239,7 @@ Public Class frmInvTipA4
             If File.Exists(sFundal) Then
                 Dim oldFundal As Image = PBFundal.Image
                 Using bmpFundal As New Bitmap(sFundal)
-                    PBFundal.Image = CType(New Bitmap(bmpFundal), Image)
+                    PBFundal.Image = New Bitmap(bmpFundal)
                 End Using
                 If oldFundal IsNot Nothing Then oldFundal.Dispose()
                 ' The left edge is 193 and the width 435, so its centre is about 410, the middle

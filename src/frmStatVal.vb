@@ -540,7 +540,7 @@ Public Class frmStatVal
 
         ' bGraphType is taken again from the combo text, which must match the item strings
         ' exactly, diacritics included. Any other text leaves it unchanged.
-        Select Case CType(ToolStripComboBox2.Text, String)
+        Select Case ToolStripComboBox2.Text
             Case "Histogramă"
                 bGraphType = True
             Case "Pie"
@@ -561,7 +561,7 @@ Public Class frmStatVal
         StergeTaburile()
 
         ' The text must match the combo items exactly; any other text leaves bGraphType as it was.
-        Select Case CType(ToolStripComboBox2.Text, String)
+        Select Case ToolStripComboBox2.Text
             Case "Histogramă"
                 bGraphType = True
             Case "Pie"
