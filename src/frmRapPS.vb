@@ -47,7 +47,7 @@ Public Class frmRapPS
                     sCont = frmMain.ListView1.Items(j).SubItems(9).Text
                     sBanca = frmMain.ListView1.Items(j).SubItems(10).Text
                     nDim = 0
-                    Dim sGasit() As String = Split(CStr(frmMain.ListView1.Items(j).SubItems(12).Text), "|")
+                    Dim sGasit() As String = Split(frmMain.ListView1.Items(j).SubItems(12).Text, "|")
                     nLen = Len(frmMain.ListView1.Items(j).SubItems(12).Text)
                     For k = 1 To nLen
                         If Mid(frmMain.ListView1.Items(j).SubItems(12).Text, k, 1) = "|" Then nDim = nDim + 1
