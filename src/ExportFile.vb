@@ -2213,6 +2213,17 @@ Module ExportFile
     End Sub
 
     ''' <summary>
+    ''' True when the report's file name ends in ".html", in any letter case; otherwise says that the
+    ''' file was not exported.
+    ''' </summary>
+    Public Function NumeHTML(ByVal sFileName As String) As Boolean
+        If sFileName.EndsWith(".html", StringComparison.OrdinalIgnoreCase) Then Return True
+        MessageBox.Show("Fişierul nu a fost exportat: numele trebuie să se termine cu extensia .html.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _
+            MessageBoxDefaultButton.Button1)
+        Return False
+    End Function
+
+    ''' <summary>
     ''' Writes every column and item of any list as an HTML table, including zero-width columns.
     ''' Each item needs at least Columns.Count subitems, or SubItems.Item throws
     ''' ArgumentOutOfRangeException. Cell text is inserted as it stands.

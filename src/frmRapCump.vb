@@ -127,11 +127,8 @@ Public Class frmRapCump
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
                 ' Names not ending in ".html" (any letter case) are not exported and a message is shown.
-                If SaveFileDialog1.FileName.EndsWith(".html", StringComparison.OrdinalIgnoreCase) Then
+                If ExportFile.NumeHTML(SaveFileDialog1.FileName) Then
                     ExportFile.ExportaHTML(SaveFileDialog1.FileName, ListView1, Text)
-                Else
-                    MessageBox.Show("Fişierul nu a fost exportat: numele trebuie să se termine cu extensia .html.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _
-                        MessageBoxDefaultButton.Button1)
                 End If
             Catch ex As Exception
                 MessageBox.Show("A apărut o eroare în timp ce încercam să export fişierul.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _

@@ -166,7 +166,7 @@ Public Class frmRapFactEmise
         If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
             Try
                 ' Names not ending in ".html" (any letter case) are not exported and a message is shown.
-                If SaveFileDialog1.FileName.EndsWith(".html", StringComparison.OrdinalIgnoreCase) Then
+                If ExportFile.NumeHTML(SaveFileDialog1.FileName) Then
                     Select Case TabControl1.SelectedIndex
                         Case 0
                             ExportFile.ExportaHTMLRapFactEmise(SaveFileDialog1.FileName, ListView1, Me.Text)
@@ -175,9 +175,6 @@ Public Class frmRapFactEmise
                         Case 2
                             ExportFile.ExportaHTMLRapFactEmise(SaveFileDialog1.FileName, ListView3, Me.Text)
                     End Select
-                Else
-                    MessageBox.Show("Fişierul nu a fost exportat: numele trebuie să se termine cu extensia .html.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _
-                        MessageBoxDefaultButton.Button1)
                 End If
             Catch ex As Exception
                 MessageBox.Show("A apărut o eroare în timp ce încercam să export fişierul.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)

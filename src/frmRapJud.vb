@@ -120,12 +120,9 @@ Public Class frmRapJud
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
                 ' Names not ending in ".html" (any letter case) are not exported and a message is shown.
-                If SaveFileDialog1.FileName.EndsWith(".html", StringComparison.OrdinalIgnoreCase) Then
+                If ExportFile.NumeHTML(SaveFileDialog1.FileName) Then
                     ' html
                     Call ExportFile.ExportaHTML(SaveFileDialog1.FileName, ListView1, Me.Text)
-                Else
-                    MessageBox.Show("Fişierul nu a fost exportat: numele trebuie să se termine cu extensia .html.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _
-                        MessageBoxDefaultButton.Button1)
                 End If
             Catch myException As Exception
                 ' Any export error shows the same message and its details are dropped.

@@ -156,11 +156,8 @@ Public Class frmRapPS
         Try
 
             ' Names not ending in ".html" (any letter case) are not exported and a message is shown.
-            If SaveFileDialog1.FileName.EndsWith(".html", StringComparison.OrdinalIgnoreCase) Then
+            If ExportFile.NumeHTML(SaveFileDialog1.FileName) Then
                 ExportFile.ExportaHTML(SaveFileDialog1.FileName, ListView1, Me.Text)
-            Else
-                MessageBox.Show("Fişierul nu a fost exportat: numele trebuie să se termine cu extensia .html.", "Eroare la export", MessageBoxButtons.OK, MessageBoxIcon.Error, _
-                    MessageBoxDefaultButton.Button1)
             End If
 
         Catch ex As Exception
