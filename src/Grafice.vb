@@ -131,6 +131,20 @@ Module Grafice
     End Sub
 
     ''' <summary>
+    ''' Takes the chart form's TabControl1 off the form and releases it with the charts of its
+    ''' picture boxes, before the tabs are drawn again.
+    ''' </summary>
+    Public Sub StergeTaburile(ByVal frm As Form, ByVal colPictures As Collection)
+        Dim oldTabControl As Control = frm.Controls("TabControl1")
+        If oldTabControl Is Nothing Then Exit Sub
+        frm.Controls.Remove(oldTabControl)
+        For Each pic As PictureBox In colPictures
+            If pic.Image IsNot Nothing Then pic.Image.Dispose()
+        Next
+        oldTabControl.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' The returned Graphics draws onto bmap, which is sized to the PictureBox.
     ''' </summary>
     Public Function GetGraphics(ByVal PBBarChart As PictureBox) As Graphics

@@ -354,16 +354,6 @@ Public Class frmStat
 
     End Sub
 
-    Private Sub StergeTaburile()
-        Dim oldTabControl As Control = Me.Controls("TabControl1")
-        If oldTabControl Is Nothing Then Exit Sub
-        Me.Controls.Remove(oldTabControl)
-        For Each pic As PictureBox In myPicBoxCollection
-            If pic.Image IsNot Nothing Then pic.Image.Dispose()
-        Next
-        oldTabControl.Dispose()
-    End Sub
-
     Private Sub frmMainStat_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Dispose()
     End Sub
@@ -471,7 +461,7 @@ nextstep:
 
         ' Runs after the modal options dialog closes, so the tabs are rebuilt with the new colour
         ' settings.
-        StergeTaburile()
+        StergeTaburile(Me, myPicBoxCollection)
 
         ' These strings must match the items of ToolStripComboBox2 exactly, diacritic included.
         ' Any other text leaves bGraphType unchanged.
@@ -500,7 +490,7 @@ nextstep:
             Exit Sub
         End If
 
-        StergeTaburile()
+        StergeTaburile(Me, myPicBoxCollection)
 
         Select Case ToolStripComboBox2.Text
             Case "Histogramă"
@@ -518,7 +508,7 @@ nextstep:
 
         ' Before the first drawing there is no control with this name, so the lookup returns
         ' Nothing and nothing is removed.
-        StergeTaburile()
+        StergeTaburile(Me, myPicBoxCollection)
 
         ' The selected index is the period code expected by DeseneazaTaburile.
         DeseneazaTaburile(ToolStripComboBox1.SelectedIndex)

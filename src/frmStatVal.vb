@@ -536,7 +536,7 @@ Public Class frmStatVal
 
         ' The old tab control must go before DeseneazaTaburile adds a new one with the same name,
         ' or a lookup by that name could find the old one.
-        StergeTaburile()
+        StergeTaburile(Me, myPicBoxCollection)
 
         ' bGraphType is taken again from the combo text, which must match the item strings
         ' exactly, diacritics included. Any other text leaves it unchanged.
@@ -558,7 +558,7 @@ Public Class frmStatVal
             Exit Sub
         End If
 
-        StergeTaburile()
+        StergeTaburile(Me, myPicBoxCollection)
 
         ' The text must match the combo items exactly; any other text leaves bGraphType as it was.
         Select Case ToolStripComboBox2.Text
@@ -572,18 +572,8 @@ Public Class frmStatVal
 
     Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
         ' This also runs from Load for the first draw, when there is no TabControl1 yet.
-        StergeTaburile()
+        StergeTaburile(Me, myPicBoxCollection)
         DeseneazaTaburile(CType(ToolStripComboBox1.SelectedIndex, Byte))
-    End Sub
-
-    Private Sub StergeTaburile()
-        Dim tc As Control = Me.Controls.Item("TabControl1")
-        If tc Is Nothing Then Exit Sub
-        Me.Controls.Remove(tc)
-        tc.Dispose()
-        For Each pb As PictureBox In myPicBoxCollection
-            If pb.Image IsNot Nothing Then pb.Image.Dispose()
-        Next
     End Sub
 
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
