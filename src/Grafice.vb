@@ -1,4 +1,4 @@
-Module Grafice
+﻿Module Grafice
     'graph type -> bar or pie
     Public bGraphType As Boolean
 
@@ -166,8 +166,9 @@ Module Grafice
         Dim BaraStart As Integer = MargineStanga + DistIntreBare
         Dim BaraJos As Integer = PBBarChart.Height - MargineJos
         ' A bar as high as the top of the axis is as tall as the whole vertical line; for example,
-        ' 12 on an axis labelled up to 15 gets four fifths of it.
-        ScaraVerticala = LungimeLinieVert / NrMaxContracte
+        ' 12 on an axis labelled up to 15 gets four fifths of it. With no value above 0 every bar
+        ' is flat.
+        If NrMaxContracte > 0 Then ScaraVerticala = LungimeLinieVert / NrMaxContracte Else ScaraVerticala = 0
 
         For Each HistSet As HistGraphData In ContracteHistData
             'draw the front rectangle

@@ -80,11 +80,12 @@ Public Class StatisticsTests
         Assert.IsTrue(bInk)
     End Sub
 
-    <Test>
-    Public Sub ValueChartOfTheChosenYearIsDrawn()
+    ''' <summary>A year whose invoices add up to 0 in every month draws flat bars.</summary>
+    <TestCase("119", "240"), TestCase("0", "0")>
+    Public Sub ValueChartOfTheChosenYearIsDrawn(ByVal sFirstTotal As String, ByVal sSecondTotal As String)
         Dim nColours As Integer
         Using d As New Dialogs
-            d.File(ListFile("fac", Invoice(), Invoice("1002", sTotal:="240")))
+            d.File(ListFile("fac", Invoice(sTotal:=sFirstTotal), Invoice("1002", sTotal:=sSecondTotal)))
             d.Later(Of invoiceXP.frmStatValAnul)(Sub(a)
                                                      a.ListBox1.SelectedIndex = 0
                                                      a.Button1.PerformClick()
