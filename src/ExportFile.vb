@@ -1,4 +1,4 @@
-Imports Microsoft.VisualBasic.FileIO.FileSystem
+﻿Imports Microsoft.VisualBasic.FileIO.FileSystem
 Imports System.IO
 Imports System.IO.StreamReader
 Imports System.Text.Encoding
@@ -9,8 +9,9 @@ Module ExportFile
     ''' <summary>
     ''' Writes the list as CSV: a header row of column captions with spaces removed, then one row
     ''' per item made of its Tag followed by its subitems. Columns of width 0 are left out unless
-    ''' bIncludeHidden is True. Numeric text is written bare and all other text is wrapped in double
-    ''' quotes. Data rows carry the Tag as an extra leading field with no header caption.
+    ''' bIncludeHidden is True. Numeric text without a comma is written bare and all other text is
+    ''' wrapped in double quotes, with its own quotes doubled. Data rows carry the Tag as an extra
+    ''' leading field with no header caption.
     ''' </summary>
     Public Sub ListviewToCSV(ByVal oLV As ListView, ByVal sFile As String, _
                     ByVal bIncludeHidden As Boolean)
@@ -48,9 +49,9 @@ Module ExportFile
                 ' than the list has columns makes Columns.Item throw ArgumentOutOfRangeException.
                 If bIncludeHidden = True Or oLV.Columns.Item(iCol).Width > 0 Then
                     'create the record
-                    sRow += IIf(IsNumeric(oRow.SubItems(iCol).Text) = True, _
+                    sRow += IIf(IsNumeric(oRow.SubItems(iCol).Text) And InStr(oRow.SubItems(iCol).Text, ",") = 0, _
                             oRow.SubItems(iCol).Text & ",", _
-                            sTextDelimiter & oRow.SubItems(iCol).Text & sFieldDelimiter)
+                            sTextDelimiter & Replace(oRow.SubItems(iCol).Text, Chr(34), Chr(34) & Chr(34)) & sFieldDelimiter)
                 End If
             Next
             'add to content + drop last comma + new line
@@ -141,8 +142,8 @@ Module ExportFile
             ' The loop runs to Columns.Count, so every item needs at least that many subitems or
             ' SubItems(c) throws ArgumentOutOfRangeException. Zero-width columns are exported too.
             For c = 0 To theList.Columns.Count - 1
-                ' Cell text goes into the XML as it stands, so it must not contain <, > or &.
-                writer.Write("<Cell><Data ss:Type=""String"">" & theList.Items(r).SubItems(c).Text & "</Data></Cell>")
+                ' <, >, & and quotes in the cell text are written as XML entities.
+                writer.Write("<Cell><Data ss:Type=""String"">" & System.Security.SecurityElement.Escape(theList.Items(r).SubItems(c).Text) & "</Data></Cell>")
             Next
             writer.Write("</Row>")
         Next

@@ -51,13 +51,23 @@ Public Class MainWindowTests
         Next
     End Sub
 
+    ''' <summary>A sum with a decimal comma stays one CSV field; quotes and an ampersand keep both files readable.</summary>
     <Test>
     Public Sub ActiveListExportsAsCsvAndXml()
-        Import(2, "cht", Receipt())
-        Dim sCsv As String = File.ReadAllText(Export("csv"))
-        StringAssert.Contains("Reprezentând", sCsv)
-        StringAssert.Contains("contravaloare factura ABC 1001", sCsv)
-        StringAssert.Contains("contravaloare factura ABC 1001", File.ReadAllText(Export("xml")))
+        Dim row As ListViewItem = Receipt()
+        row.SubItems(3).Text = "SC ""A & B"" SRL"
+        row.SubItems(8).Text = "119,50"
+        Import(2, "cht", row)
+        Dim sCsv As String = Export("csv")
+        StringAssert.Contains("Reprezentând", File.ReadAllText(sCsv))
+        Using csv As New FileIO.TextFieldParser(sCsv) With {.Delimiters = {","}}
+            csv.ReadFields()
+            ' The row's first field is the item's Tag.
+            Dim fields() As String = csv.ReadFields()
+            Assert.AreEqual({"SC ""A & B"" SRL", "119,50", "contravaloare factura ABC 1001"}, {fields(4), fields(9), fields(12)})
+        End Using
+        Dim cells = Xml.Linq.XDocument.Load(Export("xml")).Descendants().Where(Function(x) x.Name.LocalName = "Data").Select(Function(x) x.Value)
+        CollectionAssert.Contains(cells, "SC ""A & B"" SRL")
         StringAssert.Contains("contravaloare factura ABC 1001", File.ReadAllText(Export("CSV")))
     End Sub
 
