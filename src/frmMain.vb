@@ -360,7 +360,7 @@ Partial Public Class frmMain
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
             Dim st As Object = Nothing 'Stream
             Try
-                Dim s As New BinaryFormatter
+                Dim s As New BinaryFormatter With {.Binder = New ListFileBinder}
                 st = New System.IO.FileStream(OpenFileDialog1.FileName, System.IO.FileMode.Open) 'Stream
 
                 Select Case Mid(OpenFileDialog1.FileName, OpenFileDialog1.FileName.Length - 2, 3)

@@ -51,6 +51,30 @@ Public Class MainWindowTests
         Next
     End Sub
 
+    ''' <summary>Built from a list file only if the import lets through a type other than the list's own.</summary>
+    <Serializable>
+    Public Class OtherType
+        Public Shared bBuilt As Boolean
+
+        <Runtime.Serialization.OnDeserialized>
+        Private Sub Built(ByVal context As Runtime.Serialization.StreamingContext)
+            bBuilt = True
+        End Sub
+    End Class
+
+    <Test>
+    Public Sub ImportRefusesAListFileHoldingAnotherType()
+        Dim sPath As String = Path.Combine(TempFolder(), "list.fac")
+        Using st As New FileStream(sPath, FileMode.Create)
+            Call New BinaryFormatter().Serialize(st, New ArrayList({Invoice(), New OtherType}))
+        End Using
+        d.File(sPath).Reply(DialogResult.OK)
+        f.DeschideFoaieToolStripMenuItem.PerformClick()
+        Assert.IsFalse(OtherType.bBuilt)
+        Assert.AreEqual({"A apărut o eroare în timp ce încercam să deschid fisierul!"}, d.Messages.ToArray())
+        Assert.AreEqual(0, f.ListView1.Items.Count)
+    End Sub
+
     ''' <summary>A sum with a decimal comma stays one CSV field; quotes and an ampersand keep both files readable.</summary>
     <Test>
     Public Sub ActiveListExportsAsCsvAndXml()
