@@ -1,4 +1,4 @@
-﻿Imports Microsoft.VisualBasic.FileIO.FileSystem
+Imports Microsoft.VisualBasic.FileIO.FileSystem
 Imports System.IO
 Imports System.IO.StreamReader
 Imports System.Text.Encoding

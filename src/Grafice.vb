@@ -1,4 +1,4 @@
-﻿Module Grafice
+Module Grafice
     'graph type -> bar or pie
     Public bGraphType As Boolean
 
